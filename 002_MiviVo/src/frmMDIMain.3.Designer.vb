@@ -1,0 +1,53 @@
+Partial Class frmMDIMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ProgressBar As ToolStripProgressBar
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mToolStripSeparator0 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbCut As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbCopy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbPaste As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbHelp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuViewToolbar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewStatusBar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents treeLoggers As System.Windows.Forms.TreeView
+    Friend WithEvents lstSurveys As System.Windows.Forms.ListBox
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Public WithEvents tsbExcel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbStatus As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbDownload As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSetup As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbDiscover As System.Windows.Forms.ToolStripButton
+    Public WithEvents mnuLoggerSetup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTools As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolsOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbWord As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbEMail As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmnuTreeLogger As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmnuTreeLoggerStatus As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuTreeLoggerSetUp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuTreeLoggerDownload As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tmrStartUp As System.Windows.Forms.Timer
+    Friend WithEvents cmnuTreeBluetooth As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents DiscoverLoggersToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents cmnuListSurveys As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmnuListSurveysOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuListSurveysDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpWebSite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFilePageSetup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFilePrintReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditPaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuEditSelectAll As ToolStripMenuItem
+End Class
