@@ -764,9 +764,9 @@ Public Class cFTPServer
 
     Public Function LoggerTypeText(ByVal nLoggerType As Integer) As String
         Select Case nLoggerType
-            Case LoggerType.SPCMiniOriginal
+            Case LoggerType.SPCMiniUSB
                 Return "SPC Mini"
-            Case LoggerType.SPCMini2
+            Case LoggerType.SPCMiniBluetooth
                 Return "SPC Mini"
             Case LoggerType.SPCPro
                 Return "SPC Pro"

@@ -30,7 +30,7 @@ Public Class cLogger
         ' With no serial number held, Reset cannot run until a status read fills it in.
         m_appStrings = _appStrings
         ' Unknown logger type - presume BlueTooth
-        m_LoggerType = modMain.LoggerType.JALRATOMiniBluetooth
+        m_LoggerType = modMain.LoggerType.SPCMiniBluetooth
     End Sub
 
     ' Capabilities:
@@ -369,7 +369,7 @@ Public Class cLogger
         Try
             ' Open the specified COM port:
             If Not objPort.IsOpen Then
-                If m_LoggerType = modMain.LoggerType.JALRATOMiniUSB Then
+                If m_LoggerType = modMain.LoggerType.SPCMiniUSB Then
                     ' USB loggers run at 57600 baud. Other COM connections use 115200.
                     objPort = My.Computer.Ports.OpenSerialPort(objPort.PortName, 57600, System.IO.Ports.Parity.None, 8, System.IO.Ports.StopBits.One)
                 Else
@@ -1281,14 +1281,14 @@ Public Class cLogger
         ' Does nothing for wireless. Establishes items needed for comms on wired devices:
         Try
             ' A USB logger with no port object gets one opened here, and nothing more is done.
-            If m_LoggerType = modMain.LoggerType.JALRATOMiniUSB And mobjCOMPort Is Nothing Then
+            If m_LoggerType = modMain.LoggerType.SPCMiniUSB And mobjCOMPort Is Nothing Then
                 mobjCOMPort = My.Computer.Ports.OpenSerialPort("COM" & mnCOMPort.ToString, 57600, System.IO.Ports.Parity.None, 8, System.IO.Ports.StopBits.One)
                 Return
             End If
 
             ' Open the specified COM port:
             If Not mobjCOMPort.IsOpen Then
-                If m_LoggerType = modMain.LoggerType.JALRATOMiniUSB Then
+                If m_LoggerType = modMain.LoggerType.SPCMiniUSB Then
                     mobjCOMPort = My.Computer.Ports.OpenSerialPort("COM" & mnCOMPort.ToString, 57600, System.IO.Ports.Parity.None, 8, System.IO.Ports.StopBits.One)
                 Else
                     mobjCOMPort = My.Computer.Ports.OpenSerialPort("COM" & mnCOMPort.ToString, 115200, System.IO.Ports.Parity.None, 8, System.IO.Ports.StopBits.One)

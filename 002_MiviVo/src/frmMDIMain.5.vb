@@ -372,7 +372,7 @@ Partial Public Class frmMDIMain
 
                 ' default to a new survey
                 Select Case oLogger.LoggerType
-                    Case MiviVo.LoggerType.SPC_Max
+                    Case MiviVo.LoggerType.SPCPro
                         Dim oMax As cSPMax2 = oLogger
                         ' The status refresh comes before IsMark2 is read, so the Mark 2 test sees
                         ' current logger state.
@@ -435,7 +435,7 @@ Partial Public Class frmMDIMain
                 Select Case oLogger.LoggerType
                     ' Only USB Mini nodes are renamed, and only after the status dialog closes,
                     ' because the name may have been changed inside it. The Pro case does nothing.
-                    Case MiviVo.LoggerType.SPC_Mini
+                    Case MiviVo.LoggerType.SPCMiniUSB
                         ' update tree node
                         Dim oParent As TreeNode = Me.treeLoggers.Nodes(0)
                         If oParent.Nodes.ContainsKey("USB") Then
@@ -446,7 +446,7 @@ Partial Public Class frmMDIMain
                                 oParent.Nodes("USB").Nodes(Format(Val((oLogger.SerialNumber)), "")).Text = oLogger.LoggerName
                             End If
                         End If
-                    Case MiviVo.LoggerType.SPC_Pro
+                    Case MiviVo.LoggerType.SPCPro
                 End Select
 
                 frm.Dispose()

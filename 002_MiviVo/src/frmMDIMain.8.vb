@@ -561,7 +561,7 @@ Partial Public Class frmMDIMain
             mgr.DownloadFile = filePath
             ' The logger object is given the file path and Import mode before it goes through the
             ' same DownloadLogger path used for devices.
-            mgr.DownloadMode = cSPMax2.eDownloadMode.Import
+            mgr.DownloadMode = MiviVo.LoggerDownloadMode.FTPSite
             DownloadLogger(mgr)
         End If
 

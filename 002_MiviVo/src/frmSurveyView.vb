@@ -227,9 +227,9 @@ Public Class frmSurveyView
             .CreatedBy = CStr(dgvSummary.Rows(2).Cells(1).Value)
             .Voltage = CSng(dgvSummary.Rows(10).Cells(1).Value)
             If dgvSummary.Rows(9).Cells(1).Value = AppStrings.SurveyViewThreePhase Then
-                .SurveySupplyType = cData.SupplyType.Three
+                .SurveySupplyType = modMain.SupplyType.ThreePhase
             Else
-                .SurveySupplyType = cData.SupplyType.Single
+                .SurveySupplyType = modMain.SupplyType.SinglePhase
             End If
             .PowerFactor = CSng(dgvSummary.Rows(11).Cells(1).Value)
             .PhaseImbalanceFactor = CSng(dgvSummary.Rows(12).Cells(1).Value)
@@ -626,7 +626,7 @@ Public Class frmSurveyView
             .Rows(13).Cells(0).Value = AppStrings.SurveyViewCTRatio
             ' The imbalance row applies only to three-phase supply, and the CT ratio row only to
             ' an external CT.
-            If mobjSurvey.SurveySupplyType = cData.SupplyType.Single Then
+            If mobjSurvey.SurveySupplyType = modMain.SupplyType.SinglePhase Then
                 .Rows(12).Visible = False
             End If
             If mobjSurvey.ExternalCT = False Then
