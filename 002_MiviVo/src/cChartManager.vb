@@ -182,7 +182,7 @@ Public Class cChartManager
 
             ' The Cost chart is recognised only by its currency symbol in the axis title, which
             ' DrawData builds as "Cost (symbol)". The match is case-sensitive.
-            If InStr(m_Chart.ChartAreas(0).AxisY.Title, AppStrings.CurrencySymbol.Trim, CompareMethod.Binary) > 0 Then
+            If InStr(m_Chart.ChartAreas(0).AxisY.Title, AppStrings.CurrencySymbol.Trim, Microsoft.VisualBasic.CompareMethod.Binary) > 0 Then
                 s &= AppStrings.Cost & " = " & y1.ToString(AppStrings.StrCurrencyFormat)
             Else
                 s &= m_Chart.ChartAreas(0).AxisY.Title & " = " & y1.ToString(AppStrings.StrDecimal2Format)
@@ -193,7 +193,7 @@ Public Class cChartManager
             ' single value.
             If m_Chart.ChartAreas(0).AxisY2.Title <> String.Empty Then
 
-                If InStr(m_Chart.ChartAreas(0).AxisY2.Title, AppStrings.CurrencySymbol.Trim, CompareMethod.Binary) > 0 Then
+                If InStr(m_Chart.ChartAreas(0).AxisY2.Title, AppStrings.CurrencySymbol.Trim, Microsoft.VisualBasic.CompareMethod.Binary) > 0 Then
                     s &= AppStrings.Cost & " = " & y2.ToString(AppStrings.StrCurrencyFormat)
                 Else
                     s &= m_Chart.ChartAreas(0).AxisY2.Title & " = " & y2.ToString(AppStrings.StrDecimal2Format)

@@ -2,7 +2,6 @@ Partial Public Class frmPulseSurveyView
     Inherits System.Windows.Forms.Form
     Implements ISurveyView
 
-    Private Property m_Survey As cPulseSurvey                       'the pulse survey to view
 
 #Region "Interface Methods"
     Public Function GetSurvey() As cPulseSurvey Implements ISurveyView.GetSurvey

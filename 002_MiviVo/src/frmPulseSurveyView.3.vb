@@ -464,10 +464,10 @@ Partial Public Class frmPulseSurveyView
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub ZoominToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ZoominToolStripButton.Click
-        Dim cursorM As Cursor
+        Dim cursorM As System.Windows.Forms.Cursor
         ' New Cursor(Type, String) loads magnify.cur as an embedded resource in this type's
         ' namespace.
-        cursorM = New Cursor(GetType(frmPulseSurveyView), "magnify.cur")
+        cursorM = New System.Windows.Forms.Cursor(GetType(frmPulseSurveyView), "magnify.cur")
         Me.Cursor = cursorM
         ' Tracking is turned off before zoom is turned on, so only one chart mode is active.
         m_ChartManager.SetTrackingMode(False)

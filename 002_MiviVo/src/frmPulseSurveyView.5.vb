@@ -9,7 +9,6 @@ Partial Public Class frmPulseSurveyView
     ''' <summary>
     ''' ReadOnly means this field can be assigned only in a constructor or initializer.
     ''' </summary>
-    Private ReadOnly AppStrings As ApplicationStrings
 
 #End Region
 

@@ -25,7 +25,7 @@ Partial Public Class frmPulseSurveyView
             ' The interval is turned into a span by adding IntervalSecs to DateTime.MinValue, so
             ' GetDurationString measures exactly that many seconds. For example, 1800 gives a 30
             ' minute span.
-            sDuration = GetDurationString(DateTime.MinValue, DateAdd(DateInterval.Second, dat.IntervalSecs, DateTime.MinValue))
+            sDuration = GetDurationString(System.DateTime.MinValue, DateAdd(DateInterval.Second, dat.IntervalSecs, System.DateTime.MinValue))
             .Item(4, 1) = sDuration
             .Item(5, 1) = Format(dat.DataView.Count, "0")
 
