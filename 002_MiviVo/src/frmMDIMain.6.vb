@@ -12,7 +12,7 @@ Partial Public Class frmMDIMain
         oNode = treeLoggers.SelectedNode
 
         If (oNode Is Nothing) = False Then
-            If oNode.ImageKey = "Logger" Or oNode.ImageKey = "SPP" Or oNode.ImageKey = "JALRATOPro" Then
+            If oNode.ImageKey = "Logger" Or oNode.ImageKey = "SPP" Or oNode.ImageKey = "SPCPro" Then
                 ShowLoggerStatus()
             ElseIf oNode.ImageKey = "Bluetooth" Then
                 DiscoverLoggers()
@@ -41,7 +41,7 @@ Partial Public Class frmMDIMain
                 ElseIf treeLoggers.SelectedNode.ImageKey = "SPP" Then
                     cmnuTreeLoggerReadings.Visible = True
                     cmnuTreeLogger.Show(treeLoggers, oPoint)
-                ElseIf treeLoggers.SelectedNode.ImageKey = "JALRATOPro" Then
+                ElseIf treeLoggers.SelectedNode.ImageKey = "SPCPro" Then
                     cmnuTreeLoggerReadings.Visible = True
                     cmnuTreeLogger.Show(treeLoggers, oPoint)
                 ElseIf treeLoggers.SelectedNode.ImageKey = "RENLABEX" Then
