@@ -34,7 +34,7 @@ Partial Public Class frmMDIMain
                 ' act on the node under the pointer.
                 treeLoggers.SelectedNode = oNode
                 If treeLoggers.SelectedNode.ImageKey = "Logger" Then
-                    ' Readings is hidden for plain loggers and shown for SPP and JALRATOPro. The same
+                    ' Readings is hidden for plain loggers and shown for SPP and SPCPro. The same
                     ' menu serves all three.
                     cmnuTreeLoggerReadings.Visible = False
                     cmnuTreeLogger.Show(treeLoggers, oPoint)

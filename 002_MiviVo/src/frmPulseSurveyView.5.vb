@@ -6,10 +6,6 @@ Partial Public Class frmPulseSurveyView
 
 #Region "Properties"
 
-    ''' <summary>
-    ''' ReadOnly means this field can be assigned only in a constructor or initializer.
-    ''' </summary>
-
 #End Region
 
     ''' <summary>
