@@ -154,7 +154,7 @@ Partial Class frmMDIMain
         '
         'imlTree
         '
-        Me.imlTree.ImageStream = CType(resources.GetObject("imlTree.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlTree.Images.AddStrip(New System.Drawing.Bitmap(16 * 15, 16))
         Me.imlTree.TransparentColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.imlTree.Images.SetKeyName(0, "OldPort")
         Me.imlTree.Images.SetKeyName(1, "Bluetooth")
