@@ -1,0 +1,3 @@
+Imports Xunit
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
