@@ -60,7 +60,7 @@ Public Class cLogger
     Private mobjCOMPort As System.IO.Ports.SerialPort
 
     ' Key used to identify logger:
-    Public ReadOnly Property Key() As String Implements ILogger.Key
+    Public ReadOnly Property Key() As String
         Get
             ' The key is the COM port when one is set, then the Bluetooth address, otherwise
             ' "FTP". Listeners use it to match name changes.
@@ -76,7 +76,7 @@ Public Class cLogger
 
     ' Listener object (to listen for deletions and name changes)
     Private mobjLoggerListener As cLoggerListener
-    Public Sub AddListener(ByRef objListener As cLoggerListener) Implements ILogger.AddListener
+    Public Sub AddListener(ByRef objListener As cLoggerListener)
         mobjLoggerListener = objListener
     End Sub
 
@@ -106,20 +106,20 @@ Public Class cLogger
 
     ' LoggerType properties:
     Dim m_LoggerType As modMain.LoggerType
-    Public ReadOnly Property LoggerType() As Integer
+    Public ReadOnly Property LoggerType() As Integer Implements ILogger.LoggerType
         Get
             LoggerType = CType(m_LoggerType, Integer)
         End Get
     End Property
 
     ' LoggerStatus properties:
-    Public ReadOnly Property LastReplyTime() As Date Implements ILogger.LastReplyTime
+    Public ReadOnly Property LastReplyTime() As Date
         Get
             LastReplyTime = mdatLastReplyTime
         End Get
     End Property
 
-    Public ReadOnly Property IsLogging() As Boolean
+    Public ReadOnly Property IsLogging() As Boolean Implements ILogger.IsLogging
         Get
             ' Bit 7 of the status byte means logging, bit 6 means data is held, bit 0 means
             ' on, and bit 1 means powering down.
@@ -127,25 +127,25 @@ Public Class cLogger
         End Get
     End Property
 
-    Public ReadOnly Property HasData() As Boolean
+    Public ReadOnly Property HasData() As Boolean Implements ILogger.HasData
         Get
             HasData = ((mbyteLoggerStatus And 64) = 64)
         End Get
     End Property
 
-    Public ReadOnly Property IsOn() As Boolean
+    Public ReadOnly Property IsOn() As Boolean Implements ILogger.IsOn
         Get
             IsOn = ((mbyteLoggerStatus And 1) = 1)
         End Get
     End Property
 
-    Public ReadOnly Property PoweringDown() As Boolean
+    Public ReadOnly Property PoweringDown() As Boolean Implements ILogger.PoweringDown
         Get
             PoweringDown = ((mbyteLoggerStatus And 2) = 2)
         End Get
     End Property
 
-    Public ReadOnly Property StatusString() As String
+    Public ReadOnly Property StatusString() As String Implements ILogger.StatusString
         Get
             If (mbyteLoggerStatus And 128) = 128 Then
                 StatusString = AppStrings.LoggerLoggingOn
@@ -161,7 +161,7 @@ Public Class cLogger
         End Get
     End Property
 
-    Public ReadOnly Property StartTime() As Date
+    Public ReadOnly Property StartTime() As Date Implements ILogger.StartTime
         Get
             StartTime = mdatStartTime
         End Get
@@ -179,7 +179,7 @@ Public Class cLogger
         End Get
     End Property
 
-    Public ReadOnly Property IntervalString() As String
+    Public ReadOnly Property IntervalString() As String Implements ILogger.IntervalString
         Get
             IntervalString = Nothing
             If mbyteIntervalMins > 0 Then
@@ -199,7 +199,7 @@ Public Class cLogger
         End Get
     End Property
 
-    Public ReadOnly Property BatteryVoltage() As Single
+    Public ReadOnly Property BatteryVoltage() As Single Implements ILogger.BatteryVoltage
         Get
             BatteryVoltage = msngBatteryVoltage
         End Get
@@ -211,13 +211,13 @@ Public Class cLogger
         End Get
     End Property
 
-    Public ReadOnly Property MemoryUsed() As Long
+    Public ReadOnly Property MemoryUsed() As Long Implements ILogger.MemoryUsed
         Get
             MemoryUsed = mnMemoryUsed
         End Get
     End Property
 
-    Public ReadOnly Property DataRecords() As Long
+    Public ReadOnly Property DataRecords() As Long Implements ILogger.DataRecords
         Get
             ' Memory used counts a 64-byte header followed by 2-byte readings. Example: 264
             ' bytes give (264-64)/2 = 100 records. Anything below 64 is clamped to 0.
@@ -228,13 +228,13 @@ Public Class cLogger
         End Get
     End Property
 
-    Public ReadOnly Property TimeString() As String
+    Public ReadOnly Property TimeString() As String Implements ILogger.TimeString
         Get
             TimeString = mstrTime
         End Get
     End Property
 
-    Public ReadOnly Property DateString() As String
+    Public ReadOnly Property DateString() As String Implements ILogger.DateString
         Get
             DateString = mstrDate
         End Get
@@ -247,7 +247,7 @@ Public Class cLogger
     End Property
 
     Dim m_DownloadMode As LoggerDownloadMode
-    Public Property DownloadMode() As Integer
+    Public Property DownloadMode() As Integer Implements ILogger.DownloadMode
         Get
             DownloadMode = CInt(m_DownloadMode)
         End Get
@@ -257,7 +257,7 @@ Public Class cLogger
     End Property
 
     Dim m_DownloadFile As String
-    Public Property DownloadFile() As String
+    Public Property DownloadFile() As String Implements ILogger.DownloadFile
         Get
             DownloadFile = m_DownloadFile
         End Get
@@ -297,7 +297,7 @@ Public Class cLogger
         ToString = LoggerName
     End Function
 
-    Public Function SetDevice(ByRef objDevice As Franson.BlueTools.RemoteDevice) As Boolean Implements ILogger.SetDevice
+    Public Function SetDevice(ByRef objDevice As Franson.BlueTools.RemoteDevice) As Boolean
         Dim objServices() As Service
         Dim objService As RemoteService
         Dim objStream As ServiceStream
@@ -559,7 +559,7 @@ Public Class cLogger
 
     End Function
 
-    Public Function Calibrate(ByVal nCalPoint As Short, ByVal nCurrent As Long) As Boolean Implements ILogger.Calibrate
+    Public Function Calibrate(ByVal nCalPoint As Short, ByVal nCurrent As Long) As Boolean
         Dim arrResult() As Byte
         Dim nAttempt As Integer
         Dim bResult As Boolean
@@ -730,7 +730,7 @@ Public Class cLogger
         RefreshStatus = bResult
     End Function
 
-    Public Function RefreshStatusFromFile(ByVal sFile As String) As Boolean Implements ILogger.RefreshStatusFromFile
+    Public Function RefreshStatusFromFile(ByVal sFile As String) As Boolean
         Dim arrStatus(49) As Byte
         Dim fs As System.IO.FileStream
 
@@ -757,7 +757,7 @@ Public Class cLogger
         End If
     End Function
 
-    Public Function GetSurveyLength(ByVal IntervalSecs As Integer) As Long
+    Public Function GetSurveyLength(ByVal IntervalSecs As Integer) As Long Implements ILogger.GetSurveyLength
         Dim lngSurveyLengthSecs As Long
 
         ' calculate surveyLengthsecs and find least G
@@ -765,7 +765,7 @@ Public Class cLogger
         GetSurveyLength = lngSurveyLengthSecs * IntervalSecs
     End Function
 
-    Public Function GetLoggingInterval(ByVal SurveyLengthSecs As Long) As Long
+    Public Function GetLoggingInterval(ByVal SurveyLengthSecs As Long) As Long Implements ILogger.GetLoggingInterval
         Dim lngMinG As Long
 
         lngMinG = 1 ' default to 1 sec
@@ -1024,7 +1024,7 @@ Public Class cLogger
 
     End Function
 
-    Public Function Download(ByVal strFile As String) As Boolean Implements ILogger.Download
+    Public Function Download(ByVal strFile As String) As Boolean
         Dim arrResult() As Byte
         Dim bResult As Boolean
         Dim encTemp As System.Text.Encoding

@@ -75,7 +75,7 @@ Public Class cProSurvey
     Private msngCO2Factor As Single
     Private m_FilePath As String
 
-    Public Property FilePath As String
+    Public Property FilePath As String Implements ISurvey.FilePath
         Get
             Return m_FilePath
         End Get
@@ -84,7 +84,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property NoVoltageSurvey() As Boolean Implements ISurvey.NoVoltageSurvey
+    Public Property NoVoltageSurvey() As Boolean
         Get
             NoVoltageSurvey = mbNoVoltageSurvey
         End Get
@@ -94,7 +94,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property ShowHighAlarm() As Boolean Implements ISurvey.ShowHighAlarm
+    Public Property ShowHighAlarm() As Boolean
         Get
             ShowHighAlarm = mbShowHighAlarm
         End Get
@@ -104,7 +104,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property ShowLowAlarm() As Boolean Implements ISurvey.ShowLowAlarm
+    Public Property ShowLowAlarm() As Boolean
         Get
             ShowLowAlarm = mbShowLowAlarm
         End Get
@@ -114,7 +114,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property HighCurrent1Alarm() As Double Implements ISurvey.HighCurrent1Alarm
+    Public Property HighCurrent1Alarm() As Double
         Get
             HighCurrent1Alarm = mdblHighCurrent1Alarm
         End Get
@@ -124,7 +124,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LowCurrent1Alarm() As Double Implements ISurvey.LowCurrent1Alarm
+    Public Property LowCurrent1Alarm() As Double
         Get
             LowCurrent1Alarm = mdblLowCurrent1Alarm
         End Get
@@ -134,7 +134,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property HighCurrent2Alarm() As Double Implements ISurvey.HighCurrent2Alarm
+    Public Property HighCurrent2Alarm() As Double
         Get
             HighCurrent2Alarm = mdblHighCurrent2Alarm
         End Get
@@ -143,7 +143,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LowCurrent2Alarm() As Double Implements ISurvey.LowCurrent2Alarm
+    Public Property LowCurrent2Alarm() As Double
         Get
             LowCurrent2Alarm = mdblLowCurrent2Alarm
         End Get
@@ -152,7 +152,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property HighCurrent3Alarm() As Double Implements ISurvey.HighCurrent3Alarm
+    Public Property HighCurrent3Alarm() As Double
         Get
             HighCurrent3Alarm = mdblHighCurrent3Alarm
         End Get
@@ -162,7 +162,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LowCurrent3Alarm() As Double Implements ISurvey.LowCurrent3Alarm
+    Public Property LowCurrent3Alarm() As Double
         Get
             LowCurrent3Alarm = mdblLowCurrent3Alarm
         End Get
@@ -172,7 +172,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property HighVoltageAlarm() As Double Implements ISurvey.HighVoltageAlarm
+    Public Property HighVoltageAlarm() As Double
         Get
             HighVoltageAlarm = mdblHighVoltageAlarm
         End Get
@@ -182,7 +182,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LowVoltageAlarm() As Double Implements ISurvey.LowVoltageAlarm
+    Public Property LowVoltageAlarm() As Double
         Get
             LowVoltageAlarm = mdblLowVoltageAlarm
         End Get
@@ -192,7 +192,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property HighPowerAlarm() As Double Implements ISurvey.HighPowerAlarm
+    Public Property HighPowerAlarm() As Double
         Get
             HighPowerAlarm = mdblHighPowerAlarm
         End Get
@@ -202,7 +202,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LowPowerAlarm() As Double Implements ISurvey.LowPowerAlarm
+    Public Property LowPowerAlarm() As Double
         Get
             LowPowerAlarm = mdblLowPowerAlarm
         End Get
@@ -212,7 +212,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property HighPowerFactorAlarm() As Double Implements ISurvey.HighPowerFactorAlarm
+    Public Property HighPowerFactorAlarm() As Double
         Get
             HighPowerFactorAlarm = mdblHighPowerFactorAlarm
         End Get
@@ -222,7 +222,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LowPowerFactorAlarm() As Double Implements ISurvey.LowPowerFactorAlarm
+    Public Property LowPowerFactorAlarm() As Double
         Get
             LowPowerFactorAlarm = mdblLowPowerFactorAlarm
         End Get
@@ -232,7 +232,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property HighEnergyAlarm() As Double Implements ISurvey.HighEnergyAlarm
+    Public Property HighEnergyAlarm() As Double
         Get
             HighEnergyAlarm = mdblHighEnergyAlarm
         End Get
@@ -242,7 +242,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LowEnergyAlarm() As Double Implements ISurvey.LowEnergyAlarm
+    Public Property LowEnergyAlarm() As Double
         Get
             LowEnergyAlarm = mdblLowEnergyAlarm
         End Get
@@ -252,7 +252,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property HighCO2Alarm() As Double Implements ISurvey.HighCO2Alarm
+    Public Property HighCO2Alarm() As Double
         Get
             HighCO2Alarm = mdblHighCO2Alarm
         End Get
@@ -262,7 +262,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LowCO2Alarm() As Double Implements ISurvey.LowCO2Alarm
+    Public Property LowCO2Alarm() As Double
         Get
             LowCO2Alarm = mdblLowCO2Alarm
         End Get
@@ -272,7 +272,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property HighCostAlarm() As Double Implements ISurvey.HighCostAlarm
+    Public Property HighCostAlarm() As Double
         Get
             HighCostAlarm = mdblHighCostAlarm
         End Get
@@ -282,7 +282,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LowCostAlarm() As Double Implements ISurvey.LowCostAlarm
+    Public Property LowCostAlarm() As Double
         Get
             LowCostAlarm = mdblLowCostAlarm
         End Get
@@ -295,13 +295,13 @@ Public Class cProSurvey
     ''' <summary>
     ''' The key is the file name, so it changes whenever Save renames the files.
     ''' </summary>
-    Public ReadOnly Property Key() As String Implements ISurvey.Key
+    Public ReadOnly Property Key() As String
         Get
             Key = mstrFileName
         End Get
     End Property
 
-    Public Property CO2Factor As Single Implements ISurvey.CO2Factor
+    Public Property CO2Factor As Single
         Get
             CO2Factor = msngCO2Factor
         End Get
@@ -310,7 +310,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property VoltagePhase As Int32 Implements ISurvey.VoltagePhase
+    Public Property VoltagePhase As Int32
         Get
             VoltagePhase = mnVoltagePhase
         End Get
@@ -332,7 +332,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property ConnectionInfo As cConnectionInfo Implements ISurvey.ConnectionInfo
+    Public Property ConnectionInfo As cConnectionInfo
         Get
             ConnectionInfo = mobjConnectionInfo
         End Get
@@ -341,7 +341,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property InitialConnectionInfo As cConnectionInfo Implements ISurvey.InitialConnectionInfo
+    Public Property InitialConnectionInfo As cConnectionInfo
         Get
             Return mobjInitialConnectionInfo
         End Get
@@ -350,7 +350,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property PowerFactor() As Single Implements ISurvey.PowerFactor
+    Public Property PowerFactor() As Single
         Get
             PowerFactor = msngPowerFactor
         End Get
@@ -359,7 +359,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LoggerName() As String Implements ISurvey.LoggerName
+    Public Property LoggerName() As String
         Get
             LoggerName = mstrLoggerName
         End Get
@@ -368,7 +368,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LoggerType() As String Implements ISurvey.LoggerType
+    Public Property LoggerType() As String
         Get
             LoggerType = mstrLoggerType
         End Get
@@ -377,7 +377,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LoggerSerialNumber() As String Implements ISurvey.LoggerSerialNumber
+    Public Property LoggerSerialNumber() As String
         Get
             LoggerSerialNumber = mstrSerialNumber
         End Get
@@ -386,7 +386,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property CreatedBy() As String Implements ISurvey.CreatedBy
+    Public Property CreatedBy() As String
         Get
             CreatedBy = mstrCreatedBy
         End Get
@@ -395,7 +395,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property SurveySupplyType() As Integer Implements ISurvey.SurveySupplyType
+    Public Property SurveySupplyType() As Integer
         Get
             SurveySupplyType = mvarSupplyType
         End Get
@@ -404,7 +404,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property Voltage() As Single Implements ISurvey.Voltage
+    Public Property Voltage() As Single
         Get
             Voltage = msngVoltage
         End Get
@@ -414,7 +414,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Friend ReadOnly Property SurveyData() As cProData Implements ISurvey.SurveyData
+    Friend ReadOnly Property SurveyData() As cProData
         Get
             SurveyData = mobjSurveyData
         End Get
@@ -441,7 +441,7 @@ Public Class cProSurvey
     ''' <summary>
     ''' Comes from the data object, so it is meaningful only after LoadData has set it.
     ''' </summary>
-    Public ReadOnly Property StartDate() As Date Implements ISurvey.StartDate
+    Public ReadOnly Property StartDate() As Date
         Get
             StartDate = mobjSurveyData.StartDate
 
@@ -453,7 +453,7 @@ Public Class cProSurvey
     ''' Comes from the data object and is set by LoadData from the start date, point count and
     ''' interval.
     ''' </summary>
-    Public ReadOnly Property EndDate() As Date Implements ISurvey.EndDate
+    Public ReadOnly Property EndDate() As Date
         Get
             EndDate = mobjSurveyData.EndDate
 
@@ -461,7 +461,7 @@ Public Class cProSurvey
 
     End Property
 
-    Public Property LogStartDate() As Date Implements ISurvey.LogStartDate
+    Public Property LogStartDate() As Date
         Get
             LogStartDate = mdatLogStartDate
         End Get
@@ -481,7 +481,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property FileName() As String Implements ISurvey.FileName
+    Public Property FileName() As String
         Get
             FileName = mstrFileName
         End Get
@@ -491,7 +491,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property SurveyLocation() As String Implements ISurvey.SurveyLocation
+    Public Property SurveyLocation() As String
         Get
             SurveyLocation = mstrSurveyLocation
         End Get
@@ -510,7 +510,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property SurveyNotes() As String Implements ISurvey.SurveyNotes
+    Public Property SurveyNotes() As String
         Get
             SurveyNotes = mstrNotes
         End Get
@@ -519,7 +519,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property LogIntervalSecs() As Integer Implements ISurvey.LogIntervalSecs
+    Public Property LogIntervalSecs() As Integer
         Get
             LogIntervalSecs = mnLogIntervalSecs
         End Get
@@ -531,13 +531,13 @@ Public Class cProSurvey
     ''' <summary>
     ''' Read from the data object, not stored on the survey.
     ''' </summary>
-    Public ReadOnly Property AggregationIntervalSecs As Integer Implements ISurvey.AggregationIntervalSecs
+    Public ReadOnly Property AggregationIntervalSecs As Integer
         Get
             Return mobjSurveyData.AggregationSecs
         End Get
     End Property
 
-    Public Property LogPoints() As Long Implements ISurvey.LogPoints
+    Public Property LogPoints() As Long
         Get
             LogPoints = mnLogPoints
         End Get
@@ -550,7 +550,7 @@ Public Class cProSurvey
     ''' <summary>
     ''' Any supply type other than SinglePhase is reported as "Three-Phase".
     ''' </summary>
-    Public Function SupplyTypeString() As String Implements ISurvey.SupplyTypeString
+    Public Function SupplyTypeString() As String
 
         Select Case mvarSupplyType
             Case SupplyType.SinglePhase
@@ -622,7 +622,7 @@ Public Class cProSurvey
     ''' <summary>
     ''' Carries only the folder, file name, survey name and logger type, not the full survey.
     ''' </summary>
-    Public Function GetDescription() As cSurveyDescription Implements ISurvey.GetDescription
+    Public Function GetDescription() As cSurveyDescription
 
         GetDescription = New cSurveyDescription(m_FilePath)
         GetDescription.FileName = mstrFileName
@@ -634,7 +634,7 @@ Public Class cProSurvey
     ''' <summary>
     ''' Replaces the folder before saving, and Save adds the trailing separator if it is missing.
     ''' </summary>
-    Public Sub SaveAs(sFilePath As String, bNotifyGUI As Boolean) Implements ISurvey.SaveAs
+    Public Sub SaveAs(sFilePath As String, bNotifyGUI As Boolean)
         m_FilePath = sFilePath
         Save(bNotifyGUI)
     End Sub
@@ -643,7 +643,7 @@ Public Class cProSurvey
     ''' Writes the survey to FilePath plus FileName plus ".xml". FilePath must be set before this
     ''' runs, and Options too, because both are read without a Nothing check.
     ''' </summary>
-    Public Sub Save(bNotifyGUI As Boolean) Implements ISurvey.Save
+    Public Sub Save(bNotifyGUI As Boolean)
 
         ' LoadData and this method build file paths by plain concatenation, so the folder must end
         ' in a separator. This also normalises a FilePath given without one.

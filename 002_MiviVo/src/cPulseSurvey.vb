@@ -9,7 +9,7 @@ Imports System.Xml.Serialization
 Public Class cPulseSurvey
     Implements ISurvey
 
-    Public Event LoadProgress(ByVal Percent As Short) Implements ISurvey.LoadProgress
+    Friend Event LoadProgress(ByVal Percent As Short) Implements ISurvey.LoadProgress
 
     ''' <summary>
     ''' WithEvents lets the data object's LoadProgress be relayed as this survey's own LoadProgress
@@ -98,7 +98,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property ShowHighAlarm() As Boolean Implements ISurvey.ShowHighAlarm
+    Public Property ShowHighAlarm() As Boolean
         Get
             Return m_ShowHighAlarm
         End Get
@@ -107,7 +107,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property ShowLowAlarm() As Boolean Implements ISurvey.ShowLowAlarm
+    Public Property ShowLowAlarm() As Boolean
         Get
             Return m_ShowLowAlarm
         End Get
@@ -116,7 +116,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property C1HighConsumptionAlarm() As Double Implements ISurvey.C1HighConsumptionAlarm
+    Public Property C1HighConsumptionAlarm() As Double
         Get
             Return m_C1HighConsumptionAlarm
         End Get
@@ -125,7 +125,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property C1LowConsumptionAlarm() As Double Implements ISurvey.C1LowConsumptionAlarm
+    Public Property C1LowConsumptionAlarm() As Double
         Get
             Return m_C1LowConsumptionAlarm
         End Get
@@ -134,7 +134,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property C1HighCostAlarm() As Double Implements ISurvey.C1HighCostAlarm
+    Public Property C1HighCostAlarm() As Double
 
         Get
             Return m_C1HighCostAlarm
@@ -145,7 +145,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C1LowCostAlarm() As Double Implements ISurvey.C1LowCostAlarm
+    Public Property C1LowCostAlarm() As Double
         Get
             Return m_C1LowCostAlarm
         End Get
@@ -154,7 +154,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property C1HighEnergyAlarm() As Double Implements ISurvey.C1HighEnergyAlarm
+    Public Property C1HighEnergyAlarm() As Double
         Get
             Return m_C1HighEnergyAlarm
         End Get
@@ -164,7 +164,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C1LowEnergyAlarm() As Double Implements ISurvey.C1LowEnergyAlarm
+    Public Property C1LowEnergyAlarm() As Double
         Get
             Return m_C1LowEnergyAlarm
         End Get
@@ -173,7 +173,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property C1HighCO2Alarm() As Double Implements ISurvey.C1HighCO2Alarm
+    Public Property C1HighCO2Alarm() As Double
         Get
             Return m_C1HighCO2Alarm
         End Get
@@ -183,7 +183,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C1LowCO2Alarm() As Double Implements ISurvey.C1LowCO2Alarm
+    Public Property C1LowCO2Alarm() As Double
         Get
             Return m_C1LowCO2Alarm
         End Get
@@ -193,7 +193,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C2HighConsumptionAlarm() As Double Implements ISurvey.C2HighConsumptionAlarm
+    Public Property C2HighConsumptionAlarm() As Double
         Get
             Return m_C2HighConsumptionAlarm
         End Get
@@ -203,7 +203,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C2LowConsumptionAlarm() As Double Implements ISurvey.C2LowConsumptionAlarm
+    Public Property C2LowConsumptionAlarm() As Double
         Get
             Return m_C2LowConsumptionAlarm
         End Get
@@ -213,7 +213,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C2HighCostAlarm() As Double Implements ISurvey.C2HighCostAlarm
+    Public Property C2HighCostAlarm() As Double
         Get
             Return m_C2HighCostAlarm
         End Get
@@ -223,7 +223,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C2LowCostAlarm() As Double Implements ISurvey.C2LowCostAlarm
+    Public Property C2LowCostAlarm() As Double
         Get
             Return m_C2LowCostAlarm
         End Get
@@ -233,7 +233,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C2HighEnergyAlarm() As Double Implements ISurvey.C2HighEnergyAlarm
+    Public Property C2HighEnergyAlarm() As Double
         Get
             Return m_C2HighEnergyAlarm
         End Get
@@ -243,7 +243,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C2LowEnergyAlarm() As Double Implements ISurvey.C2LowEnergyAlarm
+    Public Property C2LowEnergyAlarm() As Double
         Get
             Return m_C2LowEnergyAlarm
         End Get
@@ -253,7 +253,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C2HighCO2Alarm() As Double Implements ISurvey.C2HighCO2Alarm
+    Public Property C2HighCO2Alarm() As Double
         Get
             Return m_C2HighCO2Alarm
         End Get
@@ -263,7 +263,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C2LowCO2Alarm() As Double Implements ISurvey.C2LowCO2Alarm
+    Public Property C2LowCO2Alarm() As Double
         Get
             Return m_C2LowCO2Alarm
         End Get
@@ -273,7 +273,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C3HighConsumptionAlarm() As Double Implements ISurvey.C3HighConsumptionAlarm
+    Public Property C3HighConsumptionAlarm() As Double
         Get
             Return m_C3HighConsumptionAlarm
         End Get
@@ -283,7 +283,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C3LowConsumptionAlarm() As Double Implements ISurvey.C3LowConsumptionAlarm
+    Public Property C3LowConsumptionAlarm() As Double
         Get
             Return m_C3LowConsumptionAlarm
         End Get
@@ -293,7 +293,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C3HighCostAlarm() As Double Implements ISurvey.C3HighCostAlarm
+    Public Property C3HighCostAlarm() As Double
         Get
             Return m_C3HighCostAlarm
         End Get
@@ -303,7 +303,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C3LowCostAlarm() As Double Implements ISurvey.C3LowCostAlarm
+    Public Property C3LowCostAlarm() As Double
         Get
             Return m_C3LowCostAlarm
         End Get
@@ -313,7 +313,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property C3HighEnergyAlarm() As Double Implements ISurvey.C3HighEnergyAlarm
+    Public Property C3HighEnergyAlarm() As Double
         Get
             Return m_C3HighEnergyAlarm
         End Get
@@ -323,7 +323,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C3LowEnergyAlarm() As Double Implements ISurvey.C3LowEnergyAlarm
+    Public Property C3LowEnergyAlarm() As Double
         Get
             Return m_C3LowEnergyAlarm
         End Get
@@ -333,7 +333,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C3HighCO2Alarm() As Double Implements ISurvey.C3HighCO2Alarm
+    Public Property C3HighCO2Alarm() As Double
         Get
             Return m_C3HighCO2Alarm
         End Get
@@ -343,7 +343,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property C3LowCO2Alarm() As Double Implements ISurvey.C3LowCO2Alarm
+    Public Property C3LowCO2Alarm() As Double
         Get
             Return m_C3LowCO2Alarm
         End Get
@@ -378,7 +378,7 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Property ChartSettings() As cChartSettings Implements ISurvey.ChartSettings
+    Public Property ChartSettings() As cChartSettings
         Get
             ChartSettings = m_ChartSettings
         End Get
@@ -396,11 +396,11 @@ Public Class cPulseSurvey
     End Property
 
 
-    Public Function LoadData(ByRef objTariff As MiviVo.cTariff) As Boolean
+    Public Function LoadData(ByRef objTariff As MiviVo.cTariff) As Boolean Implements ISurvey.LoadData
         'Not used
     End Function
 
-    Public Function LoadData(ByRef objTariffs() As cTariffs) As Boolean Implements ISurvey.LoadData
+    Public Function LoadData(ByRef objTariffs() As cTariffs) As Boolean
 
         ' In VB, comparing a String to Nothing with = is also true for an empty string, so a blank
         ' file name stops the load. The function then returns False.
@@ -448,7 +448,7 @@ Public Class cPulseSurvey
     ''' Only high limits count, and only values above zero. A zero limit means unset, and low limits
     ''' never make this return True.
     ''' </summary>
-    Public Function HasAlarmsSet() As Boolean Implements ISurvey.HasAlarmsSet
+    Public Function HasAlarmsSet() As Boolean
 
         If (m_C1HighConsumptionAlarm > 0 Or m_C2HighConsumptionAlarm > 0 Or m_C3HighConsumptionAlarm > 0) Then Return True
         If (m_C1HighEnergyAlarm > 0 Or m_C2HighEnergyAlarm > 0 Or m_C3HighEnergyAlarm > 0) Then Return True
@@ -499,7 +499,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property LoggerName() As String Implements ISurvey.LoggerName
+    Public Property LoggerName() As String
         Get
             LoggerName = m_LoggerName
         End Get
@@ -508,7 +508,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property LoggerSerialNumber() As String Implements ISurvey.LoggerSerialNumber
+    Public Property LoggerSerialNumber() As String
         Get
             LoggerSerialNumber = m_SerialNumber
         End Get
@@ -517,7 +517,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property LogStartDate() As Date Implements ISurvey.LogStartDate
+    Public Property LogStartDate() As Date
         Get
             LogStartDate = m_LogStartDate
 
@@ -528,7 +528,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property LogIntervalSecs() As Integer Implements ISurvey.LogIntervalSecs
+    Public Property LogIntervalSecs() As Integer
         Get
             Return m_LogIntervalSecs
         End Get
@@ -542,13 +542,13 @@ Public Class cPulseSurvey
     ''' This value is read-only, so XmlSerializer does not save it. It reflects the loaded data, not
     ''' a stored setting.
     ''' </summary>
-    Public ReadOnly Property AggregationIntervalSecs() As Integer Implements ISurvey.AggregationIntervalSecs
+    Public ReadOnly Property AggregationIntervalSecs() As Integer
         Get
             Return m_SurveyData.AggregationSecs
         End Get
     End Property
 
-    Public Property LogPoints() As Long Implements ISurvey.LogPoints
+    Public Property LogPoints() As Long
         Get
             Return m_LogPoints
         End Get
@@ -557,7 +557,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property SurveyLocation() As String Implements ISurvey.SurveyLocation
+    Public Property SurveyLocation() As String
         Get
             SurveyLocation = m_SurveyLocation
         End Get
@@ -575,7 +575,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property FileName() As String Implements ISurvey.FileName
+    Public Property FileName() As String
         Get
             FileName = m_FileName
         End Get
@@ -609,7 +609,7 @@ Public Class cPulseSurvey
         End Get
     End Property
 
-    Public ReadOnly Property EndDate() As Date Implements ISurvey.EndDate
+    Public ReadOnly Property EndDate() As Date
         Get
             Return m_SurveyData.EndDate
         End Get
@@ -642,7 +642,7 @@ Public Class cPulseSurvey
     ''' <summary>
     ''' Changes only the folder. The base file name, and any renaming, are handled by Save.
     ''' </summary>
-    Public Sub SaveAs(ByVal sFilePath As String, ByVal bNotifyGUI As Boolean) Implements ISurvey.SaveAs
+    Public Sub SaveAs(ByVal sFilePath As String, ByVal bNotifyGUI As Boolean)
 
         m_FilePath = sFilePath
         Save(bNotifyGUI)
@@ -653,7 +653,7 @@ Public Class cPulseSurvey
     ''' <summary>
     ''' m_Options must be set before calling, because the naming rule below reads it.
     ''' </summary>
-    Public Sub Save(ByVal bNotifyGUI As Boolean) Implements ISurvey.Save
+    Public Sub Save(ByVal bNotifyGUI As Boolean)
 
         Dim sFullPath As String
 

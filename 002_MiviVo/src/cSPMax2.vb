@@ -73,18 +73,18 @@ Public Class cSPMax2
             Return modMain.LoggerTypes.SPMax2
         End Get
     End Property
-    Public ReadOnly Property MaxRecords() As Integer Implements ILogger.MaxRecords
+    Public ReadOnly Property MaxRecords() As Integer
         Get
             Return mMaxRecordsSet
         End Get
     End Property
 
-    Public ReadOnly Property ConnectionInfo() As cConnectionInfo Implements ILogger.ConnectionInfo
+    Public ReadOnly Property ConnectionInfo() As cConnectionInfo
         Get
             Return mobjConnectionInfo
         End Get
     End Property
-    Public ReadOnly Property SerialID() As String Implements ILogger.SerialID
+    Public ReadOnly Property SerialID() As String
         Get
             Dim s As String = mstrSerialID
             Return s
@@ -112,7 +112,7 @@ Public Class cSPMax2
             Return True
         End Get
     End Property
-    Public ReadOnly Property Voltage() As Single Implements ILogger.Voltage
+    Public ReadOnly Property Voltage() As Single
         Get
             Return mDataRecord.Voltage
         End Get
@@ -122,7 +122,7 @@ Public Class cSPMax2
             Return (mVoltageAngle)
         End Get
     End Property
-    Public ReadOnly Property NoVoltageSurvey() As Boolean implements ILogger.NoVoltageSurvey
+    Public ReadOnly Property NoVoltageSurvey() As Boolean
         Get
             Return (mbNoVoltageSurvey)
         End Get
@@ -134,7 +134,7 @@ Public Class cSPMax2
             Return (CType(SerialNumber, Double) >= 2000)
         End Get
     End Property
-    Public Function SetName(ByVal sName As String) As Boolean
+    Public Function SetName(ByVal sName As String) As Boolean Implements ILogger.SetName
         'Not yet implemented for Mark II.
         Return False
     End Function
@@ -215,7 +215,7 @@ Public Class cSPMax2
             Return (4)
         End If
     End Function
-    Public ReadOnly Property SupportsVariableInterval() As Boolean Implements ILogger.SupportsVariableInterval
+    Public ReadOnly Property SupportsVariableInterval() As Boolean
         Get
             Dim bCanDo As Boolean = False
             ' 65535 is excluded even though it is at least 1000.
@@ -347,7 +347,7 @@ Public Class cSPMax2
             Return (s)
         End Get
     End Property
-    Public ReadOnly Property Current(ByVal nChannel As Object) As Single Implements ILogger.Current
+    Public ReadOnly Property Current(ByVal nChannel As Object) As Single
         Get
             Dim val As Single
             Select Case nChannel
@@ -390,7 +390,7 @@ Public Class cSPMax2
             Return (mDataRecord.Angle3)
         End Get
     End Property
-    Public ReadOnly Property ShiftAngle(ByVal nChannel As Integer) As Single Implements ILogger.ShiftAngle
+    Public ReadOnly Property ShiftAngle(ByVal nChannel As Integer) As Single
         Get
             ' Below-threshold channels give 0 here, so ShiftAngle and PowerFactor report 0 for
             ' them.
@@ -422,7 +422,7 @@ Public Class cSPMax2
             Return (ang)
         End Get
     End Property
-    Public Property AutoSetVoltagePhase() As Boolean Implements ILogger.AutoSetVoltagePhase
+    Public Property AutoSetVoltagePhase() As Boolean
         Get
             Return (mobjConnectionInfo.AutoSetVoltagePhase)
         End Get
@@ -434,7 +434,7 @@ Public Class cSPMax2
             End If
         End Set
     End Property
-    Public Property VoltagePhase() As Integer Implements ILogger.VoltagePhase
+    Public Property VoltagePhase() As Integer
         Get
             If mobjConnectionInfo.AutoSetVoltagePhase = True Then
                 ' With auto set on, every read reruns detection against the current readings and
@@ -450,7 +450,7 @@ Public Class cSPMax2
             mobjConnectionInfo.VPhase = value
         End Set
     End Property
-    Public Function GetAngle(ByVal phase As Integer) As Single Implements ILogger.GetAngle
+    Public Function GetAngle(ByVal phase As Integer) As Single
         Select Case phase
             Case 1
                 Return (Angle1)
@@ -467,7 +467,7 @@ Public Class cSPMax2
     ''' 120+120 = 240 (True); 0, 120, 240 gives 240+240 = 480 (False). GetAngle throws if a C*Phase
     ''' is not 1 to 3.
     ''' </summary>
-    Public Function CheckPhaseRotation() As Boolean Implements ILogger.CheckPhaseRotation
+    Public Function CheckPhaseRotation() As Boolean
         Dim c1ang As Single = Angle1
         Dim c2Ang As Single = Angle2
         Dim c3Ang As Single = Angle3
@@ -492,7 +492,7 @@ Public Class cSPMax2
             Return (False)
         End If
     End Function
-    Public Function DoAutoSetVoltagePhase() As Integer Implements ILogger.DoAutoSetVoltagePhase
+    Public Function DoAutoSetVoltagePhase() As Integer
         Dim cnt As Integer = 0
         Dim ang As Single = 0
         Dim score(0 To 3) As Single
@@ -542,12 +542,12 @@ Public Class cSPMax2
             End If
         End Get
     End Property
-    Public ReadOnly Property Frequency() As Single Implements ILogger.Frequency
+    Public ReadOnly Property Frequency() As Single
         Get
             Return (mFrequency)
         End Get
     End Property
-    Public ReadOnly Property Description() As String Implements ILogger.Description
+    Public ReadOnly Property Description() As String
         Get
             Return (mstrDescription)
         End Get
@@ -565,18 +565,18 @@ Public Class cSPMax2
             mstrName = value
         End Set
     End Property
-    Public ReadOnly Property FirmwareVersion() As String Implements ILogger.FirmwareVersion
+    Public ReadOnly Property FirmwareVersion() As String
         Get
             Dim s As String = mstrFirmwareVersion
             Return (s)
         End Get
     End Property
-    Public ReadOnly Property FirmwareDate() As Date Implements ILogger.FirmwareDate
+    Public ReadOnly Property FirmwareDate() As Date
         Get
             Return (mdatFirmwareDate)
         End Get
     End Property
-    Public ReadOnly Property CalibrationDate() As Date Implements ILogger.CalibrationDate
+    Public ReadOnly Property CalibrationDate() As Date
         Get
             Return (mdatCalibrationDate)
         End Get
@@ -586,7 +586,7 @@ Public Class cSPMax2
             Return (mdatRecordingStartDate)
         End Get
     End Property
-    Public ReadOnly Property CurrentDate() As Date Implements ILogger.CurrentDate
+    Public ReadOnly Property CurrentDate() As Date
         Get
             Return (mdatCurrentDate)
         End Get
@@ -613,7 +613,7 @@ Public Class cSPMax2
             Return (mbIsLogging)
         End Get
     End Property
-    Public ReadOnly Property HasData() As Boolean
+    Public ReadOnly Property HasData() As Boolean Implements ILogger.HasData
         Get
             Dim bHasData As Boolean = ((mnLastRecordNumber > 0))
             Return (bHasData)
@@ -654,13 +654,13 @@ Public Class cSPMax2
                 Return (0)
         End Select
     End Function
-    Public ReadOnly Property IntervalMins() As Integer Implements ILogger.IntervalMins
+    Public ReadOnly Property IntervalMins() As Integer
         Get
             ' Integer division, so 30 s gives 0 minutes.
             Return (IntervalSecs \ 60)
         End Get
     End Property
-    Public ReadOnly Property IntervalSecs() As Integer Implements ILogger.IntervalSecs
+    Public ReadOnly Property IntervalSecs() As Integer
         Get
             Select Case mnStorageInterval
                 Case 0 : Return (1)
@@ -702,13 +702,13 @@ Public Class cSPMax2
             End Select
         End Get
     End Property
-    Public ReadOnly Property BatteryVoltage() As Single
+    Public ReadOnly Property BatteryVoltage() As Single Implements ILogger.BatteryVoltage
         Get
             ' Battery is sent in hundredths of a volt: 412 gives 4.12.
             Return (mnBatteryVoltage / 100)
         End Get
     End Property
-    Public ReadOnly Property StatusString() As String
+    Public ReadOnly Property StatusString() As String Implements ILogger.StatusString
         Get
             Dim str As String = vbNullString
             If mbIsLogging Then
@@ -732,7 +732,7 @@ Public Class cSPMax2
             End If
         End If
     End Function
-    Public Function RefreshStatus() As Boolean Implements ILogger.RefreshStatus
+    Public Function RefreshStatus() As Boolean
         If PrepareDevice() = False Then
             Exit Function
         End If
@@ -898,7 +898,7 @@ Public Class cSPMax2
             End If
         End If
     End Function
-    Public Function RefreshStatusFromFile(ByVal sFile As String) As Boolean Implements ILogger.RefreshStatusFromFile
+    Public Function RefreshStatusFromFile(ByVal sFile As String) As Boolean
         ' The file must be longer than 512 bytes, and only the first 512 are parsed. If reading
         ' stops part-way, the unread bytes stay 0 and are still parsed.
         If My.Computer.FileSystem.FileExists(sFile) AndAlso
@@ -1029,6 +1029,61 @@ Public Class cSPMax2
         End Try
 
     End Function
+    ''' <summary>
+    ''' Writes the readings held in the file named by DownloadFile (an FTP .dat or a memory-stick
+    ''' .SPD, whose status RefreshStatusFromFile has read) to strOutFile plus ".csv", one reading a line
+    ''' as "date,V,I1,I2,I3,a1,a2,a3," for cProData.ReadDataTable. The DataRecords readings follow the
+    ''' 512-byte status block, 18 bytes each, laid out like the last reading in that block (bytes
+    ''' 67–84): voltage, currents 1–3, voltage angle, angles 1–3 and frequency, 16 bits each, low
+    ''' byte first. Reading n (from 1) is stamped StartTime plus n intervals, the end of the interval
+    ''' it closes. A file too short for DataRecords readings leaves an empty CSV and gives False.
+    ''' </summary>
+    Public Function DownloadFromFile(ByVal strOutFile As String) As Boolean Implements ILogger.DownloadFromFile
+        Const STATUS_BYTES As Integer = 512
+        Const RECORD_BYTES As Integer = 18
+        Dim fResult As Boolean = False
+        RaiseEvent DownloadProgress(0)
+        If Right(strOutFile, 4) <> ".csv" Then strOutFile = strOutFile & ".csv"
+        Dim oEncoding As System.Text.Encoding = New System.Text.ASCIIEncoding
+        Dim oTextFile As StreamWriter
+        oTextFile = My.Computer.FileSystem.OpenTextFileWriter(strOutFile, False, oEncoding)
+        Dim arrBytes() As Byte = My.Computer.FileSystem.ReadAllBytes(m_DownloadFile)
+        Dim nRecords As Long = mnLastRecordNumber
+        If STATUS_BYTES + nRecords * RECORD_BYTES <= arrBytes.Length Then
+            Dim rec As SPDataRecord
+            Dim ptr As Long = STATUS_BYTES
+            For n As Long = 1 To nRecords
+                rec.RecordNumber = n
+                rec.TimeStamp = DateAdd(DateInterval.Second, n * IntervalSecs, mdatRecordingStartDate)
+                rec.Voltage = ((arrBytes(ptr) + arrBytes(ptr + 1) * 256) / 20)
+                rec.Current1 = ((arrBytes(ptr + 2) + arrBytes(ptr + 3) * 256) / 20)
+                rec.Current2 = ((arrBytes(ptr + 4) + arrBytes(ptr + 5) * 256) / 20)
+                rec.Current3 = ((arrBytes(ptr + 6) + arrBytes(ptr + 7) * 256) / 20)
+                ' Bytes 8–9 (voltage angle) and 16–17 (frequency) are not kept in the survey.
+                rec.Angle1 = ((arrBytes(ptr + 10) + arrBytes(ptr + 11) * 256) / 10)
+                rec.Angle2 = ((arrBytes(ptr + 12) + arrBytes(ptr + 13) * 256) / 10)
+                rec.Angle3 = ((arrBytes(ptr + 14) + arrBytes(ptr + 15) * 256) / 10)
+                ' ISO date text reads back through CDate in any culture; numbers use the file culture.
+                oTextFile.Write(Format(rec.TimeStamp, "yyyy-MM-dd HH:mm:ss") & "," & _
+                                rec.Voltage.ToString(gFileCulture) & "," & _
+                                rec.Current1.ToString(gFileCulture) & "," & _
+                                rec.Current2.ToString(gFileCulture) & "," & _
+                                rec.Current3.ToString(gFileCulture) & "," & _
+                                rec.Angle1.ToString(gFileCulture) & "," & _
+                                rec.Angle2.ToString(gFileCulture) & "," & _
+                                rec.Angle3.ToString(gFileCulture) & "," & vbCrLf)
+                ptr += RECORD_BYTES
+                If n Mod 512 = 0 Then
+                    RaiseEvent DownloadProgress(CInt(100 * n / nRecords))
+                End If
+            Next
+            fResult = True
+        End If
+        oTextFile.Flush()
+        oTextFile.Close()
+        RaiseEvent DownloadProgress(100)
+        Return fResult
+    End Function
     Public Function SetTime() As Boolean Implements ILogger.SetTime
         If PrepareDevice() = False Then
             Exit Function
@@ -1084,7 +1139,7 @@ Public Class cSPMax2
             End If
         End If
     End Function
-    Public Function SetConfiguration(ByVal StorageIntervalSecs As Integer, ByVal Wrap As Boolean) As Boolean Implements ILogger.SetConfiguration
+    Public Function SetConfiguration(ByVal StorageIntervalSecs As Integer, ByVal Wrap As Boolean) As Boolean
         Dim config(0 To 11) As Byte
         If SupportsVariableInterval Then
             Dim byteInterval As Byte = 10

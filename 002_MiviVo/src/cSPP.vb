@@ -117,12 +117,12 @@ Public Class cSPP
             If DataRecords < 0 Then DataRecords = 0
         End Get
     End Property
-    Public ReadOnly Property IntervalSecs() As Integer Implements ILogger.IntervalSecs
+    Public ReadOnly Property IntervalSecs() As Integer
         Get
             Return mbyteIntervalSecs
         End Get
     End Property
-    Public ReadOnly Property IntervalMins() As Integer Implements ILogger.IntervalMins
+    Public ReadOnly Property IntervalMins() As Integer
         Get
             Return mbyteIntervalMins
         End Get
@@ -160,7 +160,7 @@ Public Class cSPP
     ''' <summary>
     ''' Identifies the unit to the listener by its port, for example "COM3".
     ''' </summary>
-    Public ReadOnly Property Key() As String Implements ILogger.Key
+    Public ReadOnly Property Key() As String
         Get
             Return "COM" & mnCOMPort
         End Get
@@ -186,7 +186,7 @@ Public Class cSPP
     End Property
 
     Private m_nPulseCounts(2) As Long
-    Default Public ReadOnly Property PulseCount(ByVal nChannel As Integer) As Long Implements ILogger.PulseCount
+    Default Public ReadOnly Property PulseCount(ByVal nChannel As Integer) As Long
         Get
             ' Channels are numbered 1 to 3; any other number returns 0.
             If nChannel > 0 And nChannel < 4 Then
@@ -197,7 +197,7 @@ Public Class cSPP
         End Get
     End Property
 
-    Public Sub SetCOMPortNumber(ByVal nCOM As Integer) Implements ILogger.SetCOMPortNumber
+    Public Sub SetCOMPortNumber(ByVal nCOM As Integer)
         mnCOMPort = nCOM
     End Sub
     Private Function BCDFromByte(ByVal B As Byte) As Integer
@@ -227,7 +227,7 @@ Public Class cSPP
         End If
         Return nInterval
     End Function
-    Public Function Download(ByVal strFile As String) As Boolean Implements ILogger.Download
+    Public Function Download(ByVal strFile As String) As Boolean
         Download = False
         ' In FTPSite mode the data comes from DownloadFile instead of the port, and no comms are
         ' opened.
@@ -329,7 +329,7 @@ Public Class cSPP
         oTextFile.Close()
         FinalizeComms()
     End Function
-    Public Function DownloadFromFile(ByVal strOutFile As String) As Boolean
+    Public Function DownloadFromFile(ByVal strOutFile As String) As Boolean Implements ILogger.DownloadFromFile
         Dim fResult As Boolean = True
         RaiseEvent DownloadProgress(0)
         ' ".csv" is only added on this path. Download's device path uses strFile as given.
@@ -648,7 +648,7 @@ Public Class cSPP
         If arrResult(0) = &H7 Then Return True
         Return False
     End Function
-    Public Function ReadPulseCounts() As Boolean Implements ILogger.ReadPulseCounts
+    Public Function ReadPulseCounts() As Boolean
         InitializeComms()
 
         Dim arrMsg(1) As Byte

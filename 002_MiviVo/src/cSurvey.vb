@@ -80,7 +80,7 @@ Public Class cSurvey
         msngCO2Factor = modMain.gDefaultCO2Factor
     End Sub
 
-    Public Property FilePath() As String
+    Public Property FilePath() As String Implements ISurvey.FilePath
         Get
             Return m_FilePath
         End Get
@@ -88,7 +88,7 @@ Public Class cSurvey
             m_FilePath = Value
         End Set
     End Property
-    Public Property ShowHighAlarm() As Boolean Implements ISurvey.ShowHighAlarm
+    Public Property ShowHighAlarm() As Boolean
         Get
             Return mbShowHighAlarm
         End Get
@@ -96,7 +96,7 @@ Public Class cSurvey
             mbShowHighAlarm = Value
         End Set
     End Property
-    Public Property ShowLowAlarm() As Boolean Implements ISurvey.ShowLowAlarm
+    Public Property ShowLowAlarm() As Boolean
         Get
             Return mbShowLowAlarm
         End Get
@@ -104,7 +104,7 @@ Public Class cSurvey
             mbShowLowAlarm = Value
         End Set
     End Property
-    Public Property HighAlarm() As Double Implements ISurvey.HighAlarm
+    Public Property HighAlarm() As Double
         Get
             Return mdblHighAlarm
         End Get
@@ -112,7 +112,7 @@ Public Class cSurvey
             mdblHighAlarm = Value
         End Set
     End Property
-    Public Property LowAlarm() As Double Implements ISurvey.LowAlarm
+    Public Property LowAlarm() As Double
         Get
             Return mdblLowAlarm
         End Get
@@ -120,7 +120,7 @@ Public Class cSurvey
             mdblLowAlarm = Value
         End Set
     End Property
-    Public Property HighCostAlarm() As Double Implements ISurvey.HighCostAlarm
+    Public Property HighCostAlarm() As Double
         Get
             Return mdblHighCostAlarm
         End Get
@@ -128,7 +128,7 @@ Public Class cSurvey
             mdblHighCostAlarm = Value
         End Set
     End Property
-    Public Property LowCostAlarm() As Double Implements ISurvey.LowCostAlarm
+    Public Property LowCostAlarm() As Double
         Get
             Return mdblLowCostAlarm
         End Get
@@ -140,7 +140,7 @@ Public Class cSurvey
     ''' <summary>
     ''' Save can rename the files after the survey name, so Key can change after a save.
     ''' </summary>
-    ReadOnly Property Key() As String Implements ISurvey.Key
+    ReadOnly Property Key() As String
         Get
             Return mstrFileName
         End Get
@@ -157,7 +157,7 @@ Public Class cSurvey
             End If
         End Set
     End Property
-    Public Property PowerFactor() As Single Implements ISurvey.PowerFactor
+    Public Property PowerFactor() As Single
         Get
             Return msngPowerFactor
         End Get
@@ -165,7 +165,7 @@ Public Class cSurvey
             Me.msngPowerFactor = Value
         End Set
     End Property
-    Public Property PhaseImbalanceFactor() As Single Implements ISurvey.PhaseImbalanceFactor
+    Public Property PhaseImbalanceFactor() As Single
         Get
             Return msngPhaseImbalanceFactor
         End Get
@@ -173,7 +173,7 @@ Public Class cSurvey
             msngPhaseImbalanceFactor = Value
         End Set
     End Property
-    Public Property LoggerName() As String Implements ISurvey.LoggerName
+    Public Property LoggerName() As String
         Get
             Return mstrLoggerName
         End Get
@@ -189,7 +189,7 @@ Public Class cSurvey
             Me.msngCO2Factor = Value
         End Set
     End Property
-    Public Property LoggerType() As String Implements ISurvey.LoggerType
+    Public Property LoggerType() As String
         Get
             Return Me.mstrLoggerType
         End Get
@@ -198,7 +198,7 @@ Public Class cSurvey
         End Set
     End Property
 
-    Public Property LoggerSerialNumber() As String Implements ISurvey.LoggerSerialNumber
+    Public Property LoggerSerialNumber() As String
         Get
             Return Me.mstrSerialNumber
         End Get
@@ -207,7 +207,7 @@ Public Class cSurvey
         End Set
     End Property
 
-    Public Property CreatedBy() As String Implements ISurvey.CreatedBy
+    Public Property CreatedBy() As String
         Get
             Return mstrCreatedBy
         End Get
@@ -219,7 +219,7 @@ Public Class cSurvey
     ''' Stored as the enum but exposed as Integer for ISurvey. CType does not check that the value
     ''' is a defined member.
     ''' </summary>
-    Public Property SurveySupplyType() As Integer Implements ISurvey.SupplyType
+    Public Property SurveySupplyType() As Integer
         Get
             Return mvarSupplyType
         End Get
@@ -237,13 +237,13 @@ Public Class cSurvey
         End Set
     End Property
 
-    Friend ReadOnly Property SurveyData() As cData Implements ISurvey.SurveyData
+    Friend ReadOnly Property SurveyData() As cData
         Get
             Return mobjSurveyData
         End Get
     End Property
     'Read/write by GUI only: cData is filled and overwrites
-    Public Property LogStartDate() As Date Implements ISurvey.LogStartDate
+    Public Property LogStartDate() As Date
         Get
             Return Me.mdatLogStartDate
         End Get
@@ -251,7 +251,7 @@ Public Class cSurvey
             mdatLogStartDate = Value
         End Set
     End Property
-    ReadOnly Property StartDate() As Date Implements ISurvey.StartDate
+    ReadOnly Property StartDate() As Date
         Get
             Return Me.mobjSurveyData.StartDate
         End Get
@@ -262,7 +262,7 @@ Public Class cSurvey
             Return mdatLogEndDate
         End Get
     End Property
-    ReadOnly Property EndDate() As Date Implements ISurvey.EndDate
+    ReadOnly Property EndDate() As Date
         Get
             Return Me.mobjSurveyData.EndDate
         End Get
@@ -295,7 +295,7 @@ Public Class cSurvey
             mstrSurveyLocation = Value
         End Set
     End Property
-    Public Property SurveyName() As String
+    Public Property SurveyName() As String Implements ISurvey.SurveyName
         Get
             Return mstrSurveyName
         End Get
@@ -321,7 +321,7 @@ Public Class cSurvey
         End Set
     End Property
 
-    Public Property ExternalCT() As Boolean Implements ISurvey.ExternalCT
+    Public Property ExternalCT() As Boolean
         Get
             Return mbExternalCT
         End Get
@@ -376,7 +376,7 @@ Public Class cSurvey
     ''' <summary>
     ''' Every value other than SinglePhase is reported as three-phase.
     ''' </summary>
-    Public Function SupplyTypeString() As String Implements ISurvey.SupplyTypeString
+    Public Function SupplyTypeString() As String
         Select Case mvarSupplyType
             Case SupplyType.SinglePhase
                 Return "Single-Phase"
@@ -390,7 +390,7 @@ Public Class cSurvey
     ''' False. An empty or Nothing file name skips everything. FilePath must be set, or EndsWith
     ''' throws.
     ''' </summary>
-    Public Function LoadData(ByRef objTariff As cTariff) As Boolean
+    Public Function LoadData(ByRef objTariff As cTariff) As Boolean Implements ISurvey.LoadData
         Dim strCSVFile As String
         Dim nLogPoints As Integer
 
@@ -469,7 +469,7 @@ Public Class cSurvey
     ''' name and is replaced. With it on, the files take the cleansed survey name when that differs
     ''' from the current name. The XML is always rewritten last.
     ''' </summary>
-    Public Sub Save(ByVal bNotifyGUI As Boolean) Implements ISurvey.Save
+    Public Sub Save(ByVal bNotifyGUI As Boolean)
 
         Dim strXML As String
         Dim strNewName As String

@@ -17,7 +17,7 @@ Partial Public Class frmProSurveyView
     ''' survey's tariff in mobjTariffs. cboTariffs is sorted, so the items do not keep the
     ''' collection's order.
     ''' </summary>
-    Public Sub SetTariffs(ByRef objTariffs As cTariffs)
+    Public Sub SetTariffs(ByRef objTariffs As cTariffs) Implements ISurveyView.SetTariffs
         Dim objTariff As cTariff
         mobjTariffs = objTariffs
         m_ChartManager.Tariffs = mobjTariffs
@@ -28,11 +28,11 @@ Partial Public Class frmProSurveyView
         End With
     End Sub
 
-    Public Sub SetTariffsEx(ByRef arrTariffs() As cTariffs)
+    Public Sub SetTariffsEx(ByRef arrTariffs() As cTariffs) Implements ISurveyView.SetTariffsEx
         'nop
     End Sub
 
-    Public Sub SetMDIParent(ByRef objForm As System.Windows.Forms.Form)
+    Public Sub SetMDIParent(ByRef objForm As System.Windows.Forms.Form) Implements ISurveyView.SetMDIParent
         Me.MdiParent = objForm
     End Sub
 
@@ -107,7 +107,7 @@ Partial Public Class frmProSurveyView
 
     End Sub
 
-    Public Sub SetSurveyListener(ByRef objListener As cSurveyListener)
+    Public Sub SetSurveyListener(ByRef objListener As cSurveyListener) Implements ISurveyView.SetSurveyListener
         mobjListener = objListener
     End Sub
 
@@ -115,7 +115,7 @@ Partial Public Class frmProSurveyView
         Me.Show()
     End Sub
 
-    Private Sub PopulateString() Implements ISurveyView.PopulateString
+    Private Sub PopulateString()
         ' Must come first, because every AppStrings read below returns m_appStrings.
         m_appStrings = LanguageLibrary.CurrentLanguage
 

@@ -433,7 +433,7 @@ Partial Public Class frmProSurveyView
 
     End Sub
 
-    Public Function GetSurveyName() As String Implements ISurveyView.GetSurveyName
+    Public Function GetSurveyName() As String
         Return mobjSurvey.SurveyName
     End Function
 

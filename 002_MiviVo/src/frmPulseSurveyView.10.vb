@@ -5,7 +5,7 @@ Partial Public Class frmPulseSurveyView
     Private Property m_Survey As cPulseSurvey                       'the pulse survey to view
 
 #Region "Interface Methods"
-    Public Function GetSurvey() As cPulseSurvey Implements ISurveyView.GetSurvey
+    Public Function GetSurvey() As cPulseSurvey
 
         ' Fields are read from fixed rows of column 1, so inserting or reordering summary rows
         ' shifts every index below. The values are written into m_Survey itself, and that same
@@ -69,7 +69,7 @@ Partial Public Class frmPulseSurveyView
 
         Return m_Survey
     End Function
-    Public Function SurveyEdited() As Boolean Implements ISurveyView.SurveyEdited
+    Public Function SurveyEdited() As Boolean
 
         Dim blnEdit As Boolean = False
         Dim intCount As Integer
@@ -85,11 +85,11 @@ Partial Public Class frmPulseSurveyView
 
         Return blnEdit
     End Function
-    Public Function GetSurveyName() As String Implements ISurveyView.GetSurveyName
+    Public Function GetSurveyName() As String
         Return m_Survey.SurveyName
     End Function
     'delete the tariff
-    Public Sub DeleteTariff(ByRef objTariff As cTariff) Implements ISurveyView.DeleteTariff
+    Public Sub DeleteTariff(ByRef objTariff As cTariff)
         'if the tariff is in the tariff list combobox, then delete it
         If cboTariffs.Items.Contains(objTariff) Then
             'remove the item

@@ -22,7 +22,7 @@ Partial Public Class frmPulseSurveyView
     ''' <summary>
     ''' Only element 0 of this array is read in this form.
     ''' </summary>
-    Public Sub SetTariffsEx(ByRef arrTariffs() As cTariffs) Implements ISurveyView.SetTariffs
+    Public Sub SetTariffsEx(ByRef arrTariffs() As cTariffs) Implements ISurveyView.SetTariffsEx
         mobjTariffs = arrTariffs
     End Sub
     Public Sub SetTariffs(ByRef objTariffs As cTariffs) Implements ISurveyView.SetTariffs

@@ -584,7 +584,7 @@ Partial Public Class frmPulseSurveyView
 
     End Function
 
-    Public Sub PrepareForPrint() Implements ISurveyView.PrepareForPrint
+    Public Sub PrepareForPrint()
 
         Dim dStartDate As Date
         Dim dEndDate As Date
@@ -598,7 +598,7 @@ Partial Public Class frmPulseSurveyView
 
     End Sub
 
-    Public Function SaveChartImageFile(ByVal sFile As String) As Boolean Implements ISurveyView.SaveChartImageFile
+    Public Function SaveChartImageFile(ByVal sFile As String) As Boolean
 
         ' Without a chart manager the function returns the default False.
         If Not m_ChartManager Is Nothing Then

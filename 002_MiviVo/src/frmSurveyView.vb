@@ -104,7 +104,7 @@ Public Class frmSurveyView
     ''' Needs the chart manager that Load creates, and must run before SetSurvey, which looks up the
     ''' survey's tariff in mobjTariffs.
     ''' </summary>
-    Public Sub SetTariffs(ByRef objTariffs As cTariffs)
+    Public Sub SetTariffs(ByRef objTariffs As cTariffs) Implements ISurveyView.SetTariffs
 
         Dim objTariff As cTariff
         mobjTariffs = objTariffs
@@ -117,7 +117,7 @@ Public Class frmSurveyView
 
     End Sub
 
-    Public Sub SetMDIParent(ByRef objForm As Form)
+    Public Sub SetMDIParent(ByRef objForm As Form) Implements ISurveyView.SetMDIParent
         Me.MdiParent = objForm
     End Sub
 
@@ -195,11 +195,11 @@ Public Class frmSurveyView
 
     End Sub
 
-    Public Sub SetSurveyListener(ByRef objListener As cSurveyListener)
+    Public Sub SetSurveyListener(ByRef objListener As cSurveyListener) Implements ISurveyView.SetSurveyListener
         mobjListener = objListener
     End Sub
 
-    Public Sub ShowView()
+    Public Sub ShowView() Implements ISurveyView.ShowView
         Me.Show()
     End Sub
 
@@ -2027,13 +2027,13 @@ Public Class frmSurveyView
 
     End Sub
 
-    Public Sub InitialiseLanguage() Implements ISurveyView.InitialiseLanguage
+    Public Sub InitialiseLanguage()
 
         m_parent.InitialiseLanguage()
 
     End Sub
 
-    Public Sub PopulateString() Implements ISurveyView.PopulateString
+    Public Sub PopulateString()
 
         m_AppStrings = CType(LanguageLibrary.CurrentLanguage, ApplicationStrings)
 
