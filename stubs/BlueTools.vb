@@ -159,7 +159,7 @@ Namespace Franson.BlueTools
         Implements IDisposable
 
         ' The stack found on this machine; 0 (none of the StackID values) when there is none.
-        Private Shared s_StackID As StackID = CType(0, StackID)
+        Private Shared ReadOnly s_StackID As StackID = CType(0, StackID)
 
         Private m_Networks As Network() = New Network() {}
         Private m_Parent As Control
