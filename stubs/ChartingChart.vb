@@ -386,7 +386,11 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Private Shared Sub AddCustomLabels(ByVal pane As ZedGraph.GraphPane, ByVal za As ZedGraph.Axis, ByVal a As Axis, ByVal coord As ZedGraph.CoordType, ByVal leftSide As Boolean)
             If a.CustomLabels.Count = 0 Then Return
             za.Scale.FontSpec.FontColor = Color.Transparent
+            ' Labels outside the axis' shown range (fixed or zoomed) are left out.
+            Dim lo As Double = If(za.Scale.MinAuto, Double.MinValue, za.Scale.Min)
+            Dim hi As Double = If(za.Scale.MaxAuto, Double.MaxValue, za.Scale.Max)
             For Each cl As CustomLabel In a.CustomLabels
+                If ((cl.FromPosition + cl.ToPosition) / 2 < lo OrElse (cl.FromPosition + cl.ToPosition) / 2 > hi) Then Continue For
                 Dim x As Double
                 Dim ah As ZedGraph.AlignH
                 If cl.RowIndex = 0 Then
@@ -499,6 +503,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim stackedColumns As Boolean = False
             Dim xMin As Double = Double.MaxValue
             Dim xMax As Double = Double.MinValue
+            Dim barStep As Double = Double.MaxValue
             Dim sums As New Dictionary(Of String, Double())
             Dim curves As New List(Of KeyValuePair(Of Double, ZedGraph.CurveItem))
             Dim reversed As Boolean = Legends.Count > 0 AndAlso Legends(0).LegendItemOrder = LegendItemOrder.ReversedSeriesOrder
@@ -537,6 +542,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Dim label As String = If(s.LegendText <> "", s.LegendText, s.Name)
                 Dim curve As ZedGraph.CurveItem
                 If s.ChartType = SeriesChartType.Column OrElse s.ChartType = SeriesChartType.StackedColumn Then
+                    For k As Integer = 1 To n - 1
+                        If xs(k) - xs(k - 1) > 0 Then barStep = Math.Min(barStep, xs(k) - xs(k - 1))
+                    Next
                     Dim bar As New ZedGraph.BarItem(label, xs, ys, c)
                     bar.Bar.Fill = New ZedGraph.Fill(c)
                     bar.Bar.Border.Color = If(s.BorderColor.IsEmpty, c, s.BorderColor)
@@ -561,6 +569,8 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Next
             pane.Legend.IsReverse = Not reversed AndAlso Not m_HasPie
             pane.BarSettings.Type = If(stackedColumns, ZedGraph.BarType.SortedOverlay, ZedGraph.BarType.Cluster)
+            ' Bar width: the smallest step between X values (ZedGraph's automatic width comes too late for its X range).
+            If barStep < Double.MaxValue Then pane.BarSettings.ClusterScaleWidth = barStep
 
             pane.XAxis.Type = If(isDate, ZedGraph.AxisType.Date, ZedGraph.AxisType.Linear)
             If Not area.AxisX.IsMarginVisible AndAlso xMin < xMax Then
