@@ -939,7 +939,7 @@ Public Class cProChartManager
             For I = 1 To nPoints - 1
                 dt = DateAdd(DateInterval.Second, m_Survey.SurveyData.IntervalSecs, dt)
                 ' first value 
-                m_Chart.Series.Item("Y1").Points.AddXY(dt, PFPlotTransform(m_Survey.SurveyData.Item(I)))
+                m_Chart.Series.Item("Y1").Points.AddXY(dt, PFPlotTransform(m_Survey.SurveyData.PowerFactor(I)))
             Next
 
         End If
@@ -1045,7 +1045,7 @@ Public Class cProChartManager
                 m_Chart.Series.Item("Y1").Points.AddXY(dt, m_Survey.SurveyData.Power(I))
 
                 ' second value
-                m_Chart.Series.Item("Y2").Points.AddXY(dt, PFPlotTransform(m_Survey.SurveyData.Item(I)))
+                m_Chart.Series.Item("Y2").Points.AddXY(dt, PFPlotTransform(m_Survey.SurveyData.PowerFactor(I)))
             Next
 
         End If
