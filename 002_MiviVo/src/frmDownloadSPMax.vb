@@ -299,7 +299,6 @@ Public Class frmDownloadSPMax
     ''' serial, start, interval, record count and voltage setting to the survey.
     ''' </summary>
     Private Function DownloadData() As Boolean
-        Dim objLogger As ILogger = mobjLogger
         Dim strFolder As String
         Dim bResult As Boolean
 
@@ -315,8 +314,8 @@ Public Class frmDownloadSPMax
         btnHelp.Enabled = False
         Cursor.Current = Cursors.WaitCursor
 
-        ' The logger reads the device, or its DownloadFile in FTP and import modes.
-        bResult = objLogger.Download(m_strCSVFile)
+        ' The logger reads its DownloadFile (FTP and import modes).
+        bResult = mobjLogger.DownloadFromFile(m_strCSVFile)
 
         Cursor.Current = Cursors.Default
         m_bDownloading = False
