@@ -484,7 +484,7 @@ Public Class cSurvey
         If mobjOptions.NameFileAsSurvey = False Then
             'Delete XML so LoadSurveys() doesn't load it again
             If My.Computer.FileSystem.FileExists(strXML) Then
-                My.Computer.FileSystem.DeleteFile(strXML, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                FileIO.FileSystem.DeleteFile(strXML, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             End If
         Else
             strNewName = modMain.CleanseFileName(mstrSurveyName)
@@ -512,7 +512,7 @@ Public Class cSurvey
                 End Try
             Else
                 If My.Computer.FileSystem.FileExists(strXML) Then
-                    My.Computer.FileSystem.DeleteFile(strXML, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                    FileIO.FileSystem.DeleteFile(strXML, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
                 End If
             End If
         End If
