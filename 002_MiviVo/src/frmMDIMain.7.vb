@@ -605,7 +605,7 @@ Partial Public Class frmMDIMain
                 End Try
 
                 ' The list is rebuilt only when the copy lands in the survey's own folder.
-                If strOrgDir = strNewDir Then
+                If IO.Path.GetFullPath(strOrgDir) = IO.Path.GetFullPath(strNewDir) Then
                     LoadSurveyList()
                 End If
             End If
