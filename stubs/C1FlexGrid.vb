@@ -523,7 +523,7 @@ Namespace C1.Win.C1FlexGrid
                 AddHandler doc.BeginPrint, Sub(s, e) nextRow = 0
                 AddHandler doc.PrintPage, Sub(s, e) nextRow = PrintPage(e, header, flags, nextRow)
                 If (flags And PrintGridFlags.ShowPreviewDialog) <> 0 Then
-                    Using dlg As New PrintPreviewDialog()
+                    Using dlg As New MiviVo.PrintPreviewDialog()
                         dlg.Document = doc
                         dlg.ShowDialog()
                     End Using
