@@ -724,6 +724,11 @@ Public Class frmSurveyView
 
         End Select
 
+        If TabControl.SelectedTab.Name = "TabPageData" Then
+            ' Mono's DataGridView makes its columns afresh when the tab is shown.
+            ShowDataTable()
+        End If
+
         If TabControl.SelectedTab.Name = "TabPageAlarms" Then
             ' UpdateAlarms rewrites the levels from the text boxes. The dirty flag is restored so
             ' that merely opening the tab does not count as an edit.
