@@ -206,7 +206,10 @@ Public Class frmSurveyView
     Public Sub DeleteTariff(ByRef objTariff As cTariff)
 
         If cboTariffs.Items.Contains(objTariff) Then
+            ' Mono raises SelectedIndexChanged, with no tariff selected, when the selected item goes.
+            mbCascadeFlag = True
             cboTariffs.Items.Remove(objTariff)
+            mbCascadeFlag = False
         End If
         ' Selecting the first remaining tariff raises SelectedIndexChanged, which may ask to save
         ' the current tariff.

@@ -187,6 +187,25 @@ Public Class MiniSurveyViewTests
         End Try
     End Sub
 
+    ''' <summary>J18/J4: File > Delete on the Costs tab takes the selected tariff out of the view's list,
+    ''' and the Costs tab shows the first tariff left.</summary>
+    <Fact>
+    Public Sub DeletingTheSelectedTariffShowsTheFirstOneLeft()
+        Dim oTariffs As cTariffs = HandMini.Tariffs()
+        Dim oView As frmSurveyView = HandMini.ShowView(m_Survey.Open(oTariffs), oTariffs)
+        Try
+            Dim oSelected As cTariff = CType(oView.cboTariffs.SelectedItem, cTariff)
+            Assert.Equal(2L, oSelected.ID)
+            oView.DeleteTariff(oSelected)
+
+            Assert.Equal(1, oView.cboTariffs.Items.Count)
+            Assert.Equal("Single", CType(oView.cboTariffs.SelectedItem, cTariff).Name)
+            Assert.Equal("All day", CStr(oView.C1FlexCosts(1, "Description")))
+        Finally
+            oView.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>J16: the display interval regroups the readings into buckets stamped at their end; a bucket
     ''' holds the mean of its readings, and a survey of 4 hours or less stays as surveyed in Auto.</summary>
     <Fact>
