@@ -528,7 +528,7 @@ Namespace C1.Win.C1FlexGrid
                         dlg.ShowDialog()
                     End Using
                 Else
-                    doc.Print()
+                    MiviVo.PrintPreviewDialog.PrintPages(doc)
                 End If
             End Using
         End Sub

@@ -610,7 +610,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                         If dlg.ShowDialog() <> DialogResult.OK Then Return
                     End Using
                 End If
-                doc.Print()
+                MiviVo.PrintPreviewDialog.PrintPages(doc)
             End Using
         End Sub
 

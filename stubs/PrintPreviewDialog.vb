@@ -3,7 +3,10 @@
 ' This dialog is the same dialog with that button printing the previewed document. It is declared
 ' in the program's root namespace MiviVo, so the program's "New PrintPreviewDialog" finds it before
 ' the imported System.Windows.Forms one; the grid stand-in's preview uses it too. A base dialog
-' without Mono's ToolBar (.NET's has a working ToolStrip) gets nothing added.
+' without Mono's ToolBar (.NET's has a working ToolStrip) gets nothing added. The grid and chart
+' stand-ins print through its PrintPages as well, for the text placement told of there.
+Imports System.Drawing.Printing
+
 Namespace MiviVo
 
     Public Class PrintPreviewDialog
@@ -17,20 +20,76 @@ Namespace MiviVo
             Next
         End Sub
 
-        ' Mono tags its buttons 0 (Print) to 6; only Print is handled here, the others stay Mono's. The
-        ' preview leaves its own controller on the document, so the page goes to the printer through
-        ' a standard controller, and the preview's is put back.
+        ' Mono tags its buttons 0 (Print) to 6; only Print is handled here, the others stay Mono's.
         Private Sub ToolBarButtonClick(sender As Object, e As ToolBarButtonClickEventArgs)
             If TypeOf e.Button.Tag Is Integer AndAlso CInt(e.Button.Tag) = 0 AndAlso Document IsNot Nothing Then
-                Dim preview As System.Drawing.Printing.PrintController = Document.PrintController
-                Document.PrintController = New System.Drawing.Printing.StandardPrintController()
-                Try
-                    Document.Print()
-                Finally
-                    Document.PrintController = preview
-                End Try
+                PrintPages(Document)
             End If
         End Sub
+
+        ' Mono's printer graphics place text in points where lines and pictures are placed in
+        ' hundredths of an inch, so text drawn straight on the printer lands out of place. The pages
+        ' are drawn as pictures instead (200 dpi) and the pictures are printed, each filling its
+        ' page. The preview's own controller, which Mono leaves on the
+        ' document, is put back.
+        Friend Shared Sub PrintPages(doc As PrintDocument)
+            Dim preview As PrintController = doc.PrintController
+            Dim pages As New PageImages()
+            doc.PrintController = pages
+            Try
+                doc.Print()
+            Finally
+                doc.PrintController = preview
+            End Try
+            Using printer As New PrintDocument()
+                printer.DocumentName = doc.DocumentName
+                printer.PrinterSettings = doc.PrinterSettings
+                printer.DefaultPageSettings = CType(doc.DefaultPageSettings.Clone(), PageSettings)
+                If printer.DefaultPageSettings.Landscape Then
+                    ' Mono clips the first landscape page and turns the later ones, so landscape
+                    ' pages go out as they come from a printer: portrait sheets, the page turned.
+                    printer.DefaultPageSettings.Landscape = False
+                    For Each page As Bitmap In pages.Pages
+                        page.RotateFlip(RotateFlipType.Rotate270FlipNone)
+                    Next
+                End If
+                printer.PrintController = New StandardPrintController()
+                Dim n As Integer = 0
+                AddHandler printer.PrintPage, Sub(s, e)
+                                                  e.Graphics.DrawImage(pages.Pages(n), e.PageBounds)
+                                                  n += 1
+                                                  e.HasMorePages = n < pages.Pages.Count
+                                              End Sub
+                printer.Print()
+            End Using
+            For Each page As Bitmap In pages.Pages
+                page.Dispose()
+            Next
+        End Sub
+
+        Private Class PageImages
+            Inherits PrintController
+
+            Public ReadOnly Pages As New List(Of Bitmap)
+            Private m_Graphics As Graphics
+
+            Public Overrides Function OnStartPage(document As PrintDocument, e As PrintPageEventArgs) As Graphics
+                ' The paper's size, turned for landscape (Mono's PageBounds stays portrait).
+                Dim size As Size = New Size(e.PageSettings.PaperSize.Width, e.PageSettings.PaperSize.Height)
+                If e.PageSettings.Landscape Then size = New Size(size.Height, size.Width)
+                Dim page As New Bitmap(size.Width * 2, size.Height * 2)
+                page.SetResolution(200, 200)
+                Pages.Add(page)
+                m_Graphics = Graphics.FromImage(page)
+                m_Graphics.Clear(Color.White)
+                m_Graphics.ScaleTransform(2, 2)
+                Return m_Graphics
+            End Function
+
+            Public Overrides Sub OnEndPage(document As PrintDocument, e As PrintPageEventArgs)
+                m_Graphics.Dispose()
+            End Sub
+        End Class
     End Class
 
 End Namespace
