@@ -422,11 +422,14 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
         Private Sub AddPie(ByVal pane As ZedGraph.GraphPane, ByVal s As ChartSeries)
             m_HasPie = True
+            Dim startAngle As Single = 0
+            Single.TryParse(s("PieStartAngle"), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, startAngle)
             For p As Integer = 0 To s.Points.Count - 1
                 Dim dp As DataPoint = s.Points(p)
                 Dim c As Color = If(dp.Color.IsEmpty, Palette(p Mod Palette.Length), dp.Color)
                 Dim displacement As Double = If(dp.CustomProperties.IndexOf("Exploded=true", StringComparison.OrdinalIgnoreCase) >= 0, 0.15, 0)
-                Dim slice As ZedGraph.PieItem = pane.AddPieSlice(dp.YValues(0), c, displacement, If(dp.AxisLabel <> "", dp.AxisLabel, dp.Label))
+                Dim slice As New RotatedPieSlice(dp.YValues(0), c, displacement, If(dp.AxisLabel <> "", dp.AxisLabel, dp.Label), startAngle)
+                pane.CurveList.Add(slice)
                 If dp.BackHatchStyle = ChartHatchStyle.Percent25 Then
                     slice.Fill = New ZedGraph.Fill(New HatchBrush(HatchStyle.Percent25, dp.BackSecondaryColor, c))
                 End If
@@ -594,6 +597,33 @@ Namespace System.Windows.Forms.DataVisualization.Charting
     End Class
 
     ''' <summary>Prints the chart: Print sends a page with the chart fitted into its margins, PrintPaint draws it into a rectangle.</summary>
+    ''' <summary>A ZedGraph pie slice turned clockwise by its series' "PieStartAngle" (degrees).</summary>
+    Friend Class RotatedPieSlice
+        Inherits ZedGraph.PieItem
+
+        Private ReadOnly m_StartAngle As Single
+
+        Public Sub New(ByVal value As Double, ByVal color As Color, ByVal displacement As Double, ByVal label As String, ByVal startAngle As Single)
+            MyBase.New(value, color, displacement, label)
+            m_StartAngle = startAngle
+        End Sub
+
+        ''' <summary>
+        ''' ZedGraph lays the slices out from 0 degrees on each draw, so the drawing is turned about the
+        ''' pie's centre instead, and the slice's outline (used by HitTest) with it.
+        ''' </summary>
+        Public Overrides Sub Draw(ByVal g As Graphics, ByVal pane As ZedGraph.GraphPane, ByVal pos As Integer, ByVal scaleFactor As Single)
+            Dim r As RectangleF = CalcPieRect(g, pane, scaleFactor, pane.Chart.Rect)
+            Dim turn As New Matrix()
+            turn.RotateAt(m_StartAngle, New PointF(r.X + r.Width / 2, r.Y + r.Height / 2))
+            Dim saved As Matrix = g.Transform
+            g.MultiplyTransform(turn)
+            MyBase.Draw(g, pane, pos, scaleFactor)
+            g.Transform = saved
+            If SlicePath IsNot Nothing Then SlicePath.Transform(turn)
+        End Sub
+    End Class
+
     Public Class PrintingManager
         Private ReadOnly m_Chart As Chart
 
