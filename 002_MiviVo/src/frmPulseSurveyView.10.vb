@@ -92,7 +92,9 @@ Partial Public Class frmPulseSurveyView
         'if the tariff is in the tariff list combobox, then delete it
         If cboTariffs.Items.Contains(objTariff) Then
             'remove the item
+            mbCascadeFlag = True
             cboTariffs.Items.Remove(objTariff)
+            mbCascadeFlag = False
 
         End If
         'select the first item in the combobox
