@@ -408,8 +408,21 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public ReadOnly Property ScrollBar As New AxisScrollBar
         Public Property Title As String = ""
         Public Property TitleFont As Font
-        ''' <summary>NaN = scaled automatically (the getter then still reports NaN).</summary>
-        Public Property Maximum As Double = Double.NaN
+        ''' <summary>
+        ''' NaN = scaled automatically; the getter then reports the maximum worked out by the last
+        ''' RecalculateAxesScale (NaN before one).
+        ''' </summary>
+        Public Property Maximum As Double
+            Get
+                If Double.IsNaN(SetMaximum) Then Return ActualMaximum
+                Return SetMaximum
+            End Get
+            Set(ByVal value As Double)
+                SetMaximum = value
+            End Set
+        End Property
+        ''' <summary>The maximum as set (NaN = scaled automatically).</summary>
+        Friend SetMaximum As Double = Double.NaN
         Public Property Minimum As Double = Double.NaN
         Public Property Interval As Double = Double.NaN
         Public Property IntervalAutoMode As IntervalAutoMode

@@ -340,7 +340,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             SetFont(za.Scale.FontSpec, a.LabelStyle.Font, 8, False)
             If a.LabelStyle.Format <> "" Then za.Scale.Format = a.LabelStyle.Format
             If Not Double.IsNaN(a.Minimum) Then za.Scale.Min = a.Minimum
-            If Not Double.IsNaN(a.Maximum) Then za.Scale.Max = a.Maximum
+            If Not Double.IsNaN(a.SetMaximum) Then za.Scale.Max = a.SetMaximum
             If Not Double.IsNaN(a.Interval) AndAlso a.Interval > 0 Then za.Scale.MajorStep = a.Interval
             If useZoom AndAlso a.ScaleView.IsZoomed Then
                 za.Scale.Min = a.ScaleView.ViewMinimum
