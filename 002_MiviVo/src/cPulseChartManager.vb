@@ -829,8 +829,7 @@ Public Class cPulseChartManager
         nPoints = m_Survey.SurveyData.Count()
         dtTime = m_Survey.SurveyData.StartDate
         If nPoints > 0 Then
-            ' A measure outside 1 to 4 adds no points to that axis. Measures 1 and 2 both read
-            ' Consumption and differ only in the title and units set in DrawData.
+            ' A measure outside 1 to 4 adds no points to that axis.
             Select Case Me.m_MeasureY1
                 Case 1 'Consumption in litres
                     ' Index 0 is never plotted. The time is advanced before each add, so the first
@@ -846,9 +845,9 @@ Public Class cPulseChartManager
                 Case 2 'Energy in kWh
                     For nPoint = 1 To nPoints - 1
                         dtTime = DateAndTime.DateAdd(DateInterval.Second, CDbl(m_Survey.SurveyData.IntervalSecs), dtTime)
-                        m_Chart.Series("C1Y1").Points.AddXY(dtTime, m_Survey.SurveyData.Consumption(1, nPoint))
-                        m_Chart.Series("C2Y1").Points.AddXY(dtTime, m_Survey.SurveyData.Consumption(2, nPoint))
-                        m_Chart.Series("C3Y1").Points.AddXY(dtTime, m_Survey.SurveyData.Consumption(3, nPoint))
+                        m_Chart.Series("C1Y1").Points.AddXY(dtTime, m_Survey.SurveyData.Energy(1, nPoint))
+                        m_Chart.Series("C2Y1").Points.AddXY(dtTime, m_Survey.SurveyData.Energy(2, nPoint))
+                        m_Chart.Series("C3Y1").Points.AddXY(dtTime, m_Survey.SurveyData.Energy(3, nPoint))
                     Next
 
                 Case 3 'Cost
@@ -880,12 +879,12 @@ Public Class cPulseChartManager
                         m_Chart.Series("C3Y2").Points.AddXY(dtTime, m_Survey.SurveyData.Consumption(3, nPoint))
                     Next
 
-                Case 2 'Consumption in kWh
+                Case 2 'Energy in kWh
                     For nPoint = 1 To nPoints - 1
                         dtTime = DateAndTime.DateAdd(DateInterval.Second, CDbl(m_Survey.SurveyData.IntervalSecs), dtTime)
-                        m_Chart.Series("C1Y2").Points.AddXY(dtTime, m_Survey.SurveyData.Consumption(1, nPoint))
-                        m_Chart.Series("C2Y2").Points.AddXY(dtTime, m_Survey.SurveyData.Consumption(2, nPoint))
-                        m_Chart.Series("C3Y2").Points.AddXY(dtTime, m_Survey.SurveyData.Consumption(3, nPoint))
+                        m_Chart.Series("C1Y2").Points.AddXY(dtTime, m_Survey.SurveyData.Energy(1, nPoint))
+                        m_Chart.Series("C2Y2").Points.AddXY(dtTime, m_Survey.SurveyData.Energy(2, nPoint))
+                        m_Chart.Series("C3Y2").Points.AddXY(dtTime, m_Survey.SurveyData.Energy(3, nPoint))
                     Next
 
                 Case 3 'Cost
