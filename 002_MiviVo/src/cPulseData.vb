@@ -386,24 +386,24 @@ Public Class cPulseData
                 ' for maximum or below for minimum, so the ElseIf pairs that follow need only one
                 ' branch per value.
                 If nRows = 0 Then
-                    m_C1ConsumptionMax = C1Delta
-                    m_C1ConsumptionMin = C1Delta
+                    m_C1ConsumptionMax = drNew("Consumption1")
+                    m_C1ConsumptionMin = drNew("Consumption1")
                     m_C1CostMax = drNew("Cost1")
                     m_C1CostMin = drNew("Cost1")
                     m_C1EnergyMax = drNew("Energy1")
                     m_C1EnergyMin = drNew("Energy1")
                     m_C1CO2Max = drNew("CO21")
                     m_C1CO2Min = drNew("CO21")
-                    m_C2ConsumptionMax = C2Delta
-                    m_C2ConsumptionMin = C2Delta
+                    m_C2ConsumptionMax = drNew("Consumption2")
+                    m_C2ConsumptionMin = drNew("Consumption2")
                     m_C2CostMax = drNew("Cost2")
                     m_C2CostMin = drNew("Cost2")
                     m_C2EnergyMax = drNew("Energy2")
                     m_C2EnergyMin = drNew("Energy2")
                     m_C2CO2Max = drNew("CO22")
                     m_C2CO2Min = drNew("CO22")
-                    m_C3ConsumptionMax = C3Delta
-                    m_C3ConsumptionMin = C3Delta
+                    m_C3ConsumptionMax = drNew("Consumption3")
+                    m_C3ConsumptionMin = drNew("Consumption3")
                     m_C3CostMax = drNew("Cost3")
                     m_C3CostMin = drNew("Cost3")
                     m_C3EnergyMax = drNew("Energy3")
@@ -415,10 +415,10 @@ Public Class cPulseData
                     m_LogStartDate = DateAdd("s", -m_IntervalSecs, dtDate)
                 Else
                     'Channel 1
-                    If C1Delta > m_C1ConsumptionMax Then
-                        m_C1ConsumptionMax = C1Delta
-                    ElseIf C1Delta < m_C1ConsumptionMin Then
-                        m_C1ConsumptionMin = C1Delta
+                    If drNew("Consumption1") > m_C1ConsumptionMax Then
+                        m_C1ConsumptionMax = drNew("Consumption1")
+                    ElseIf drNew("Consumption1") < m_C1ConsumptionMin Then
+                        m_C1ConsumptionMin = drNew("Consumption1")
                     End If
                     If drNew("Cost1") > m_C1CostMax Then
                         m_C1CostMax = drNew("Cost1")
@@ -437,10 +437,10 @@ Public Class cPulseData
                     End If
 
                     'Channel 2
-                    If C2Delta > m_C2ConsumptionMax Then
-                        m_C2ConsumptionMax = C2Delta
-                    ElseIf C2Delta < m_C2ConsumptionMin Then
-                        m_C2ConsumptionMin = C2Delta
+                    If drNew("Consumption2") > m_C2ConsumptionMax Then
+                        m_C2ConsumptionMax = drNew("Consumption2")
+                    ElseIf drNew("Consumption2") < m_C2ConsumptionMin Then
+                        m_C2ConsumptionMin = drNew("Consumption2")
                     End If
                     If drNew("Cost2") > m_C2CostMax Then
                         m_C2CostMax = drNew("Cost2")
@@ -459,10 +459,10 @@ Public Class cPulseData
                     End If
 
                     'Channel 3
-                    If C3Delta > m_C3ConsumptionMax Then
-                        m_C3ConsumptionMax = C3Delta
-                    ElseIf C3Delta < m_C3ConsumptionMin Then
-                        m_C3ConsumptionMin = C3Delta
+                    If drNew("Consumption3") > m_C3ConsumptionMax Then
+                        m_C3ConsumptionMax = drNew("Consumption3")
+                    ElseIf drNew("Consumption3") < m_C3ConsumptionMin Then
+                        m_C3ConsumptionMin = drNew("Consumption3")
                     End If
                     If drNew("Cost3") > m_C3CostMax Then
                         m_C3CostMax = drNew("Cost3")
@@ -557,24 +557,24 @@ Public Class cPulseData
                             m_DataTable.Rows.Add(drNew)
 
                             If nRows = 0 Then
-                                m_C1ConsumptionMax = C1Delta
-                                m_C1ConsumptionMin = C1Delta
+                                m_C1ConsumptionMax = drNew("Consumption1")
+                                m_C1ConsumptionMin = drNew("Consumption1")
                                 m_C1CostMax = drNew("Cost1")
                                 m_C1CostMin = drNew("Cost1")
                                 m_C1EnergyMax = drNew("Energy1")
                                 m_C1EnergyMin = drNew("Energy1")
                                 m_C1CO2Max = drNew("CO21")
                                 m_C1CO2Min = drNew("CO21")
-                                m_C2ConsumptionMax = C2Delta
-                                m_C2ConsumptionMin = C2Delta
+                                m_C2ConsumptionMax = drNew("Consumption2")
+                                m_C2ConsumptionMin = drNew("Consumption2")
                                 m_C2CostMax = drNew("Cost2")
                                 m_C2CostMin = drNew("Cost2")
                                 m_C2EnergyMax = drNew("Energy2")
                                 m_C2EnergyMin = drNew("Energy2")
                                 m_C2CO2Max = drNew("CO22")
                                 m_C2CO2Min = drNew("CO22")
-                                m_C3ConsumptionMax = C3Delta
-                                m_C3ConsumptionMin = C3Delta
+                                m_C3ConsumptionMax = drNew("Consumption3")
+                                m_C3ConsumptionMin = drNew("Consumption3")
                                 m_C3CostMax = drNew("Cost3")
                                 m_C3CostMin = drNew("Cost3")
                                 m_C3EnergyMax = drNew("Energy3")
@@ -584,10 +584,10 @@ Public Class cPulseData
                                 m_LogStartDate = DateAdd("s", -m_IntervalSecs, dtDate)
                             Else
                                 'Channel 1
-                                If C1Delta > m_C1ConsumptionMax Then
-                                    m_C1ConsumptionMax = C1Delta
-                                ElseIf C1Delta < m_C1ConsumptionMin Then
-                                    m_C1ConsumptionMin = C1Delta
+                                If drNew("Consumption1") > m_C1ConsumptionMax Then
+                                    m_C1ConsumptionMax = drNew("Consumption1")
+                                ElseIf drNew("Consumption1") < m_C1ConsumptionMin Then
+                                    m_C1ConsumptionMin = drNew("Consumption1")
                                 End If
                                 If drNew("Cost1") > m_C1CostMax Then
                                     m_C1CostMax = drNew("Cost1")
@@ -606,10 +606,10 @@ Public Class cPulseData
                                 End If
 
                                 'Channel 2
-                                If C2Delta > m_C2ConsumptionMax Then
-                                    m_C2ConsumptionMax = C2Delta
-                                ElseIf C2Delta < m_C2ConsumptionMin Then
-                                    m_C2ConsumptionMin = C2Delta
+                                If drNew("Consumption2") > m_C2ConsumptionMax Then
+                                    m_C2ConsumptionMax = drNew("Consumption2")
+                                ElseIf drNew("Consumption2") < m_C2ConsumptionMin Then
+                                    m_C2ConsumptionMin = drNew("Consumption2")
                                 End If
                                 If drNew("Cost2") > m_C2CostMax Then
                                     m_C2CostMax = drNew("Cost2")
@@ -628,10 +628,10 @@ Public Class cPulseData
                                 End If
 
                                 'Channel 3
-                                If C3Delta > m_C3ConsumptionMax Then
-                                    m_C3ConsumptionMax = C3Delta
-                                ElseIf C3Delta < m_C3ConsumptionMin Then
-                                    m_C3ConsumptionMin = C3Delta
+                                If drNew("Consumption3") > m_C3ConsumptionMax Then
+                                    m_C3ConsumptionMax = drNew("Consumption3")
+                                ElseIf drNew("Consumption3") < m_C3ConsumptionMin Then
+                                    m_C3ConsumptionMin = drNew("Consumption3")
                                 End If
                                 If drNew("Cost3") > m_C3CostMax Then
                                     m_C3CostMax = drNew("Cost3")
