@@ -540,6 +540,7 @@ Partial Public Class frmPulseSurveyView
             ' dates. Zooming the chart therefore narrows the rows shown.
             dStart = Date.FromOADate(Chart1.ChartAreas(0).AxisX.ScaleView.ViewMinimum)
             dEnd = Date.FromOADate(Chart1.ChartAreas(0).AxisX.ScaleView.ViewMaximum)
+            ShowDataTable()
             SetDataDateFilter(dStart, dEnd)
         End If
 
