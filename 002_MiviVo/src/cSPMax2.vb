@@ -1030,17 +1030,123 @@ Public Class cSPMax2
 
     End Function
     ''' <summary>
+    ''' A reading takes 18 bytes, laid out like the last reading in the status block (bytes
+    ''' 67–84): voltage, currents 1–3, voltage angle, angles 1–3 and frequency, 16 bits each, low
+    ''' byte first. The same layout serves the readings read from the logger (Download) and those
+    ''' that follow the 512-byte status block of an FTP .dat or a memory-stick .SPD
+    ''' (DownloadFromFile).
+    ''' </summary>
+    Private Const RECORD_BYTES As Integer = 18
+    ''' <summary>
+    ''' Readings asked for in one read-records frame.
+    ''' </summary>
+    Private Const RECORDS_PER_READ As Integer = 512
+    ''' <summary>
+    ''' Reading n (from 1) of the 18-byte record at ptr. It is stamped StartTime plus n intervals,
+    ''' the end of the interval it closes.
+    ''' </summary>
+    Private Function GetDataRecord(ByVal arrBytes() As Byte, ByVal ptr As Long, ByVal n As Long) As SPDataRecord
+        Dim rec As SPDataRecord
+        rec.RecordNumber = n
+        rec.TimeStamp = DateAdd(DateInterval.Second, n * IntervalSecs, mdatRecordingStartDate)
+        rec.Voltage = ((arrBytes(ptr) + arrBytes(ptr + 1) * 256) / 20)
+        rec.Current1 = ((arrBytes(ptr + 2) + arrBytes(ptr + 3) * 256) / 20)
+        rec.Current2 = ((arrBytes(ptr + 4) + arrBytes(ptr + 5) * 256) / 20)
+        rec.Current3 = ((arrBytes(ptr + 6) + arrBytes(ptr + 7) * 256) / 20)
+        ' Bytes 8–9 (voltage angle) and 16–17 (frequency) are not kept in the survey.
+        rec.Angle1 = ((arrBytes(ptr + 10) + arrBytes(ptr + 11) * 256) / 10)
+        rec.Angle2 = ((arrBytes(ptr + 12) + arrBytes(ptr + 13) * 256) / 10)
+        rec.Angle3 = ((arrBytes(ptr + 14) + arrBytes(ptr + 15) * 256) / 10)
+        Return rec
+    End Function
+    ''' <summary>
+    ''' One line of the .csv that cProData.ReadDataTable reads: "date,V,I1,I2,I3,a1,a2,a3,".
+    ''' </summary>
+    Private Sub WriteDataRecord(ByVal oTextFile As StreamWriter, ByVal rec As SPDataRecord)
+        ' ISO date text reads back through CDate in any culture; numbers use the file culture.
+        oTextFile.Write(Format(rec.TimeStamp, "yyyy-MM-dd HH:mm:ss") & "," & _
+                        rec.Voltage.ToString(gFileCulture) & "," & _
+                        rec.Current1.ToString(gFileCulture) & "," & _
+                        rec.Current2.ToString(gFileCulture) & "," & _
+                        rec.Current3.ToString(gFileCulture) & "," & _
+                        rec.Angle1.ToString(gFileCulture) & "," & _
+                        rec.Angle2.ToString(gFileCulture) & "," & _
+                        rec.Angle3.ToString(gFileCulture) & "," & vbCrLf)
+    End Sub
+    ''' <summary>
+    ''' Reads the DataRecords readings that the last status read counted from the logger into
+    ''' strFile plus ".csv", one reading a line as DownloadFromFile writes them. Each read is a
+    ''' 12-byte frame like the others: 7, 4 (read records), 0, 8, the first reading wanted (from 1)
+    ''' as 32 bits, the number of readings as 16 bits, 0, checksum; the logger answers with that
+    ''' many 18-byte readings. In FTP and import modes the readings come from DownloadFile instead.
+    ''' A read that fails or comes back short gives False.
+    ''' </summary>
+    Public Function Download(ByVal strFile As String) As Boolean
+        ' Downloads from a file are handled separately:
+        If m_DownloadMode = LoggerDownloadMode.FTPSite Then
+            Return DownloadFromFile(strFile)
+        End If
+        If PrepareDevice() = False Then
+            Exit Function
+        End If
+        RaiseEvent DownloadProgress(0)
+        If Right(strFile, 4) <> ".csv" Then strFile = strFile & ".csv"
+        Dim oEncoding As System.Text.Encoding = New System.Text.ASCIIEncoding
+        Dim oTextFile As StreamWriter
+        oTextFile = My.Computer.FileSystem.OpenTextFileWriter(strFile, False, oEncoding)
+        Dim nRecords As Long = mnLastRecordNumber
+        Dim nFirst As Long = 1
+        Dim byteSeq(0 To 11) As Byte
+        Do While nFirst <= nRecords
+            Dim nCount As Integer = CInt(Math.Min(RECORDS_PER_READ, nRecords - nFirst + 1))
+            byteSeq(0) = 7
+            byteSeq(1) = 4
+            byteSeq(2) = 0
+            byteSeq(3) = 8
+            byteSeq(4) = nFirst Mod 256
+            byteSeq(5) = (nFirst \ 256) Mod 256
+            byteSeq(6) = (nFirst \ 65536) Mod 256
+            byteSeq(7) = nFirst \ 16777216
+            byteSeq(8) = nCount Mod 256
+            byteSeq(9) = nCount \ 256
+            byteSeq(10) = 0
+            Dim cnt As Integer
+            Dim m_intChecksum As Long = 0
+            For cnt = 0 To 10
+                m_intChecksum = m_intChecksum + byteSeq(cnt)
+            Next
+            m_intChecksum = (m_intChecksum Mod 256)
+            m_intChecksum = (256 - m_intChecksum) Mod 256
+            byteSeq(11) = m_intChecksum
+            Dim nBytesWritten As Integer
+            FT_Status = FT_Write_Bytes(FT_Handle, byteSeq(0), 12, nBytesWritten)
+            If FT_Status <> FT_OK Then Exit Do
+            Dim buf() As Byte
+            ReDim buf(0 To nCount * RECORD_BYTES - 1)
+            Dim nrbr As Integer
+            FT_Status = FT_Read_Bytes(FT_Handle, buf(0), nCount * RECORD_BYTES, nrbr)
+            If FT_Status <> FT_OK Or nrbr <> nCount * RECORD_BYTES Then Exit Do
+            For n As Integer = 0 To nCount - 1
+                WriteDataRecord(oTextFile, GetDataRecord(buf, n * RECORD_BYTES, nFirst + n))
+            Next
+            nFirst += nCount
+            RaiseEvent DownloadProgress(CInt(100 * (nFirst - 1) / nRecords))
+        Loop
+        FT_Status = FT_Close(FT_Handle)
+        oTextFile.Flush()
+        oTextFile.Close()
+        RaiseEvent DownloadProgress(100)
+        Return (nFirst > nRecords)
+    End Function
+    ''' <summary>
     ''' Writes the readings held in the file named by DownloadFile (an FTP .dat or a memory-stick
     ''' .SPD, whose status RefreshStatusFromFile has read) to strOutFile plus ".csv", one reading a line
     ''' as "date,V,I1,I2,I3,a1,a2,a3," for cProData.ReadDataTable. The DataRecords readings follow the
-    ''' 512-byte status block, 18 bytes each, laid out like the last reading in that block (bytes
-    ''' 67–84): voltage, currents 1–3, voltage angle, angles 1–3 and frequency, 16 bits each, low
-    ''' byte first. Reading n (from 1) is stamped StartTime plus n intervals, the end of the interval
-    ''' it closes. A file too short for DataRecords readings leaves an empty CSV and gives False.
+    ''' 512-byte status block, 18 bytes each (RECORD_BYTES). A file too short for DataRecords
+    ''' readings leaves an empty CSV and gives False.
     ''' </summary>
     Public Function DownloadFromFile(ByVal strOutFile As String) As Boolean Implements ILogger.DownloadFromFile
         Const STATUS_BYTES As Integer = 512
-        Const RECORD_BYTES As Integer = 18
         Dim fResult As Boolean = False
         RaiseEvent DownloadProgress(0)
         If Right(strOutFile, 4) <> ".csv" Then strOutFile = strOutFile & ".csv"
@@ -1050,28 +1156,9 @@ Public Class cSPMax2
         Dim arrBytes() As Byte = My.Computer.FileSystem.ReadAllBytes(m_DownloadFile)
         Dim nRecords As Long = mnLastRecordNumber
         If STATUS_BYTES + nRecords * RECORD_BYTES <= arrBytes.Length Then
-            Dim rec As SPDataRecord
             Dim ptr As Long = STATUS_BYTES
             For n As Long = 1 To nRecords
-                rec.RecordNumber = n
-                rec.TimeStamp = DateAdd(DateInterval.Second, n * IntervalSecs, mdatRecordingStartDate)
-                rec.Voltage = ((arrBytes(ptr) + arrBytes(ptr + 1) * 256) / 20)
-                rec.Current1 = ((arrBytes(ptr + 2) + arrBytes(ptr + 3) * 256) / 20)
-                rec.Current2 = ((arrBytes(ptr + 4) + arrBytes(ptr + 5) * 256) / 20)
-                rec.Current3 = ((arrBytes(ptr + 6) + arrBytes(ptr + 7) * 256) / 20)
-                ' Bytes 8–9 (voltage angle) and 16–17 (frequency) are not kept in the survey.
-                rec.Angle1 = ((arrBytes(ptr + 10) + arrBytes(ptr + 11) * 256) / 10)
-                rec.Angle2 = ((arrBytes(ptr + 12) + arrBytes(ptr + 13) * 256) / 10)
-                rec.Angle3 = ((arrBytes(ptr + 14) + arrBytes(ptr + 15) * 256) / 10)
-                ' ISO date text reads back through CDate in any culture; numbers use the file culture.
-                oTextFile.Write(Format(rec.TimeStamp, "yyyy-MM-dd HH:mm:ss") & "," & _
-                                rec.Voltage.ToString(gFileCulture) & "," & _
-                                rec.Current1.ToString(gFileCulture) & "," & _
-                                rec.Current2.ToString(gFileCulture) & "," & _
-                                rec.Current3.ToString(gFileCulture) & "," & _
-                                rec.Angle1.ToString(gFileCulture) & "," & _
-                                rec.Angle2.ToString(gFileCulture) & "," & _
-                                rec.Angle3.ToString(gFileCulture) & "," & vbCrLf)
+                WriteDataRecord(oTextFile, GetDataRecord(arrBytes, ptr, n))
                 ptr += RECORD_BYTES
                 If n Mod 512 = 0 Then
                     RaiseEvent DownloadProgress(CInt(100 * n / nRecords))

@@ -314,8 +314,9 @@ Public Class frmDownloadSPMax
         btnHelp.Enabled = False
         Cursor.Current = Cursors.WaitCursor
 
-        ' The logger reads its DownloadFile (FTP and import modes).
-        bResult = mobjLogger.DownloadFromFile(m_strCSVFile)
+        ' A connected logger (Direct mode) is read over USB; in FTP and import modes the logger
+        ' reads its DownloadFile.
+        bResult = mobjLogger.Download(m_strCSVFile)
 
         Cursor.Current = Cursors.Default
         m_bDownloading = False
