@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Starts PowerPackPro here: builds it, installs its sample surveys where an installer puts them
-# (Program Files is /opt under Mono), starts the PDF printer and, without a display, Xvfb.
+# (Program Files is /opt under Mono), starts the PDF printer and, without a display, Xvfb; serial
+# ports reach the simulated loggers (stubs/LoggerSim/sim.sh) through an LD_PRELOAD shim.
 set -e
 cd "$(dirname "$0")"
 dotnet build PowerPackPro.slnx -v q -nologo >/dev/null
@@ -10,6 +11,8 @@ cp -rn "$bin/Surveys/Samples" "/opt/Common Files/Velravel/PowerPackPro/Surveys/"
 pgrep -x cupsd >/dev/null || { cupsd; sleep 2; }
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
 lpadmin -d PDF
+# Mono's SerialPort opens a simulated logger's pty only with this library preloaded.
+export LD_PRELOAD=$(stubs/LoggerSim/sim.sh shim)
 cd "$bin"
 if [ -z "${DISPLAY:-}" ]; then
   exec env MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono MiviVo.exe "$@"

@@ -4,8 +4,10 @@
 ' members are reached unqualified as well as through D2XX_Unit_NET.
 '
 ' No FTDI driver exists here. The devices are the FTDI USB serial converters (USB vendor 0403)
-' that Linux lists under /sys/bus/usb/devices with a ttyUSB port; an open device is read and
-' written through that port. On a machine without them, FT_GetNumberOfDevices reports 0 with
+' that Linux lists under /sys/bus/usb/devices with a ttyUSB port, and the simulated loggers
+' (stubs/LoggerSim) that are running: each registers itself in $TMPDIR/powerpackpro-usb/<serial>
+' with its description, serial, COM number, port path (a pty linked as COMn) and process id. An
+' open device is read and written through its port. On a machine without them, FT_GetNumberOfDevices reports 0 with
 ' FT_OK, opening an unknown serial number gives FT_DEVICE_NOT_FOUND, and calls on a handle that
 ' is not open give FT_INVALID_HANDLE.
 '
@@ -46,11 +48,13 @@ Public Module D2XX_Unit_NET
         Public SerialNumber As String
         Public Description As String
         Public PortName As String
+        Public ComPortNumber As Integer
     End Class
 
     Private ReadOnly m_Lock As New Object()
     Private m_Devices As New List(Of FtDevice)
     Private ReadOnly m_Open As New Dictionary(Of Integer, SerialPort)
+    Private ReadOnly m_OpenComPortNumber As New Dictionary(Of Integer, Integer)
     Private m_LastHandle As Integer
 
     ' Counts the devices attached now.
@@ -102,18 +106,21 @@ Public Module D2XX_Unit_NET
         SyncLock m_Lock
             m_LastHandle += 1
             m_Open.Add(m_LastHandle, objPort)
+            m_OpenComPortNumber.Add(m_LastHandle, objDevice.ComPortNumber)
             lngHandle = m_LastHandle
         End SyncLock
         Return FT_OK
     End Function
 
-    ' The number of the device's port (n of ttyUSBn).
+    ' The number of the device's port (n of ttyUSBn, or of COMn for a simulated logger).
     Public Function FT_GetComPortNumber(ByVal lngHandle As Integer, ByRef lplngComPortNumber As Integer) As Integer
         Dim objPort As SerialPort = OpenPort(lngHandle)
         If objPort Is Nothing Then
             Return FT_INVALID_HANDLE
         End If
-        lplngComPortNumber = Integer.Parse(Path.GetFileName(objPort.PortName).Substring("ttyUSB".Length))
+        SyncLock m_Lock
+            lplngComPortNumber = m_OpenComPortNumber(lngHandle)
+        End SyncLock
         Return FT_OK
     End Function
 
@@ -124,6 +131,7 @@ Public Module D2XX_Unit_NET
         End If
         SyncLock m_Lock
             m_Open.Remove(lngHandle)
+            m_OpenComPortNumber.Remove(lngHandle)
         End SyncLock
         objPort.Close()
         Return FT_OK
@@ -243,9 +251,35 @@ Public Module D2XX_Unit_NET
                             lstDevices.Add(New FtDevice With {
                                 .SerialNumber = ReadAttribute(strDevice, "serial"),
                                 .Description = ReadAttribute(strDevice, "product"),
-                                .PortName = "/dev/" & Path.GetFileName(strTty)})
+                                .PortName = "/dev/" & Path.GetFileName(strTty),
+                                .ComPortNumber = Integer.Parse(Path.GetFileName(strTty).Substring("ttyUSB".Length))})
                         Next
                     Next
+                End If
+            Next
+        Catch ex As IOException
+        Catch ex As UnauthorizedAccessException
+        End Try
+        lstDevices.AddRange(ScanSimulatedUnits())
+        Return lstDevices
+    End Function
+
+    ' The simulated loggers whose process is still running.
+    Private Function ScanSimulatedUnits() As List(Of FtDevice)
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "powerpackpro-usb")
+        Dim lstDevices As New List(Of FtDevice)
+        Try
+            If Not Directory.Exists(strFolder) Then
+                Return lstDevices
+            End If
+            For Each strFile As String In Directory.GetFiles(strFolder)
+                Dim arrLines() As String = File.ReadAllLines(strFile)
+                If arrLines.Length >= 5 AndAlso Directory.Exists("/proc/" & arrLines(4)) Then
+                    lstDevices.Add(New FtDevice With {
+                        .Description = arrLines(0),
+                        .SerialNumber = arrLines(1),
+                        .ComPortNumber = Integer.Parse(arrLines(2)),
+                        .PortName = arrLines(3)})
                 End If
             Next
         Catch ex As IOException
