@@ -235,9 +235,16 @@ Public Module D2XX_Unit_NET
         Return objPort
     End Function
 
+    ' The FTDI USB devices, then the simulated loggers.
+    Private Function ScanDevices() As List(Of FtDevice)
+        Dim lstDevices As List(Of FtDevice) = ScanFtdiDevices()
+        lstDevices.AddRange(ScanSimulatedUnits())
+        Return lstDevices
+    End Function
+
     ' The FTDI USB devices that have a ttyUSB port: each USB device folder with idVendor 0403 has
     ' interface folders ("1-2:1.0") holding the port's folder ("ttyUSB0").
-    Private Function ScanDevices() As List(Of FtDevice)
+    Private Function ScanFtdiDevices() As List(Of FtDevice)
         Const strUsb As String = "/sys/bus/usb/devices"
         Dim lstDevices As New List(Of FtDevice)
         Try
@@ -260,7 +267,6 @@ Public Module D2XX_Unit_NET
         Catch ex As IOException
         Catch ex As UnauthorizedAccessException
         End Try
-        lstDevices.AddRange(ScanSimulatedUnits())
         Return lstDevices
     End Function
 
