@@ -14,6 +14,7 @@ Public Module Program
     Private ReadOnly m_Lock As New Object()
     Private m_Socat As Process
     Private m_RegistrationFile As String
+    Private m_Links() As String
     Private m_Cleaned As Boolean
 
     ' The folder the FTDI stand-in reads the registrations from.
@@ -71,6 +72,7 @@ Public Module Program
     Private Function Run(objUnit As SimUnit, nCOM As Integer, strDir As String) As Integer
         Dim strPort As String = Path.Combine(strDir, "COM" & nCOM)
         Dim strSim As String = Path.Combine(strDir, ".sim" & nCOM)
+        m_Links = {strPort, strSim}
 
         m_Socat = Process.Start(New ProcessStartInfo("socat", String.Format("pty,raw,echo=0,link=""{0}"" pty,raw,echo=0,link=""{1}""", strPort, strSim)) With {.UseShellExecute = False})
         Dim datGiveUp As Date = Date.Now.AddSeconds(5)
@@ -187,6 +189,13 @@ Public Module Program
             If m_Socat IsNot Nothing AndAlso Not m_Socat.HasExited Then m_Socat.Kill()
         Catch ex As InvalidOperationException
         End Try
+        ' socat, killed, leaves its links.
+        For Each strLink As String In m_Links
+            Try
+                File.Delete(strLink)
+            Catch ex As IOException
+            End Try
+        Next
     End Sub
 
 End Module
