@@ -32,7 +32,8 @@ Public Class SimPro
     Private ReadOnly m_CalibrationDate As Date
     Private ReadOnly m_Memory As New List(Of Byte())
 
-    ' A Mark II unit (serial 2000 up, variable intervals), logging every 10 s for the last hour.
+    ' A Mark II unit (serial 2000 up, variable intervals) that logged every 10 s for the last hour
+    ' and has stopped (an SPC Pro is set up only while it is not logging), its readings kept.
     Public Sub New()
         m_ClockOffset = TimeSpan.Zero
         m_IntervalCode = 10
@@ -44,6 +45,7 @@ Public Class SimPro
         m_Start = Date.Now.AddHours(-1)
         m_Logging = True
         Tick(Date.Now)
+        m_Logging = False
     End Sub
 
     Public Overrides ReadOnly Property Description As String
