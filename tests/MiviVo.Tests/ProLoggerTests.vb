@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The SPC Pro (cSPMax2): its readings turned into the .csv that cProSurvey loads, from an .SPD
-''' file (File > Import, memory stick, FTP .dat) the test builds.
+''' file (File > Import, memory stick, FTP .dat) the test builds, and its 12-byte command frames
+''' answered by the simulated SPC Pro (stubs/LoggerSim, reached through the FTDI stand-in).
 ''' </summary>
 Public Class ProLoggerTests
     Implements IDisposable
@@ -13,8 +14,33 @@ Public Class ProLoggerTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If m_Sim IsNot Nothing Then
+            ' SIGTERM lets the simulator stop its socat and remove its registration.
+            Diagnostics.Process.Start("kill", "-TERM " & m_Sim.Id).WaitForExit()
+            If Not m_Sim.WaitForExit(5000) Then m_Sim.Kill()
+        End If
         Directory.Delete(m_Folder, True)
     End Sub
+
+    Private m_Sim As Diagnostics.Process
+
+    ''' <summary>
+    ''' Starts a simulated SPC Pro whose FTDI serial is sSerial (a number, which it also reports as
+    ''' its serial number), with its COM link in the test's folder, and waits until it is
+    ''' registered for the FTDI stand-in.
+    ''' </summary>
+    Private Function StartSimulatedPro(sSerial As String) As cSPMax2
+        Dim sExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory,
+            "../../../../../stubs/LoggerSim/bin/Debug/net48/LoggerSim.exe"))
+        m_Sim = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & sExe & """ pro 9 " & sSerial & " --dir """ & m_Folder & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim sRegistration As String = Path.Combine(Path.GetTempPath(), "powerpackpro-usb", sSerial)
+        Dim datGiveUp As Date = Date.Now.AddSeconds(10)
+        Do Until File.Exists(sRegistration) OrElse Date.Now > datGiveUp
+            Threading.Thread.Sleep(50)
+        Loop
+        Return New cSPMax2(sSerial, "SPC PRO")
+    End Function
 
     Private Shared Sub PutWord(arr() As Byte, nAt As Integer, nValue As Integer)
         arr(nAt) = CByte(nValue Mod 256)
@@ -79,6 +105,56 @@ Public Class ProLoggerTests
         Assert.False(ImportSPD(sFile, sCsv))
 
         Assert.Equal(String.Empty, sCsv)
+    End Sub
+
+    <Fact>
+    Public Sub StatusRoundTripReadsTheSimulatedProsState()
+        Dim oPro As cSPMax2 = StartSimulatedPro("2468")
+
+        Assert.True(oPro.RefreshStatus())
+
+        Assert.Equal("2468", oPro.SerialNumber)
+        Assert.True(oPro.IsMark2)
+        Assert.Equal(201600, oPro.MaxRecords)
+        Assert.Equal(10, oPro.IntervalSecs)
+        Assert.Equal(360L, oPro.DataRecords)
+        Assert.False(oPro.IsLogging)
+        Assert.InRange(oPro.Voltage, 230.0!, 250.0!)
+        Assert.InRange(oPro.Frequency, 49.9!, 50.1!)
+    End Sub
+
+    <Fact>
+    Public Sub SetUpSendsIntervalAndWrapInFramesThatSumToZeroAndTheProLogs()
+        ' The simulated Pro refuses (answers 0 to) a frame whose bytes do not sum to 0 mod 256.
+        Dim oPro As cSPMax2 = StartSimulatedPro("2470")
+        Assert.True(oPro.RefreshStatus())
+
+        ' As frmSetUpSurveySPC2's Set Logger: the configuration, then the clock.
+        Assert.True(oPro.SetConfiguration(7, True))
+        Assert.True(oPro.SetTime())
+
+        Assert.True(oPro.RefreshStatus())
+        Assert.Equal(7, oPro.IntervalSecs)
+        Assert.True(oPro.WrapOn)
+        Assert.True(oPro.IsLogging)
+        Assert.Equal(0L, oPro.DataRecords)
+        Assert.InRange((oPro.CurrentDate - Date.Now).TotalSeconds, -5.0, 5.0)
+    End Sub
+
+    <Fact>
+    Public Sub DirectDownloadReadsEveryRecordTheStatusCounted()
+        Dim oPro As cSPMax2 = StartSimulatedPro("2472")
+        Assert.True(oPro.RefreshStatus())
+        oPro.DownloadMode = LoggerDownloadMode.Direct
+
+        Assert.True(oPro.Download(m_Folder & "Survey"))
+
+        Dim arrLines() As String = File.ReadAllLines(m_Folder & "Survey.csv")
+        Assert.Equal(360, arrLines.Length)
+        Dim arrFirst() As String = arrLines(0).Split(","c)
+        Assert.Equal(Format(oPro.StartTime.AddSeconds(10), "yyyy-MM-dd HH:mm:ss"), arrFirst(0))
+        Assert.InRange(Double.Parse(arrFirst(1), gFileCulture), 230.0, 250.0)
+        Assert.Equal(9, arrFirst.Length)
     End Sub
 
 End Class
