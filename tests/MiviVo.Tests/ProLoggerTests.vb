@@ -124,6 +124,21 @@ Public Class ProLoggerTests
     End Sub
 
     <Fact>
+    Public Sub LiveReadingsGiveThePhaseRotationAndTheVoltagePhase()
+        ' The simulated load lags each phase voltage by 10 to 30 degrees, phases in 1-2-3 order.
+        Dim oPro As cSPMax2 = StartSimulatedPro("2474")
+        Assert.True(oPro.RefreshStatus())
+
+        Assert.Equal(1, oPro.DoAutoSetVoltagePhase())
+        Assert.InRange(CDbl(oPro.PowerFactor(2)), 0.85, 1.0)
+        Assert.True(oPro.CheckPhaseRotation())
+        ' Clamps on channels 2 and 3 swapped: the rotation reads the other way.
+        oPro.ConnectionInfo.C2Phase = 3
+        oPro.ConnectionInfo.C3Phase = 2
+        Assert.False(oPro.CheckPhaseRotation())
+    End Sub
+
+    <Fact>
     Public Sub SetUpSendsIntervalAndWrapInFramesThatSumToZeroAndTheProLogs()
         ' The simulated Pro refuses (answers 0 to) a frame whose bytes do not sum to 0 mod 256.
         Dim oPro As cSPMax2 = StartSimulatedPro("2470")
