@@ -32,12 +32,12 @@ Public Class SimPro
     Private ReadOnly m_CalibrationDate As Date
     Private ReadOnly m_Memory As New List(Of Byte())
 
-    ' A Mark II unit (serial 2000 up, variable intervals) that logged every 10 s for the last hour
-    ' and has stopped (an SPC Pro is set up only while it is not logging), its readings kept.
+    ' A unit that logged every 10 s (fixed interval code 2) for the last hour and has stopped (an
+    ' SPC Pro is set up only while it is not logging), its readings kept.
     Public Sub New()
         m_ClockOffset = TimeSpan.Zero
-        m_IntervalCode = 10
-        m_VariableSecs = 10
+        m_IntervalCode = 2
+        m_VariableSecs = 0
         m_Wrap = False
         m_MaxRecords = &H31380
         m_BatteryHundredths = 455
@@ -55,7 +55,8 @@ Public Class SimPro
     End Property
 
     ' The serial number the unit reports: the FTDI serial if it is a number, else 2000 plus the
-    ' number in it (the default serial PR0003 gives 2003).
+    ' number in it (the default serial PR0003 gives 2003, a Mark II with variable intervals; a
+    ' serial below 1000 plays an older unit with fixed intervals).
     Private ReadOnly Property SerialNumber As Integer
         Get
             Dim strDigits As String = New String(Serial.Where(Function(c) Char.IsDigit(c)).ToArray())
