@@ -674,7 +674,7 @@ Public Class cPulseSurvey
 
             If My.Computer.FileSystem.FileExists(sFullPath) Then
                 ' The old file goes to the Recycle Bin rather than being deleted permanently.
-                My.Computer.FileSystem.DeleteFile(sFullPath, _
+                FileIO.FileSystem.DeleteFile(sFullPath, _
                     FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
             End If
 
@@ -724,7 +724,7 @@ Public Class cPulseSurvey
 
             ElseIf My.Computer.FileSystem.FileExists(sFullPath) Then
                 'This protects against the previous 2 IF expressions
-                My.Computer.FileSystem.DeleteFile(sFullPath, _
+                FileIO.FileSystem.DeleteFile(sFullPath, _
                                 FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
 
             End If

@@ -150,7 +150,7 @@ Public Class cTariff
         strFileName = strFilePath & Me.mstrTariffName & ".xml"
 
         If My.Computer.FileSystem.FileExists(strFileName) Then
-            My.Computer.FileSystem.DeleteFile(strFileName, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
+            FileIO.FileSystem.DeleteFile(strFileName, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
                 Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
         End If
 

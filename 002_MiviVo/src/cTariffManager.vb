@@ -153,7 +153,7 @@ Public Class cTariffManager
     Private Sub WriteDefaults(ByVal strFile As String)
         Try
             If My.Computer.FileSystem.FileExists(strFile) Then _
-            My.Computer.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+            FileIO.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             Dim sWriter As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
             Dim str As String
             str = AppStrings.TariffsHeader
