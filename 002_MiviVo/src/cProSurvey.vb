@@ -664,7 +664,7 @@ Public Class cProSurvey
         ' Bin and a fresh one is written in its place.
         If Not mobjOptions.NameFileAsSurvey Then
             If My.Computer.FileSystem.FileExists(fs) Then
-                My.Computer.FileSystem.DeleteFile(fs, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                FileIO.FileSystem.DeleteFile(fs, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
             End If
         Else
             Dim strCleanName As String
@@ -704,7 +704,7 @@ Public Class cProSurvey
                 End Try
             Else
                 If My.Computer.FileSystem.FileExists(fs) Then
-                    My.Computer.FileSystem.DeleteFile(fs, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                    FileIO.FileSystem.DeleteFile(fs, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                 End If
             End If
         End If
