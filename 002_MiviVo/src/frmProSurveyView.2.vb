@@ -62,8 +62,8 @@ Partial Public Class frmProSurveyView
             m_AlarmManager.SetLowAlarm(1, mobjSurvey.LowCurrent2Alarm)
             m_AlarmManager.SetHighAlarm(2, mobjSurvey.HighCurrent3Alarm)
             m_AlarmManager.SetLowAlarm(2, mobjSurvey.LowCurrent3Alarm)
-            m_AlarmManager.SetHighAlarm(3, mobjSurvey.HighCostAlarm)
-            m_AlarmManager.SetLowAlarm(3, mobjSurvey.LowCostAlarm)
+            m_AlarmManager.SetHighAlarm(7, mobjSurvey.HighCostAlarm)
+            m_AlarmManager.SetLowAlarm(7, mobjSurvey.LowCostAlarm)
         End If
         ' The flag marks the following assignments as programmatic; handlers that test it, such as
         ' cboDataInterval_SelectedIndexChanged, return early instead of reloading data.
@@ -493,8 +493,8 @@ Partial Public Class frmProSurveyView
             m_AlarmManager.SetLowAlarm(1, mobjSurvey.LowCurrent2Alarm)
             m_AlarmManager.SetHighAlarm(2, mobjSurvey.HighCurrent3Alarm)
             m_AlarmManager.SetLowAlarm(2, mobjSurvey.LowCurrent3Alarm)
-            m_AlarmManager.SetHighAlarm(3, mobjSurvey.HighCostAlarm)
-            m_AlarmManager.SetLowAlarm(3, mobjSurvey.LowCostAlarm)
+            m_AlarmManager.SetHighAlarm(7, mobjSurvey.HighCostAlarm)
+            m_AlarmManager.SetLowAlarm(7, mobjSurvey.LowCostAlarm)
         End If
         DrawChart()
         ShowSummary()

@@ -644,8 +644,8 @@ Partial Public Class frmProSurveyView
             m_AlarmManager.SetLowAlarm(1, mobjSurvey.LowCurrent2Alarm)
             m_AlarmManager.SetHighAlarm(2, mobjSurvey.HighCurrent3Alarm) 'current 3
             m_AlarmManager.SetLowAlarm(2, mobjSurvey.LowCurrent3Alarm)
-            m_AlarmManager.SetHighAlarm(3, mobjSurvey.HighCostAlarm)
-            m_AlarmManager.SetLowAlarm(3, mobjSurvey.LowCostAlarm)
+            m_AlarmManager.SetHighAlarm(7, mobjSurvey.HighCostAlarm)
+            m_AlarmManager.SetLowAlarm(7, mobjSurvey.LowCostAlarm)
 
         End If
         DrawChart()
