@@ -244,7 +244,10 @@ Partial Public Class frmProSurveyView
 
     Public Sub DeleteTariff(ByRef objTariff As cTariff)
         If cboTariffs.Items.Contains(objTariff) Then
+            ' Mono deselects a removed selected item with a SelectedIndexChanged; the handler skips it.
+            mbCascadeFlag = True
             cboTariffs.Items.Remove(objTariff)
+            mbCascadeFlag = False
         End If
         ' After a removal the first remaining tariff is selected. An empty list leaves the
         ' selection untouched.
