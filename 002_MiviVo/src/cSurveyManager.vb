@@ -90,7 +90,7 @@ Public Class cSurveyManager
 
             If My.Computer.FileSystem.FileExists(sFile) Then
                 ' The old file goes to the recycle bin rather than being removed for good.
-                My.Computer.FileSystem.DeleteFile(sFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(sFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             End If
 
             oFile = My.Computer.FileSystem.OpenTextFileWriter(sFile, False)

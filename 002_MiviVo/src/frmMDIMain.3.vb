@@ -391,10 +391,10 @@ Partial Public Class frmMDIMain
                     If My.Computer.FileSystem.FileExists(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".xml") Then
                         ' OnlyErrorDialogs shows no progress UI but still reports errors.
                         ' DeletePermanently bypasses the Recycle Bin.
-                        My.Computer.FileSystem.DeleteFile(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".xml", Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                        Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".xml", Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                     End If
                     If My.Computer.FileSystem.FileExists(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".csv") Then
-                        My.Computer.FileSystem.DeleteFile(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".csv", Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                        Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".csv", Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                     End If
                     ' No selection change happens between the check and this line, so
                     ' SelectedIndex still points at the deleted survey.
