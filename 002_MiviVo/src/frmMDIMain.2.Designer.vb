@@ -999,7 +999,7 @@ Partial Class frmMDIMain
         Me.MainMenuStrip = Me.MainMenu1
         Me.Name = "frmMDIMain"
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "PowerPackPro"
         Me.MainMenu1.ResumeLayout(False)
         Me.MainMenu1.PerformLayout()

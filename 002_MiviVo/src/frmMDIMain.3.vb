@@ -297,6 +297,10 @@ Partial Public Class frmMDIMain
         OpenSurvey(Nothing)
     End Sub
 
+    Private Sub mnuFileExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileExit.Click
+        Me.Close()
+    End Sub
+
     ''' <summary>
     ''' With a child window open, Delete acts only on the tariff selected on the Costs tab and does
     ''' nothing on other tabs. Surveys in the list are deleted only when no child window is open.
@@ -516,6 +520,8 @@ Partial Public Class frmMDIMain
         My.Settings.Item("OptionInitialChartView") = CInt(mobjOptions.ChartStartView)
         My.Settings.Item("OptionDataIntervalSecs") = mobjOptions.DataAggregationSecs
         My.Settings.Item("ScanAtStartUp") = mobjOptions.StartupScan
+        My.Settings.Item("StartupLogging") = mobjOptions.StartupLogging
+        My.Settings.Item("CommsLogging") = mobjOptions.CommsLogging
         My.Settings.Item("NameFileAsSurvey") = mobjOptions.NameFileAsSurvey
         My.Settings.Item("Language") = mobjOptions.Language
         ' Don't save main form if it's minimized
