@@ -298,10 +298,14 @@ Public Class frmSysInfo
             GetPermissions(sDir, bBrowse, bRead, bWrite)
 
             Dim sec As FileSecurity
-            sec = fi.GetAccessControl()
+            If Environment.OSVersion.Platform <> PlatformID.Unix Then sec = fi.GetAccessControl()
             If fi.IsReadOnly = True Then bWrite = False
         End If
     End Sub
+
+    ' Mono has no Windows access rules (GetAccessControl throws PlatformNotSupportedException), so on
+    ' Unix the system answers with access(2): mode 1 search, 4 read, 2 write; 0 means allowed.
+    Private Declare Function access Lib "libc" (ByVal sPath As String, ByVal nMode As Integer) As Integer
 
     ''' <summary>
     ''' Reports browse, read and write for the current user from the folder's access rules. A
@@ -314,6 +318,13 @@ Public Class frmSysInfo
             bBrowse = False
             bRead = False
             bWrite = False
+            Exit Sub
+        End If
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Dim sUnixFolder As String = sFolder.Replace("\", "/")
+            bBrowse = (access(sUnixFolder, 1) = 0)
+            bRead = (access(sUnixFolder, 4) = 0)
+            bWrite = (access(sUnixFolder, 2) = 0)
             Exit Sub
         End If
 
