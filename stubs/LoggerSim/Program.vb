@@ -5,7 +5,7 @@
 ' the unit's end as <folder>/.sim<n>, and answers on it as the unit. It registers the unit for the
 ' FTDI stand-in (stubs/FTD2XX.vb) in $TMPDIR/powerpackpro-usb/<serial>: description, serial, COM
 ' number, port path and process id, one a line. Stopping it (Ctrl+C, SIGTERM) removes the file and
-' the links.
+' the links. A line "stop" on its input stops the unit logging, as its switch does.
 Imports System.Diagnostics
 Imports System.Threading
 
@@ -120,6 +120,21 @@ Public Module Program
                                     End Sub)
         objReader.IsBackground = True
         objReader.Start()
+
+        Dim objSwitch As New Thread(Sub()
+                                        Do
+                                            Dim strLine As String = Console.ReadLine()
+                                            If strLine Is Nothing Then Exit Do
+                                            If strLine.Trim().ToLowerInvariant() = "stop" AndAlso TypeOf objUnit Is SimSpc Then
+                                                SyncLock m_Lock
+                                                    DirectCast(objUnit, SimSpc).StopLogging()
+                                                End SyncLock
+                                                Console.WriteLine("logging stopped")
+                                            End If
+                                        Loop
+                                    End Sub)
+        objSwitch.IsBackground = True
+        objSwitch.Start()
 
         ' A command left incomplete for a second is dropped (the program timed out on it).
         Dim nLastCount As Integer = 0

@@ -54,6 +54,11 @@ Public MustInherit Class SimSpc
         Return m_Random.NextDouble() * 2 - 1
     End Function
 
+    ' The unit's switch: logging stops, the memory keeps its readings.
+    Public Sub StopLogging()
+        m_Logging = False
+    End Sub
+
     Public Overrides Sub Tick(now As Date)
         Dim datClock As Date = now + m_ClockOffset
         Do While m_Logging AndAlso datClock >= m_NextReading
