@@ -168,7 +168,8 @@ Public Module Program
         Return 0
     End Function
 
-    ' SIGTERM and SIGHUP through Mono.Posix (present with Mono), so kill removes the registration.
+    ' SIGTERM, SIGHUP and SIGINT through Mono.Posix (present with Mono), so kill and Ctrl+C remove the
+    ' registration.
     Private Sub WatchTerminate()
         Dim objPosix As Reflection.Assembly
         Try
@@ -178,9 +179,11 @@ Public Module Program
         End Try
         Dim tSignal As Type = objPosix.GetType("Mono.Unix.UnixSignal")
         Dim tSignum As Type = objPosix.GetType("Mono.Unix.Native.Signum")
-        Dim arrSignals As Array = Array.CreateInstance(tSignal, 2)
-        arrSignals.SetValue(Activator.CreateInstance(tSignal, [Enum].Parse(tSignum, "SIGTERM")), 0)
-        arrSignals.SetValue(Activator.CreateInstance(tSignal, [Enum].Parse(tSignum, "SIGHUP")), 1)
+        Dim arrNames() As String = {"SIGTERM", "SIGHUP", "SIGINT"}
+        Dim arrSignals As Array = Array.CreateInstance(tSignal, arrNames.Length)
+        For i As Integer = 0 To arrNames.Length - 1
+            arrSignals.SetValue(Activator.CreateInstance(tSignal, [Enum].Parse(tSignum, arrNames(i))), i)
+        Next
         Dim objWaitAny As Reflection.MethodInfo = tSignal.GetMethod("WaitAny", New Type() {arrSignals.GetType()})
         Dim objWatcher As New Thread(Sub()
                                          objWaitAny.Invoke(Nothing, New Object() {arrSignals})
