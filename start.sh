@@ -13,6 +13,8 @@ lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/p
 lpadmin -d PDF
 # Mono's SerialPort opens a simulated logger's pty only with this library preloaded.
 export LD_PRELOAD=$(stubs/LoggerSim/sim.sh shim)
+# The loggers' clock strings are read in the program's home culture, day before month.
+export LANG=en_GB.UTF-8
 cd "$bin"
 if [ -z "${DISPLAY:-}" ]; then
   exec env MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono MiviVo.exe "$@"
