@@ -125,9 +125,13 @@ Public Module Program
                                         Do
                                             Dim strLine As String = Console.ReadLine()
                                             If strLine Is Nothing Then Exit Do
-                                            If strLine.Trim().ToLowerInvariant() = "stop" AndAlso TypeOf objUnit Is SimSpc Then
+                                            If strLine.Trim().ToLowerInvariant() = "stop" AndAlso (TypeOf objUnit Is SimSpc OrElse TypeOf objUnit Is SimPro) Then
                                                 SyncLock m_Lock
-                                                    DirectCast(objUnit, SimSpc).StopLogging()
+                                                    If TypeOf objUnit Is SimPro Then
+                                                        DirectCast(objUnit, SimPro).StopLogging()
+                                                    Else
+                                                        DirectCast(objUnit, SimSpc).StopLogging()
+                                                    End If
                                                 End SyncLock
                                                 Console.WriteLine("logging stopped")
                                             End If

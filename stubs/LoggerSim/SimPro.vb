@@ -122,6 +122,11 @@ Public Class SimPro
         Return 12
     End Function
 
+    ' The unit's switch (a line "stop" on the simulator's input).
+    Public Sub StopLogging()
+        m_Logging = False
+    End Sub
+
     ' Stores one record for each interval that has ended since the last one. A full memory drops
     ' its oldest record when wrap is on (the start moves on one interval), else logging stops.
     Public Overrides Sub Tick(now As Date)
