@@ -30,8 +30,7 @@ Public Class ProLoggerTests
     ''' registered for the FTDI stand-in.
     ''' </summary>
     Private Function StartSimulatedPro(sSerial As String) As cSPMax2
-        Dim sExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory,
-            "../../../../../stubs/LoggerSim/bin/Debug/net48/LoggerSim.exe"))
+        Dim sExe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LoggerSim.exe")
         m_Sim = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & sExe & """ pro 9 " & sSerial & " --dir """ & m_Folder & """") With {
             .UseShellExecute = False, .RedirectStandardOutput = True})
         Dim sRegistration As String = Path.Combine(Path.GetTempPath(), "powerpackpro-usb", sSerial)
