@@ -1,12 +1,13 @@
 #!/usr/bin/env bash
 # Starts PowerPackPro here: builds it, installs its sample surveys where an installer puts them
-# (Program Files is /opt under Mono), starts the PDF printer and, without a display, Xvfb.
+# (Program Files is /opt under Mono), registers the Office stand-in, starts the PDF printer and, without a display, Xvfb.
 set -e
 cd "$(dirname "$0")"
 dotnet build PowerPackPro.slnx -v q -nologo >/dev/null
 bin=$PWD/002_MiviVo/src/bin/Debug/net48
 mkdir -p "/opt/Common Files/Velravel/PowerPackPro/Surveys"
 cp -rn "$bin/Surveys/Samples" "/opt/Common Files/Velravel/PowerPackPro/Surveys/"
+mono stubs/OfficeSetup/bin/Debug/net48/OfficeSetup.exe
 pgrep -x cupsd >/dev/null || { cupsd; sleep 2; }
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
 lpadmin -d PDF

@@ -7,15 +7,59 @@
 ' without regard to case), and GetObject(, "...") always fails, which the drivers handle by
 ' creating a new instance. Outlook is made with New.
 '
-' Each host is a small working one kept in memory, not a rebuilt Office: Excel holds workbooks of
-' worksheets of cells, Word holds documents of text, and Outlook holds mail items. Paste takes the
-' text on the clipboard into the cells or the document. No window is shown: Visible is stored.
+' Each host is a small working one, not a rebuilt Office: Excel holds workbooks of worksheets of
+' cells and pictures, Word holds documents of text and pictures, and Outlook holds mail items.
+' Paste takes the text or the picture on the clipboard into the sheet or the document. No window
+' is shown; what a host shows goes as a file into the folder ~/Office instead: making Excel or
+' Word visible writes each open workbook or document there as a web page (BookN.htm,
+' DocumentN.htm, pictures inside as PNG), and displaying a mail writes it there as a MIME message
+' (MailN.eml: subject, HTML body, the pictures the body shows by cid:, attachments).
 
 Imports System.Globalization
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Text
 Imports System.Text.RegularExpressions
+
+Namespace Microsoft.Office.Interop
+
+    ' The folder ~/Office where the hosts put what they show, and what they write there.
+    Friend Module OfficeFiles
+
+        ' A path in ~/Office that no file has yet: stem & "1" & extension, or the next free number.
+        Friend Function NewFile(ByVal stem As String, ByVal extension As String) As String
+            Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Office")
+            Directory.CreateDirectory(folder)
+            Dim n As Integer = 1
+            While File.Exists(Path.Combine(folder, stem & n & extension))
+                n += 1
+            End While
+            Return Path.Combine(folder, stem & n & extension)
+        End Function
+
+        ' A picture as an HTML image that holds its PNG bytes.
+        Friend Function ImageHtml(ByVal picture As Image) As String
+            Using stream As New MemoryStream()
+                picture.Save(stream, Imaging.ImageFormat.Png)
+                Return "<img src=""data:image/png;base64," & Convert.ToBase64String(stream.ToArray()) & """>"
+            End Using
+        End Function
+
+        ' Lines of tab-separated text as an HTML table.
+        Friend Function TableHtml(ByVal lines As IEnumerable(Of String())) As String
+            Dim sb As New StringBuilder("<table border=""1"">" & vbCrLf)
+            For Each fields As String() In lines
+                sb.Append("<tr>")
+                For Each field As String In fields
+                    sb.Append("<td>").Append(System.Net.WebUtility.HtmlEncode(field)).Append("</td>")
+                Next
+                sb.Append("</tr>" & vbCrLf)
+            Next
+            Return sb.Append("</table>" & vbCrLf).ToString()
+        End Function
+    End Module
+
+End Namespace
 
 Namespace Microsoft.Office.Interop.Excel
 
@@ -85,12 +129,18 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ' Making Excel visible shows its open workbooks: each is written to its file in ~/Office.
         Public Property Visible() As Boolean
             Get
                 Return m_Visible
             End Get
             Set(ByVal value As Boolean)
                 m_Visible = value
+                If value Then
+                    For Each wb As Workbook In m_Workbooks
+                        wb.Show()
+                    Next
+                End If
             End Set
         End Property
 
@@ -297,6 +347,7 @@ Namespace Microsoft.Office.Interop.Excel
         Private ReadOnly m_Windows As Windows
         Private m_Name As String
         Private m_Saved As Boolean = True
+        Private m_ShownFile As String
 
         Friend ActiveSheet As Worksheet
         Friend FullName As String
@@ -364,6 +415,22 @@ Namespace Microsoft.Office.Interop.Excel
                 Return m_Window
             End Get
         End Property
+
+        ' Writes the workbook as a web page to its file in ~/Office (BookN.htm, named at the first
+        ' showing): one heading, table and pictures per sheet.
+        Friend Sub Show()
+            If m_ShownFile Is Nothing Then
+                m_ShownFile = NewFile("Book", ".htm")
+            End If
+            Dim sb As New StringBuilder("<html><head><meta charset=""utf-8""><title>" & System.Net.WebUtility.HtmlEncode(m_Name) & "</title></head><body>" & vbCrLf)
+            For i As Integer = 1 To m_Sheets.Count
+                Dim ws As Worksheet = CType(m_Sheets(i), Worksheet)
+                sb.Append("<h2>").Append(System.Net.WebUtility.HtmlEncode(ws.Name)).Append("</h2>" & vbCrLf)
+                sb.Append(ws.GetHtml())
+            Next
+            sb.Append("</body></html>" & vbCrLf)
+            File.WriteAllText(m_ShownFile, sb.ToString())
+        End Sub
 
         Friend ReadOnly Property Application() As Application
             Get
@@ -491,6 +558,7 @@ Namespace Microsoft.Office.Interop.Excel
         Private ReadOnly m_Cells As New SortedDictionary(Of Long, Object)
         Private ReadOnly m_ColumnWidths As New Dictionary(Of Integer, Double)
         Private ReadOnly m_ChartObjects As New List(Of ChartObject)
+        Private ReadOnly m_Pictures As New List(Of Image)
         Private m_ActiveRow As Integer = 1
         Private m_ActiveCol As Integer = 1
 
@@ -545,9 +613,12 @@ Namespace Microsoft.Office.Interop.Excel
             Return m_ChartObjects.ToArray()
         End Function
 
-        ' Pastes the clipboard text at the active cell: one row per line, one column per tab.
+        ' Pastes the clipboard at the active cell: a picture is placed on the sheet; text goes one
+        ' row per line, one column per tab.
         Public Sub Paste()
-            If Clipboard.ContainsText() Then
+            If Clipboard.ContainsImage() Then
+                m_Pictures.Add(Clipboard.GetImage())
+            ElseIf Clipboard.ContainsText() Then
                 PutText(Clipboard.GetText(), ControlChars.Tab, m_ActiveRow, m_ActiveCol)
             End If
         End Sub
@@ -639,6 +710,22 @@ Namespace Microsoft.Office.Interop.Excel
                     sb.Append(CellText(GetCell(row, col)))
                 Next
                 sb.Append(vbCrLf)
+            Next
+            Return sb.ToString()
+        End Function
+
+        ' The filled part of the sheet as an HTML table, then its pictures.
+        Friend Function GetHtml() As String
+            Dim lines As New List(Of String())
+            Dim text As String = GetText()
+            If text.Length > 0 Then
+                For Each line As String In text.Substring(0, text.Length - vbCrLf.Length).Split(New String() {vbCrLf}, StringSplitOptions.None)
+                    lines.Add(line.Split(ControlChars.Tab))
+                Next
+            End If
+            Dim sb As New StringBuilder(TableHtml(lines))
+            For Each picture As Image In m_Pictures
+                sb.Append("<p>").Append(ImageHtml(picture)).Append("</p>" & vbCrLf)
             Next
             Return sb.ToString()
         End Function
@@ -885,17 +972,24 @@ Namespace Microsoft.Office.Interop.Word
             End Get
         End Property
 
+        ' Making Word visible shows its open documents: each is written to its file in ~/Office.
         Public Property Visible() As Boolean
             Get
                 Return m_Visible
             End Get
             Set(ByVal value As Boolean)
                 m_Visible = value
+                If value Then
+                    For Each doc As Document In m_Documents
+                        doc.Show()
+                    Next
+                End If
             End Set
         End Property
     End Class
 
     Public Class Documents
+        Implements IEnumerable
 
         Private ReadOnly m_List As New List(Of Document)
 
@@ -917,15 +1011,38 @@ Namespace Microsoft.Office.Interop.Word
                 Return m_List(m_List.Count - 1)
             End Get
         End Property
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return m_List.GetEnumerator()
+        End Function
     End Class
 
     Public Class Document
 
-        Friend ReadOnly Text As New StringBuilder()
-        ' Where the selection stands, as a character position in Text.
-        Friend SelectionStart As Integer
+        ' The content in order: pasted text (String) and pictures (Image). The selection stands at
+        ' the end.
+        Friend ReadOnly Content As New List(Of Object)
+        Private m_ShownFile As String
 
         Friend Sub New()
+        End Sub
+
+        ' Writes the document as a web page to its file in ~/Office (DocumentN.htm, named at the
+        ' first showing): text as it was pasted, tabs and line breaks kept, and the pictures.
+        Friend Sub Show()
+            If m_ShownFile Is Nothing Then
+                m_ShownFile = NewFile("Document", ".htm")
+            End If
+            Dim sb As New StringBuilder("<html><head><meta charset=""utf-8""></head><body>" & vbCrLf)
+            For Each part As Object In Content
+                If TypeOf part Is Image Then
+                    sb.Append("<p>").Append(ImageHtml(CType(part, Image))).Append("</p>" & vbCrLf)
+                Else
+                    sb.Append("<pre>").Append(System.Net.WebUtility.HtmlEncode(CStr(part))).Append("</pre>" & vbCrLf)
+                End If
+            Next
+            sb.Append("</body></html>" & vbCrLf)
+            File.WriteAllText(m_ShownFile, sb.ToString())
         End Sub
     End Class
 
@@ -937,17 +1054,17 @@ Namespace Microsoft.Office.Interop.Word
             m_Documents = docs
         End Sub
 
-        ' Inserts the clipboard text at the selection of the active document and moves the
-        ' selection to the end of the inserted text.
+        ' Inserts the clipboard picture or text at the selection of the active document; the
+        ' selection stays after it.
         Public Sub Paste()
             Dim doc As Document = m_Documents.Active
             If doc Is Nothing Then
                 Throw New InvalidOperationException("This command is not available because no document is open.")
             End If
-            If Clipboard.ContainsText() Then
-                Dim text As String = Clipboard.GetText()
-                doc.Text.Insert(doc.SelectionStart, text)
-                doc.SelectionStart += text.Length
+            If Clipboard.ContainsImage() Then
+                doc.Content.Add(Clipboard.GetImage())
+            ElseIf Clipboard.ContainsText() Then
+                doc.Content.Add(Clipboard.GetText())
             End If
         End Sub
     End Class
@@ -1116,8 +1233,48 @@ Namespace Microsoft.Office.Interop.Outlook
             End Get
         End Property
 
+        ' Shows the mail: it is written to ~/Office as MailN.eml, a MIME message marked unsent. An
+        ' attachment that the HTML body shows as cid:<its file name> goes with the body as an
+        ' inline part; the others are attached.
         Public Sub Display(Optional ByVal Modal As Object = Nothing) Implements _MailItem.Display
+            Const Mixed As String = "mixed-part-boundary"
+            Const Related As String = "related-part-boundary"
+            Dim sb As New StringBuilder()
+            sb.Append("X-Unsent: 1" & vbCrLf)
+            sb.Append("Subject: =?utf-8?B?" & Convert.ToBase64String(Encoding.UTF8.GetBytes(m_Subject)) & "?=" & vbCrLf)
+            sb.Append("MIME-Version: 1.0" & vbCrLf)
+            sb.Append("Content-Type: multipart/mixed; boundary=""" & Mixed & """" & vbCrLf & vbCrLf)
+            sb.Append("--" & Mixed & vbCrLf)
+            sb.Append("Content-Type: multipart/related; boundary=""" & Related & """" & vbCrLf & vbCrLf)
+            sb.Append("--" & Related & vbCrLf)
+            AppendPart(sb, "text/html; charset=utf-8", Nothing, Encoding.UTF8.GetBytes(If(m_BodyFormat = OlBodyFormat.olFormatHTML, m_HTMLBody, m_Body)))
+            Dim attached As New List(Of Attachment)
+            For Each objAttachment As Attachment In m_Attachments.Items
+                If m_HTMLBody.IndexOf("cid:" & objAttachment.FileName, StringComparison.OrdinalIgnoreCase) >= 0 Then
+                    sb.Append("--" & Related & vbCrLf)
+                    sb.Append("Content-ID: <" & objAttachment.FileName & ">" & vbCrLf)
+                    AppendPart(sb, objAttachment.ContentType, "inline; filename=""" & objAttachment.FileName & """", objAttachment.Content)
+                Else
+                    attached.Add(objAttachment)
+                End If
+            Next
+            sb.Append("--" & Related & "--" & vbCrLf)
+            For Each objAttachment As Attachment In attached
+                sb.Append("--" & Mixed & vbCrLf)
+                AppendPart(sb, objAttachment.ContentType, "attachment; filename=""" & objAttachment.FileName & """", objAttachment.Content)
+            Next
+            sb.Append("--" & Mixed & "--" & vbCrLf)
+            File.WriteAllText(NewFile("Mail", ".eml"), sb.ToString())
             Displayed = True
+        End Sub
+
+        Private Shared Sub AppendPart(ByVal sb As StringBuilder, ByVal contentType As String, ByVal disposition As String, ByVal content As Byte())
+            sb.Append("Content-Type: " & contentType & vbCrLf)
+            If disposition IsNot Nothing Then
+                sb.Append("Content-Disposition: " & disposition & vbCrLf)
+            End If
+            sb.Append("Content-Transfer-Encoding: base64" & vbCrLf & vbCrLf)
+            sb.Append(Convert.ToBase64String(content, Base64FormattingOptions.InsertLineBreaks) & vbCrLf)
         End Sub
     End Class
 
@@ -1128,7 +1285,13 @@ Namespace Microsoft.Office.Interop.Outlook
         Friend Sub New()
         End Sub
 
-        ' Attaches the file Source.
+        Friend ReadOnly Property Items() As List(Of Attachment)
+            Get
+                Return m_List
+            End Get
+        End Property
+
+        ' Attaches the file Source as it is now.
         Public Function Add(ByVal Source As Object, Optional ByVal Type As Object = Nothing,
                             Optional ByVal Position As Object = Nothing, Optional ByVal DisplayName As Object = Nothing) As Attachment
             Dim objAttachment As New Attachment(CStr(Source))
@@ -1140,10 +1303,26 @@ Namespace Microsoft.Office.Interop.Outlook
     Public Class Attachment
 
         Private ReadOnly m_Source As String
+        Friend ReadOnly Content As Byte()
 
         Friend Sub New(ByVal source As String)
             m_Source = source
+            Content = File.ReadAllBytes(source)
         End Sub
+
+        ' The MIME type of a picture by its extension; anything else is plain bytes.
+        Friend ReadOnly Property ContentType() As String
+            Get
+                Select Case Path.GetExtension(FileName).ToLowerInvariant()
+                    Case ".jpg", ".jpeg"
+                        Return "image/jpeg"
+                    Case ".png", ".gif", ".bmp"
+                        Return "image/" & Path.GetExtension(FileName).Substring(1).ToLowerInvariant()
+                    Case Else
+                        Return "application/octet-stream"
+                End Select
+            End Get
+        End Property
 
         ' The name of the attached file, without its folder (the program joins folders with "").
         Public ReadOnly Property FileName() As String

@@ -242,7 +242,7 @@ Partial Public Class frmMDIMain
                         Catch ex As System.Exception
                         End Try
                         ' Release the Outlook object.
-                        While (System.Runtime.InteropServices.Marshal.ReleaseComObject(objOMail) > 0)
+                        While (System.Runtime.InteropServices.Marshal.IsComObject(objOMail) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(objOMail) > 0)
                             ' Release the object variable.
                             objOMail = Nothing
                         End While

@@ -54,7 +54,7 @@ Public Class cExceptionForwarder
 
             ' ReleaseComObject returns the remaining reference count, so loop until it reaches
             ' zero to fully release the mail item's wrapper.
-            Do Until System.Runtime.InteropServices.Marshal.ReleaseComObject(objMsg) <= 0
+            Do Until Not System.Runtime.InteropServices.Marshal.IsComObject(objMsg) OrElse System.Runtime.InteropServices.Marshal.ReleaseComObject(objMsg) <= 0
             Loop
 
             objMsg = Nothing
