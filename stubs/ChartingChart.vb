@@ -174,8 +174,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 #Region "Pictures and printing"
 
         Public Sub SaveImage(ByVal imageFileName As String, ByVal format As ChartImageFormat)
-            Using bmp As Bitmap = RenderBitmap()
-                bmp.Save(imageFileName, ImageFormat.Jpeg)
+            ' Through a FileStream, so that the program's "\" paths reach the file under MONO_IOMAP.
+            Using bmp As Bitmap = RenderBitmap(), stream As New FileStream(imageFileName, FileMode.Create)
+                bmp.Save(stream, ImageFormat.Jpeg)
             End Using
         End Sub
 
