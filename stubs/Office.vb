@@ -17,6 +17,7 @@
 
 Imports System.Globalization
 Imports System.IO
+Imports System.Reflection
 Imports System.Runtime.InteropServices
 Imports System.Text
 Imports System.Text.RegularExpressions
@@ -35,6 +36,25 @@ Namespace Microsoft.Office.Interop
                 n += 1
             End While
             Return Path.Combine(folder, stem & n & extension)
+        End Function
+
+        ' The picture on the clipboard, or Nothing. Mono's X11 clipboard hands no picture back
+        ' (Clipboard.GetImage gives Nothing, and a Bitmap given to SetDataObject is not even listed),
+        ' but it keeps the picture that this process put on the clipboard; the hosts run in this
+        ' process, so they read it there, from Mono's clipboard store (XplatUIX11.Clipboard).
+        Friend Function ClipboardImage() As Image
+            Dim picture As Image = Clipboard.GetImage()
+            If picture Is Nothing Then
+                Dim driver As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+                Dim store As Object = Nothing
+                If driver IsNot Nothing Then
+                    store = driver.GetField("Clipboard", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).GetValue(Nothing)
+                End If
+                If store IsNot Nothing Then
+                    picture = CType(store.GetType().GetMethod("GetImage", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(store, Nothing), Image)
+                End If
+            End If
+            Return picture
         End Function
 
         ' A picture as an HTML image that holds its PNG bytes.
@@ -616,8 +636,9 @@ Namespace Microsoft.Office.Interop.Excel
         ' Pastes the clipboard at the active cell: a picture is placed on the sheet; text goes one
         ' row per line, one column per tab.
         Public Sub Paste()
-            If Clipboard.ContainsImage() Then
-                m_Pictures.Add(Clipboard.GetImage())
+            Dim picture As Image = ClipboardImage()
+            If picture IsNot Nothing Then
+                m_Pictures.Add(picture)
             ElseIf Clipboard.ContainsText() Then
                 PutText(Clipboard.GetText(), ControlChars.Tab, m_ActiveRow, m_ActiveCol)
             End If
@@ -723,7 +744,10 @@ Namespace Microsoft.Office.Interop.Excel
                     lines.Add(line.Split(ControlChars.Tab))
                 Next
             End If
-            Dim sb As New StringBuilder(TableHtml(lines))
+            Dim sb As New StringBuilder()
+            If lines.Count > 0 Then
+                sb.Append(TableHtml(lines))
+            End If
             For Each picture As Image In m_Pictures
                 sb.Append("<p>").Append(ImageHtml(picture)).Append("</p>" & vbCrLf)
             Next
@@ -1061,8 +1085,9 @@ Namespace Microsoft.Office.Interop.Word
             If doc Is Nothing Then
                 Throw New InvalidOperationException("This command is not available because no document is open.")
             End If
-            If Clipboard.ContainsImage() Then
-                doc.Content.Add(Clipboard.GetImage())
+            Dim picture As Image = ClipboardImage()
+            If picture IsNot Nothing Then
+                doc.Content.Add(picture)
             ElseIf Clipboard.ContainsText() Then
                 doc.Content.Add(Clipboard.GetText())
             End If
