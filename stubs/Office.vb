@@ -27,9 +27,10 @@ Namespace Microsoft.Office.Interop
     ' The folder ~/Office where the hosts put what they show, and what they write there.
     Friend Module OfficeFiles
 
-        ' A path in ~/Office that no file has yet: stem & "1" & extension, or the next free number.
+        ' A path in ~/Office (~ as $HOME says now) that no file has yet: stem & "1" & extension, or
+        ' the next free number.
         Friend Function NewFile(ByVal stem As String, ByVal extension As String) As String
-            Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Office")
+            Dim folder As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "Office")
             Directory.CreateDirectory(folder)
             Dim n As Integer = 1
             While File.Exists(Path.Combine(folder, stem & n & extension))
@@ -1272,7 +1273,9 @@ Namespace Microsoft.Office.Interop.Outlook
             sb.Append("--" & Mixed & vbCrLf)
             sb.Append("Content-Type: multipart/related; boundary=""" & Related & """" & vbCrLf & vbCrLf)
             sb.Append("--" & Related & vbCrLf)
-            AppendPart(sb, "text/html; charset=utf-8", Nothing, Encoding.UTF8.GetBytes(If(m_BodyFormat = OlBodyFormat.olFormatHTML, m_HTMLBody, m_Body)))
+            sb.Append("Content-Type: " & If(m_BodyFormat = OlBodyFormat.olFormatHTML, "text/html", "text/plain") & "; charset=utf-8" & vbCrLf)
+            sb.Append("Content-Transfer-Encoding: 8bit" & vbCrLf & vbCrLf)
+            sb.Append(If(m_BodyFormat = OlBodyFormat.olFormatHTML, m_HTMLBody, m_Body) & vbCrLf)
             Dim attached As New List(Of Attachment)
             For Each objAttachment As Attachment In m_Attachments.Items
                 If m_HTMLBody.IndexOf("cid:" & objAttachment.FileName, StringComparison.OrdinalIgnoreCase) >= 0 Then
@@ -1295,9 +1298,7 @@ Namespace Microsoft.Office.Interop.Outlook
 
         Private Shared Sub AppendPart(ByVal sb As StringBuilder, ByVal contentType As String, ByVal disposition As String, ByVal content As Byte())
             sb.Append("Content-Type: " & contentType & vbCrLf)
-            If disposition IsNot Nothing Then
-                sb.Append("Content-Disposition: " & disposition & vbCrLf)
-            End If
+            sb.Append("Content-Disposition: " & disposition & vbCrLf)
             sb.Append("Content-Transfer-Encoding: base64" & vbCrLf & vbCrLf)
             sb.Append(Convert.ToBase64String(content, Base64FormattingOptions.InsertLineBreaks) & vbCrLf)
         End Sub
