@@ -47,6 +47,21 @@ Public Class BluetoothTests
             Assert.False(oMain.treeLoggers.Nodes("PC").Nodes.ContainsKey("Bluetooth"))
             Assert.False(oMain.mnuLoggerDiscover.Enabled)
             Assert.False(oMain.tsbDiscover.Enabled)
+
+            ' The COM and USB jobs allow discovery again after their dialogs: the scan timer's one
+            ' tick ends in DoDiscovery's own handling (logged in the comms log) and the timer stays off.
+            gobjCommsLog = New cAppLog()
+            gobjCommsLog.Initialize(m_Folder, "Comms")
+            gobjCommsLog.FileName = "TimeStamp"
+            gobjCommsLog.FlaggedOn = True
+            oBluetooth.AllowDiscovery(True)
+            Dim t As Date = Date.Now.AddSeconds(5)
+            Do While oBluetooth.tmrScan.Enabled AndAlso Date.Now < t
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            Loop
+            Assert.False(oBluetooth.tmrScan.Enabled)
+            Assert.Contains("frmBluetooth_DoDiscovery exit", File.ReadAllText(Directory.GetFiles(m_Folder & "Logs/Comms")(0)))
         End Using
     End Sub
 
