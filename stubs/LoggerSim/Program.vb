@@ -5,7 +5,7 @@
 ' the unit's end as <folder>/.sim<n>, and answers on it as the unit. It registers the unit for the
 ' FTDI stand-in (stubs/FTD2XX.vb) in $TMPDIR/powerpackpro-usb/<serial>: description, serial, COM
 ' number, port path and process id, one a line. Stopping it (Ctrl+C, SIGTERM) removes the file and
-' the links.
+' the links. A line "stop" on its input stops the unit logging, as its switch does.
 Imports System.Diagnostics
 Imports System.Threading
 
@@ -121,6 +121,21 @@ Public Module Program
         objReader.IsBackground = True
         objReader.Start()
 
+        Dim objSwitch As New Thread(Sub()
+                                        Do
+                                            Dim strLine As String = Console.ReadLine()
+                                            If strLine Is Nothing Then Exit Do
+                                            If strLine.Trim().ToLowerInvariant() = "stop" AndAlso TypeOf objUnit Is SimSpc Then
+                                                SyncLock m_Lock
+                                                    DirectCast(objUnit, SimSpc).StopLogging()
+                                                End SyncLock
+                                                Console.WriteLine("logging stopped")
+                                            End If
+                                        Loop
+                                    End Sub)
+        objSwitch.IsBackground = True
+        objSwitch.Start()
+
         ' A command left incomplete for a second is dropped (the program timed out on it).
         Dim nLastCount As Integer = 0
         Dim datLastChange As Date = Date.Now
@@ -153,7 +168,8 @@ Public Module Program
         Return 0
     End Function
 
-    ' SIGTERM and SIGHUP through Mono.Posix (present with Mono), so kill removes the registration.
+    ' SIGTERM, SIGHUP and SIGINT through Mono.Posix (present with Mono), so kill and Ctrl+C remove the
+    ' registration.
     Private Sub WatchTerminate()
         Dim objPosix As Reflection.Assembly
         Try
@@ -163,9 +179,11 @@ Public Module Program
         End Try
         Dim tSignal As Type = objPosix.GetType("Mono.Unix.UnixSignal")
         Dim tSignum As Type = objPosix.GetType("Mono.Unix.Native.Signum")
-        Dim arrSignals As Array = Array.CreateInstance(tSignal, 2)
-        arrSignals.SetValue(Activator.CreateInstance(tSignal, [Enum].Parse(tSignum, "SIGTERM")), 0)
-        arrSignals.SetValue(Activator.CreateInstance(tSignal, [Enum].Parse(tSignum, "SIGHUP")), 1)
+        Dim arrNames() As String = {"SIGTERM", "SIGHUP", "SIGINT"}
+        Dim arrSignals As Array = Array.CreateInstance(tSignal, arrNames.Length)
+        For i As Integer = 0 To arrNames.Length - 1
+            arrSignals.SetValue(Activator.CreateInstance(tSignal, [Enum].Parse(tSignum, arrNames(i))), i)
+        Next
         Dim objWaitAny As Reflection.MethodInfo = tSignal.GetMethod("WaitAny", New Type() {arrSignals.GetType()})
         Dim objWatcher As New Thread(Sub()
                                          objWaitAny.Invoke(Nothing, New Object() {arrSignals})
