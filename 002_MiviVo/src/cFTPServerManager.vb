@@ -131,7 +131,7 @@ Public Class cFTPServerManager
         Try
             ' The old file goes to the Recycle Bin before the new one is written from scratch.
             If My.Computer.FileSystem.FileExists(strFile) Then
-                My.Computer.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             End If
 
             l_objStreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
