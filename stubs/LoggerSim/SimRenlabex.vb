@@ -278,7 +278,8 @@ Public Class SimRenlabex
 
     ' The 50-byte status block that cLogger and cSPP read from a file: type, status, start time
     ' (BCD seconds to year), interval seconds and minutes, battery, serial, memory used, clock
-    ' (BCD), weekday and date (BCD); the name at nNameAt (14 characters).
+    ' (BCD), weekday and date (BCD); the name at nNameAt (14 characters). Memory used counts a 64-byte
+    ' header before the readings.
     Private Function StatusBlock(nMemoryUsed As Integer, nNameAt As Integer, sName As String) As Byte()
         Dim arr(49) As Byte
         Dim dNow As Date = UnitNow
@@ -315,7 +316,7 @@ Public Class SimRenlabex
     Private Function MiniFile(values() As Double) As Byte()
         Dim nData As Integer = (values.Length \ 3) * 2
         Dim arr(113 + nData + 1) As Byte
-        StatusBlock(nData, 30, "Site " & m_LoggerSerial).CopyTo(arr, 0)
+        StatusBlock(64 + nData, 30, "Site " & m_LoggerSerial).CopyTo(arr, 0)
         Dim nCount As Integer = 65 + nData
         arr(46) = CByte(nCount Mod 256)
         arr(47) = CByte((nCount \ 256) Mod 256)
@@ -333,7 +334,7 @@ Public Class SimRenlabex
     Private Function PulseFile(values() As Double) As Byte()
         Dim nData As Integer = values.Length * 4
         Dim arr(118 + nData - 1) As Byte
-        StatusBlock(nData, 33, "Pulse " & m_LoggerSerial).CopyTo(arr, 0)
+        StatusBlock(64 + nData, 33, "Pulse " & m_LoggerSerial).CopyTo(arr, 0)
         arr(51) = CByte(nData Mod 256)
         arr(52) = CByte((nData \ 256) Mod 256)
         arr(53) = CByte(nData \ 65536)
