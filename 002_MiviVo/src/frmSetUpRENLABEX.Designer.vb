@@ -481,7 +481,6 @@ Partial Class frmSetUpRENLABEX
         Me.btnNetworks.TabIndex = 55
         Me.btnNetworks.Text = "Pick From List..."
         Me.btnNetworks.UseVisualStyleBackColor = True
-        Me.btnNetworks.Visible = False
         '
         'Label6
         '
