@@ -313,7 +313,7 @@ Partial Public Class frmMDIMain
             If lResult = MsgBoxResult.Ok Then
                 Dim sManager As cFTPServerManager = New cFTPServerManager()
                 sManager.DeleteServer(sServerDescription)
-                Me.treeLoggers.Nodes.Remove(nFTPServer)
+                nFTPServer.Remove()
             End If
             Exit Sub
         End If
