@@ -15,12 +15,15 @@ Public Class FtpTests
     Private ReadOnly m_Surveys As String = Path.Combine(m_Temp, "surveys") & "/"
     Private ReadOnly m_ServerName As String = "Test" & Guid.NewGuid().ToString("N")
     Private ReadOnly m_Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+    Private ReadOnly m_ConfigHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
     Private m_Ftpd As Process
     Private m_Port As Integer
 
     Public Sub New()
         Directory.CreateDirectory(m_Root)
         Directory.CreateDirectory(m_Surveys)
+        ' The data folder (GetDataPath, where FTPServers.txt and the servers' folders go) under Mono.
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(m_Temp, "config"))
         GarviFen.LanguageLibrary.Initialise(m_Temp, New ApplicationStrings(), "English")
         gFileCulture = New Globalization.CultureInfo("en-GB")
         ' The loggers' status dates are day/month/year, read in the current culture.
@@ -33,9 +36,8 @@ Public Class FtpTests
             m_Ftpd.Kill()
             m_Ftpd.WaitForExit(5000)
         End If
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", m_ConfigHome)
         Directory.Delete(m_Temp, True)
-        Dim sFolder As String = GetDataPath() & "FTP\" & m_ServerName
-        If My.Computer.FileSystem.DirectoryExists(sFolder) Then My.Computer.FileSystem.DeleteDirectory(sFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
     End Sub
 
     ' Starts vsftpd on a free port of 127.0.0.1, serving m_Root to the user renlabex.
@@ -127,6 +129,38 @@ Public Class FtpTests
         oSurvey.SurveyName = "Known"
         Return oSurvey
     End Function
+
+    ''' <summary>
+    ''' New, Edit and Delete of FTP > New FTPServer and the server's menu, as frmMDIMain calls the
+    ''' manager: each rewrites FTPServers.txt, and a new manager reads it back.
+    ''' </summary>
+    <Fact>
+    Public Sub ServersAreKeptInFTPServersTxt()
+        Dim oManager As New cFTPServerManager
+        Dim oServer As New cFTPServer("Local")
+        oServer.URL = "127.0.0.1:2121"
+        oServer.UserName = "renlabex"
+        oServer.Password = "secret"
+        oServer.FileRetentionDays = 30
+        oServer.SynchOnStartup = True
+        Assert.Equal(1, oManager.AddServer(oServer))
+
+        Dim oRead As cFTPServer = New cFTPServerManager().GetServer("Local")
+        Assert.Equal("127.0.0.1:2121", oRead.URL)
+        Assert.Equal("secret", oRead.Password)
+        Assert.True(oRead.SynchOnStartup)
+
+        oRead.ServerName = "Unit"
+        oRead.FileCleanupOn = True
+        oManager = New cFTPServerManager
+        Assert.True(oManager.UpdateServer("Local", oRead))
+        Assert.True(New cFTPServerManager().GetServer("Unit").FileCleanupOn)
+
+        oManager.DeleteServer("Unit")
+        oManager = New cFTPServerManager
+        Assert.Equal(1, oManager.ServerCount())
+        Assert.Null(oManager.GetServer("Unit"))
+    End Sub
 
     <Fact>
     Public Sub TestConnectionSucceedsAndNamesTheCauseOfAFailure()
