@@ -16,7 +16,9 @@ Public Class FtpTests
     Private ReadOnly m_ServerName As String = "Test" & Guid.NewGuid().ToString("N")
     Private ReadOnly m_Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
     Private ReadOnly m_ConfigHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+    Private ReadOnly m_OldFolder As String = Environment.CurrentDirectory
     Private m_Ftpd As Process
+    Private m_Unit As Process
     Private m_Port As Integer
 
     Public Sub New()
@@ -32,6 +34,11 @@ Public Class FtpTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Threading.Thread.CurrentThread.CurrentCulture = m_Culture
+        Environment.CurrentDirectory = m_OldFolder
+        If m_Unit IsNot Nothing AndAlso Not m_Unit.HasExited Then
+            Process.Start("kill", m_Unit.Id.ToString()).WaitForExit()
+            If Not m_Unit.WaitForExit(5000) Then m_Unit.Kill()
+        End If
         If m_Ftpd IsNot Nothing AndAlso Not m_Ftpd.HasExited Then
             m_Ftpd.Kill()
             m_Ftpd.WaitForExit(5000)
@@ -66,6 +73,25 @@ Public Class FtpTests
             End Try
         Loop
     End Sub
+
+    ' Starts a simulated RENLABEX (stubs/LoggerSim) on COM<n> of the temp folder, which becomes the
+    ' working folder, since cRENLABEX opens "COM" & n.
+    Private Function StartUnit(nCOM As Integer) As cRENLABEX
+        Dim sExe As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(FtpTests).Assembly.CodeBase).LocalPath), "LoggerSim.exe")
+        Dim oInfo As New ProcessStartInfo("mono", String.Format("""{0}"" renlabex {1} 100123 --dir ""{2}""", sExe, nCOM, m_Temp))
+        oInfo.UseShellExecute = False
+        oInfo.RedirectStandardOutput = True
+        oInfo.EnvironmentVariables("TMPDIR") = m_Temp
+        m_Unit = Process.Start(oInfo)
+        ' It writes one line once its port is up.
+        Dim tLine As Threading.Tasks.Task(Of String) = m_Unit.StandardOutput.ReadLineAsync()
+        Assert.True(tLine.Wait(10000) AndAlso tLine.Result IsNot Nothing, "The simulated RENLABEX did not start.")
+        Environment.CurrentDirectory = m_Temp
+        gobjCommsLog = New cAppLog()
+        Dim oUnit As New cRENLABEX()
+        oUnit.SetCOMPortNumber(nCOM)
+        Return oUnit
+    End Function
 
     Private Function NewServer(Optional sPassword As String = "secret") As cFTPServer
         Dim oServer As New cFTPServer(m_ServerName)
@@ -280,6 +306,53 @@ Public Class FtpTests
         Assert.Equal("Site A", oRequested.LoggerName)
         Assert.Equal(CInt(LoggerDownloadMode.FTPSite), oRequested.DownloadMode)
         Assert.True(File.Exists(LocalFolder("Processed\100123_0001_261201120000_1.dat")))
+    End Sub
+
+    ''' <summary>
+    ''' J31, as frmSetUpRENLABEX's Set and frmStatusRENLABEX do: the schedule written to the unit
+    ''' comes back in its status, with its clock, modem and connected logger.
+    ''' </summary>
+    <Fact>
+    Public Sub RenlabexKeepsItsScheduleAndReportsItsStatus()
+        Dim oUnit As cRENLABEX = StartUnit(97)
+
+        Assert.True(oUnit.WriteDataCollectionSettings(30, 14, 3, 7))
+        Assert.True(oUnit.ReadStatus(1))
+
+        Assert.Equal("100123", oUnit.SerialNumber)
+        Assert.Equal(30, oUnit.CollectionStartMinute)
+        Assert.Equal(14, oUnit.CollectionStartHour)
+        Assert.Equal(3, oUnit.CollectionStartDayDate)
+        Assert.Equal(7, oUnit.CollectionInterval)
+        Assert.Equal(Date.Today.AddHours(14).AddMinutes(30), oUnit.NextLoggingTime)
+        Assert.Equal(CByte(E_LOGGERTYPE.SPC_MINI), oUnit.ConnectedLoggerType)
+        Assert.Equal(New ApplicationStrings().RENLABEXCodeNoStatus, oUnit.ModemStatusCodeText)
+        Assert.InRange(CInt(oUnit.ModemSignalStrength), 10, 31)
+        Assert.InRange((oUnit.LoggerDate - Date.Now).TotalSeconds, -5, 5)
+    End Sub
+
+    ''' <summary>
+    ''' J31: the internet settings written to the unit read back, and the FTP server they name is
+    ''' found among the program's servers by host and user.
+    ''' </summary>
+    <Fact>
+    Public Sub RenlabexKeepsItsInternetSettings()
+        Dim oServer As New cFTPServer("Local")
+        oServer.URL = "127.0.0.1:2121"
+        oServer.UserName = "renlabex"
+        Call New cFTPServerManager().AddServer(oServer)
+        Dim oUnit As cRENLABEX = StartUnit(98)
+
+        Assert.True(oUnit.WriteInternetSettings("mobile.o2.co.uk", "web", "pass", "127.0.0.1", "/data", "renlabex", "secret"))
+        Assert.True(oUnit.ReadInternetSettings(1))
+
+        Assert.Equal("mobile.o2.co.uk", oUnit.NetworkAPN)
+        Assert.Equal("web", oUnit.NetworkUsername)
+        Assert.Equal("pass", oUnit.NetworkPassword)
+        Assert.Equal("127.0.0.1", oUnit.FTPServer.URL)
+        Assert.Equal("/data", oUnit.FTPServer.Directory)
+        Assert.Equal("secret", oUnit.FTPServer.Password)
+        Assert.Equal("Local", oUnit.FTPServer.ServerName)
     End Sub
 
     <Fact>
