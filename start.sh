@@ -8,7 +8,7 @@ cd "$(dirname "$0")"
 dotnet build PowerPackPro.slnx -v q -nologo >/dev/null
 bin=$PWD/002_MiviVo/src/bin/Debug/net48
 mkdir -p "/opt/Common Files/Velravel/PowerPackPro/Surveys"
-cp -rn "$bin/Surveys/Samples" "/opt/Common Files/Velravel/PowerPackPro/Surveys/"
+cp -r "$bin/Surveys/Samples" "/opt/Common Files/Velravel/PowerPackPro/Surveys/"
 mono stubs/OfficeSetup/bin/Debug/net48/OfficeSetup.exe
 pgrep -x cupsd >/dev/null || { cupsd; sleep 2; }
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
