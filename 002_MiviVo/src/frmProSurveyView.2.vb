@@ -184,6 +184,8 @@ Partial Public Class frmProSurveyView
         C1FlexStatistics.Font = f
         dgvData.Font = f
         dgvSummary.Font = f
+        ' Mono's DataGridView regenerates bound columns when its handle is made, so it is made now.
+        dgvData.Handle.ToInt64()
 
         m_ChartManager = New cProChartManager
         m_ChartManager.Chart = Chart1
