@@ -210,6 +210,11 @@ Public Class ProSurveyViewTests
     Public Sub ZoomRecomputesStatisticsCostsAndDataAndZoomOutRestoresThem()
         Dim frm As frmProSurveyView = OpenView(WriteSurvey())
         WaitForWorkers()
+        ' The data tab, once shown, keeps the view's captions and hidden columns.
+        frm.TabControl.SelectedIndex = 2
+        Application.DoEvents()
+        Assert.Equal(New ApplicationStrings().ProSurveyDateTime, frm.dgvData.Columns("DateTime").HeaderText)
+        Assert.False(frm.dgvData.Columns("TariffItem").Visible)
         Assert.Equal("6", frm.C1FlexStatistics(5, 1))
         Assert.Equal(20.0, CDbl(frm.C1FlexStatistics(12, "Current1")), 4)
 
