@@ -181,13 +181,14 @@ Public Class ProSurveyViewTests
         oCloser.Start()
         MiviVo.My.MySettings.Default.ShowIntegratedValuesDialog = True
         Try
-            ' Energy (1) is drawn at the start; the others follow in the trace box's order.
+            ' Series per trace in the trace box's order: three phase currents, voltage with three
+            ' currents, power with PF, one band of the tariff for cost, one series otherwise.
             Dim aSeries As Integer() = {3, 1, 1, 1, 1, 1, 4, 2, 1, 1, 1}
             For i As Integer = 0 To 10
                 frm.cboGraphTrace.SelectedIndex = i
                 Application.DoEvents()
                 Assert.Equal(aSeries(i), frm.Chart1.Series.Count)
-                ' Every series but cost's band series plots the readings after the first.
+                ' Each trace plots the readings after the first.
                 Assert.Equal(5, frm.Chart1.Series(0).Points.Count)
             Next
         Finally
@@ -205,7 +206,7 @@ Public Class ProSurveyViewTests
     End Sub
 
     ''' <summary>J16, J17, J21: zooming in filters the data tab and recomputes the statistics and
-    ''' the selection's costs (Worker3); zooming out restores the whole survey.</summary>
+    ''' the selection's costs (Worker3); zooming out widens them to the chart's whole time axis.</summary>
     <Fact>
     Public Sub ZoomRecomputesStatisticsCostsAndDataAndZoomOutRestoresThem()
         Dim frm As frmProSurveyView = OpenView(WriteSurvey())
