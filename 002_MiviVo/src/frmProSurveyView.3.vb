@@ -323,13 +323,13 @@ Partial Public Class frmProSurveyView
 
             ' Typing these cells as Single makes the grid reject non-numeric entries before
             ' GetSurvey converts them.
-            dgvSummary.Rows(10).Cells(1).ValueType = System.Type.GetType("Single")
-            dgvSummary.Rows(11).Cells(1).ValueType = System.Type.GetType("Single")
+            dgvSummary.Rows(10).Cells(1).ValueType = System.Type.GetType("System.Single")
+            dgvSummary.Rows(11).Cells(1).ValueType = System.Type.GetType("System.Single")
             ' The phase-rotation cell is replaced with a combo limited to 1, 2 or 3.
             dgvSummary.Rows(12).Cells(1) = mdgvCombo
-            dgvSummary.Rows(13).Cells(1).ValueType = System.Type.GetType("Single")
-            dgvSummary.Rows(14).Cells(1).ValueType = System.Type.GetType("Single")
-            dgvSummary.Rows(15).Cells(1).ValueType = System.Type.GetType("Single")
+            dgvSummary.Rows(13).Cells(1).ValueType = System.Type.GetType("System.Single")
+            dgvSummary.Rows(14).Cells(1).ValueType = System.Type.GetType("System.Single")
+            dgvSummary.Rows(15).Cells(1).ValueType = System.Type.GetType("System.Single")
 
             objFont = New System.Drawing.Font(dgvSummary.Font, FontStyle.Bold)
             .Columns(0).DefaultCellStyle.Font = objFont
