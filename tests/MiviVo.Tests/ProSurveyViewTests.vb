@@ -329,14 +329,24 @@ Public Class ProSurveyViewTests
         Assert.Equal(oSaved.LowCostAlarm, CDbl(frm.txtLowAlarm.Text), 3)
     End Sub
 
-    ''' <summary>J20: the summary's edits come back through GetSurvey: the supply type as
-    ''' EnumSupplyTypes, and a phase 1 current multiplier that scales phase 1 once loaded again.</summary>
+    ''' <summary>J20: the summary's typed edits are marked and come back through GetSurvey: the
+    ''' supply type as EnumSupplyTypes, and a phase 1 current multiplier that scales phase 1 once
+    ''' loaded again.</summary>
     <Fact>
     Public Sub SummaryEditsComeBackThroughGetSurveyAndChangeTheComputedValues()
         Dim frm As frmProSurveyView = OpenView(WriteSurvey())
-        frm.dgvSummary.Rows(1).Cells(1).Value = "Workshop board"
-        frm.dgvSummary.Rows(13).Cells(1).Value = 2.0F
-        frm.dgvSummary.Rows(16).Cells(1).Value = "CT ratio doubled"
+        frm.TabControl.SelectedIndex = 1
+        Application.DoEvents()
+        Assert.False(frm.SurveyEdited())
+        ' Each cell typed into as the user does: edit, type, leave the cell.
+        For Each oEdit In {Tuple.Create(1, "Workshop board"), Tuple.Create(13, "2"), Tuple.Create(16, "CT ratio doubled")}
+            frm.dgvSummary.CurrentCell = frm.dgvSummary.Rows(oEdit.Item1).Cells(1)
+            Assert.True(frm.dgvSummary.BeginEdit(True))
+            frm.dgvSummary.EditingControl.Text = oEdit.Item2
+            Assert.True(frm.dgvSummary.EndEdit())
+            Assert.Equal(Drawing.Color.Red, frm.dgvSummary.Rows(oEdit.Item1).Cells(1).Style.ForeColor)
+        Next
+        Assert.True(frm.SurveyEdited())
 
         Dim oSurvey As cProSurvey = frm.GetSurvey()
         Assert.Equal(CInt(EnumSupplyTypes.eThreePhase), CInt(oSurvey.SurveySupplyType))
