@@ -1468,6 +1468,7 @@ Friend Class cProData
             mdatStartDate = sDate
             mdatEndDate = eDate
             mnIntervalSecs = nError
+            mnAggregateSecs = nError
         End If
 
         ' The views are rebuilt on the current table because mdtData may have been replaced. Any
