@@ -417,6 +417,7 @@ Public Class ProSurveyViewTests
         Dim oData As cProData = Load(WriteSurvey(), 1800)
         Assert.Equal(2, oData.Count)
         Assert.Equal(1800, oData.IntervalSecs)
+        Assert.Equal(1800, oData.AggregationSecs)
         Dim oRow As DataRow = oData.DataTable.Rows(0)
         Assert.Equal(#3/4/2024 12:30:00 AM#, CDate(oRow("DateTime")))
         Assert.Equal(m_Energy(0) + m_Energy(1) + m_Energy(2), CDbl(oRow("Energy")), 4)
