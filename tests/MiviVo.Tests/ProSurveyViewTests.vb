@@ -181,13 +181,14 @@ Public Class ProSurveyViewTests
         oCloser.Start()
         MiviVo.My.MySettings.Default.ShowIntegratedValuesDialog = True
         Try
-            ' Energy (1) is drawn at the start; the others follow in the trace box's order.
+            ' Series per trace in the trace box's order: three phase currents, voltage with three
+            ' currents, power with PF, one band of the tariff for cost, one series otherwise.
             Dim aSeries As Integer() = {3, 1, 1, 1, 1, 1, 4, 2, 1, 1, 1}
             For i As Integer = 0 To 10
                 frm.cboGraphTrace.SelectedIndex = i
                 Application.DoEvents()
                 Assert.Equal(aSeries(i), frm.Chart1.Series.Count)
-                ' Every series but cost's band series plots the readings after the first.
+                ' Each trace plots the readings after the first.
                 Assert.Equal(5, frm.Chart1.Series(0).Points.Count)
             Next
         Finally
@@ -205,11 +206,16 @@ Public Class ProSurveyViewTests
     End Sub
 
     ''' <summary>J16, J17, J21: zooming in filters the data tab and recomputes the statistics and
-    ''' the selection's costs (Worker3); zooming out restores the whole survey.</summary>
+    ''' the selection's costs (Worker3); zooming out widens them to the chart's whole time axis.</summary>
     <Fact>
     Public Sub ZoomRecomputesStatisticsCostsAndDataAndZoomOutRestoresThem()
         Dim frm As frmProSurveyView = OpenView(WriteSurvey())
         WaitForWorkers()
+        ' The data tab, once shown, keeps the view's captions and hidden columns.
+        frm.TabControl.SelectedIndex = 2
+        Application.DoEvents()
+        Assert.Equal(New ApplicationStrings().ProSurveyDateTime, frm.dgvData.Columns("DateTime").HeaderText)
+        Assert.False(frm.dgvData.Columns("TariffItem").Visible)
         Assert.Equal("6", frm.C1FlexStatistics(5, 1))
         Assert.Equal(20.0, CDbl(frm.C1FlexStatistics(12, "Current1")), 4)
 
@@ -323,14 +329,24 @@ Public Class ProSurveyViewTests
         Assert.Equal(oSaved.LowCostAlarm, CDbl(frm.txtLowAlarm.Text), 3)
     End Sub
 
-    ''' <summary>J20: the summary's edits come back through GetSurvey: the supply type as
-    ''' EnumSupplyTypes, and a phase 1 current multiplier that scales phase 1 once loaded again.</summary>
+    ''' <summary>J20: the summary's typed edits are marked and come back through GetSurvey: the
+    ''' supply type as EnumSupplyTypes, and a phase 1 current multiplier that scales phase 1 once
+    ''' loaded again.</summary>
     <Fact>
     Public Sub SummaryEditsComeBackThroughGetSurveyAndChangeTheComputedValues()
         Dim frm As frmProSurveyView = OpenView(WriteSurvey())
-        frm.dgvSummary.Rows(1).Cells(1).Value = "Workshop board"
-        frm.dgvSummary.Rows(13).Cells(1).Value = 2.0F
-        frm.dgvSummary.Rows(16).Cells(1).Value = "CT ratio doubled"
+        frm.TabControl.SelectedIndex = 1
+        Application.DoEvents()
+        Assert.False(frm.SurveyEdited())
+        ' Each cell typed into as the user does: edit, type, leave the cell.
+        For Each oEdit In {Tuple.Create(1, "Workshop board"), Tuple.Create(13, "2"), Tuple.Create(16, "CT ratio doubled")}
+            frm.dgvSummary.CurrentCell = frm.dgvSummary.Rows(oEdit.Item1).Cells(1)
+            Assert.True(frm.dgvSummary.BeginEdit(True))
+            frm.dgvSummary.EditingControl.Text = oEdit.Item2
+            Assert.True(frm.dgvSummary.EndEdit())
+            Assert.Equal(Drawing.Color.Red, frm.dgvSummary.Rows(oEdit.Item1).Cells(1).Style.ForeColor)
+        Next
+        Assert.True(frm.SurveyEdited())
 
         Dim oSurvey As cProSurvey = frm.GetSurvey()
         Assert.Equal(CInt(EnumSupplyTypes.eThreePhase), CInt(oSurvey.SurveySupplyType))
@@ -401,6 +417,7 @@ Public Class ProSurveyViewTests
         Dim oData As cProData = Load(WriteSurvey(), 1800)
         Assert.Equal(2, oData.Count)
         Assert.Equal(1800, oData.IntervalSecs)
+        Assert.Equal(1800, oData.AggregationSecs)
         Dim oRow As DataRow = oData.DataTable.Rows(0)
         Assert.Equal(#3/4/2024 12:30:00 AM#, CDate(oRow("DateTime")))
         Assert.Equal(m_Energy(0) + m_Energy(1) + m_Energy(2), CDbl(oRow("Energy")), 4)
