@@ -242,7 +242,7 @@ Partial Public Class frmMDIMain
                         Catch ex As System.Exception
                         End Try
                         ' Release the Outlook object.
-                        While (System.Runtime.InteropServices.Marshal.ReleaseComObject(objOMail) > 0)
+                        While (System.Runtime.InteropServices.Marshal.IsComObject(objOMail) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(objOMail) > 0)
                             ' Release the object variable.
                             objOMail = Nothing
                         End While
@@ -295,6 +295,10 @@ Partial Public Class frmMDIMain
 
     Public Sub mnuFileOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileOpen.Click, tsbOpen.Click, lstSurveys.DoubleClick
         OpenSurvey(Nothing)
+    End Sub
+
+    Private Sub mnuFileExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileExit.Click
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -391,10 +395,10 @@ Partial Public Class frmMDIMain
                     If My.Computer.FileSystem.FileExists(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".xml") Then
                         ' OnlyErrorDialogs shows no progress UI but still reports errors.
                         ' DeletePermanently bypasses the Recycle Bin.
-                        My.Computer.FileSystem.DeleteFile(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".xml", Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                        Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".xml", Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                     End If
                     If My.Computer.FileSystem.FileExists(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".csv") Then
-                        My.Computer.FileSystem.DeleteFile(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".csv", Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                        Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(GetCurrentSurveyFolderPath() & objSurveyDescription.FileName & ".csv", Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                     End If
                     ' No selection change happens between the check and this line, so
                     ' SelectedIndex still points at the deleted survey.
@@ -516,6 +520,8 @@ Partial Public Class frmMDIMain
         My.Settings.Item("OptionInitialChartView") = CInt(mobjOptions.ChartStartView)
         My.Settings.Item("OptionDataIntervalSecs") = mobjOptions.DataAggregationSecs
         My.Settings.Item("ScanAtStartUp") = mobjOptions.StartupScan
+        My.Settings.Item("StartupLogging") = mobjOptions.StartupLogging
+        My.Settings.Item("CommsLogging") = mobjOptions.CommsLogging
         My.Settings.Item("NameFileAsSurvey") = mobjOptions.NameFileAsSurvey
         My.Settings.Item("Language") = mobjOptions.Language
         ' Don't save main form if it's minimized
