@@ -606,8 +606,8 @@ Public Class frmSurveyView
             ' with SurveyViewThreePhase.
             dgvSummary.Rows(9).Cells(1) = mdgvCombo
 
-            dgvSummary.Rows(10).Cells(1).ValueType = Type.GetType("Single")
-            dgvSummary.Rows(11).Cells(1).ValueType = Type.GetType("Single")
+            dgvSummary.Rows(10).Cells(1).ValueType = Type.GetType("System.Single")
+            dgvSummary.Rows(11).Cells(1).ValueType = Type.GetType("System.Single")
 
             boldFont = New Font(dgvSummary.Font, FontStyle.Bold)
             .Columns(0).DefaultCellStyle.Font = boldFont

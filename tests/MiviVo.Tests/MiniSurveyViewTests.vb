@@ -187,6 +187,33 @@ Public Class MiniSurveyViewTests
         End Try
     End Sub
 
+    ''' <summary>J20: cells typed into on the Summary tab turn red, so the survey counts as edited, and
+    ''' GetSurvey carries the typed voltage and location.</summary>
+    <Fact>
+    Public Sub SummaryEditsAreMarkedAndComeBackThroughGetSurvey()
+        Dim oTariffs As cTariffs = HandMini.Tariffs()
+        Dim oView As frmSurveyView = HandMini.ShowView(m_Survey.Open(oTariffs), oTariffs)
+        Try
+            oView.TabControl.SelectedIndex = 1
+            Application.DoEvents()
+            Assert.False(oView.SurveyEdited())
+            For Each oEdit In {Tuple.Create(1, "Workshop DB3"), Tuple.Create(10, "240")}
+                oView.dgvSummary.CurrentCell = oView.dgvSummary.Rows(oEdit.Item1).Cells(1)
+                Assert.True(oView.dgvSummary.BeginEdit(True))
+                oView.dgvSummary.EditingControl.Text = oEdit.Item2
+                Assert.True(oView.dgvSummary.EndEdit())
+                Assert.Equal(Drawing.Color.Red, oView.dgvSummary.Rows(oEdit.Item1).Cells(1).Style.ForeColor)
+            Next
+            Assert.True(oView.SurveyEdited())
+
+            Dim oSurvey As cSurvey = oView.GetSurvey()
+            Assert.Equal(240.0F, oSurvey.Voltage)
+            Assert.Equal("Workshop DB3", oSurvey.SurveyLocation)
+        Finally
+            oView.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>J18/J4: File > Delete on the Costs tab takes the selected tariff out of the view's list,
     ''' and the Costs tab shows the first tariff left.</summary>
     <Fact>
