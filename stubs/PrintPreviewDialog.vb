@@ -3,8 +3,9 @@
 ' This dialog is the same dialog with that button printing the previewed document. It is declared
 ' in the program's root namespace MiviVo, so the program's "New PrintPreviewDialog" finds it before
 ' the imported System.Windows.Forms one; the grid stand-in's preview uses it too. A base dialog
-' without Mono's ToolBar (.NET's has a working ToolStrip) gets nothing added. The grid and chart
-' stand-ins print through its PrintPages as well, for the text placement told of there.
+' without Mono's ToolBar (.NET's has a working ToolStrip) gets nothing added. PicturePrintController,
+' below, stands in for the printing itself where Mono's misplaces text; the grid and chart
+' stand-ins and cDataGridViewPrinter print through it.
 Imports System.Drawing.Printing
 
 Namespace MiviVo
@@ -27,69 +28,76 @@ Namespace MiviVo
             End If
         End Sub
 
-        ' Mono's printer graphics place text in points where lines and pictures are placed in
-        ' hundredths of an inch, so text drawn straight on the printer lands out of place. The pages
-        ' are drawn as pictures instead (200 dpi) and the pictures are printed, each filling its
-        ' page. The preview's own controller, which Mono leaves on the
-        ' document, is put back.
+        ' The pages go to the printer through a PicturePrintController; the preview's own controller,
+        ' which Mono leaves on the document, is put back.
         Friend Shared Sub PrintPages(doc As PrintDocument)
             Dim preview As PrintController = doc.PrintController
-            Dim pages As New PageImages()
-            doc.PrintController = pages
+            doc.PrintController = New PicturePrintController()
             Try
                 doc.Print()
             Finally
                 doc.PrintController = preview
             End Try
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Mono's printer graphics place text in points where lines and pictures are placed in hundredths
+    ''' of an inch, so text drawn straight on the printer lands out of place or off the page. This
+    ''' controller draws the pages on pictures (200 dpi) instead, and when the document ends it prints
+    ''' the pictures on the document's printer, each filling its page. Mono clips the first landscape
+    ''' page and turns the later ones, so landscape pages go out as they come from a printer: portrait
+    ''' sheets, the page turned.
+    ''' </summary>
+    Public Class PicturePrintController
+        Inherits PrintController
+
+        Private ReadOnly m_Pages As New List(Of Bitmap)
+        Private m_Graphics As Graphics
+
+        Public Overrides Function OnStartPage(document As PrintDocument, e As PrintPageEventArgs) As Graphics
+            ' The paper's size, turned for landscape (Mono's PageBounds stays portrait).
+            Dim size As Size = New Size(e.PageSettings.PaperSize.Width, e.PageSettings.PaperSize.Height)
+            If e.PageSettings.Landscape Then size = New Size(size.Height, size.Width)
+            Dim page As New Bitmap(size.Width * 2, size.Height * 2)
+            page.SetResolution(200, 200)
+            m_Pages.Add(page)
+            m_Graphics = Graphics.FromImage(page)
+            m_Graphics.Clear(Color.White)
+            m_Graphics.ScaleTransform(2, 2)
+            Return m_Graphics
+        End Function
+
+        Public Overrides Sub OnEndPage(document As PrintDocument, e As PrintPageEventArgs)
+            m_Graphics.Dispose()
+        End Sub
+
+        Public Overrides Sub OnEndPrint(document As PrintDocument, e As PrintEventArgs)
+            If m_Pages.Count = 0 Then Return
             Using printer As New PrintDocument()
-                printer.DocumentName = doc.DocumentName
-                printer.PrinterSettings = doc.PrinterSettings
-                printer.DefaultPageSettings = CType(doc.DefaultPageSettings.Clone(), PageSettings)
+                printer.DocumentName = document.DocumentName
+                printer.PrinterSettings = document.PrinterSettings
+                printer.DefaultPageSettings = CType(document.DefaultPageSettings.Clone(), PageSettings)
                 If printer.DefaultPageSettings.Landscape Then
-                    ' Mono clips the first landscape page and turns the later ones, so landscape
-                    ' pages go out as they come from a printer: portrait sheets, the page turned.
                     printer.DefaultPageSettings.Landscape = False
-                    For Each page As Bitmap In pages.Pages
+                    For Each page As Bitmap In m_Pages
                         page.RotateFlip(RotateFlipType.Rotate270FlipNone)
                     Next
                 End If
                 printer.PrintController = New StandardPrintController()
                 Dim n As Integer = 0
-                AddHandler printer.PrintPage, Sub(s, e)
-                                                  e.Graphics.DrawImage(pages.Pages(n), e.PageBounds)
+                AddHandler printer.PrintPage, Sub(s, pe)
+                                                  pe.Graphics.DrawImage(m_Pages(n), pe.PageBounds)
                                                   n += 1
-                                                  e.HasMorePages = n < pages.Pages.Count
+                                                  pe.HasMorePages = n < m_Pages.Count
                                               End Sub
                 printer.Print()
             End Using
-            For Each page As Bitmap In pages.Pages
+            For Each page As Bitmap In m_Pages
                 page.Dispose()
             Next
+            m_Pages.Clear()
         End Sub
-
-        Private Class PageImages
-            Inherits PrintController
-
-            Public ReadOnly Pages As New List(Of Bitmap)
-            Private m_Graphics As Graphics
-
-            Public Overrides Function OnStartPage(document As PrintDocument, e As PrintPageEventArgs) As Graphics
-                ' The paper's size, turned for landscape (Mono's PageBounds stays portrait).
-                Dim size As Size = New Size(e.PageSettings.PaperSize.Width, e.PageSettings.PaperSize.Height)
-                If e.PageSettings.Landscape Then size = New Size(size.Height, size.Width)
-                Dim page As New Bitmap(size.Width * 2, size.Height * 2)
-                page.SetResolution(200, 200)
-                Pages.Add(page)
-                m_Graphics = Graphics.FromImage(page)
-                m_Graphics.Clear(Color.White)
-                m_Graphics.ScaleTransform(2, 2)
-                Return m_Graphics
-            End Function
-
-            Public Overrides Sub OnEndPage(document As PrintDocument, e As PrintPageEventArgs)
-                m_Graphics.Dispose()
-            End Sub
-        End Class
     End Class
 
 End Namespace
