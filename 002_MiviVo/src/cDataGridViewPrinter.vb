@@ -28,6 +28,8 @@ Public Class cDataGridViewPrinter
 
     Public Sub SetPrintDocument(ByVal objPrintDoc As System.Drawing.Printing.PrintDocument)
         m_PrintDocument = objPrintDoc
+        ' Mono's printer graphics misplace text (see the stand-in), so the pages print as pictures.
+        m_PrintDocument.PrintController = New PicturePrintController()
     End Sub
 
     Private Sub m_PrintDocument_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles m_PrintDocument.BeginPrint
