@@ -618,7 +618,8 @@ Namespace C1.Win.C1FlexGrid
             Return sf
         End Function
 
-        Private Sub DrawCell(g As Graphics, r As Integer, c As Integer, rect As Rectangle, showSelection As Boolean)
+        ' textWidth, when wider than the cell, lets the text spill over the empty cells to its right.
+        Private Sub DrawCell(g As Graphics, r As Integer, c As Integer, rect As Rectangle, showSelection As Boolean, Optional textWidth As Integer = 0)
             Dim st As CellStyle = EffectiveStyle(r, c)
             Dim fixedCell As Boolean = r < Rows.Fixed OrElse c < Cols.Fixed
             Dim back As Color = st.BackColor, fore As Color = st.ForeColor
@@ -637,7 +638,8 @@ Namespace C1.Win.C1FlexGrid
             Dim value As Object = Rows.List(r).Data(c)
             If align = 0 AndAlso value IsNot Nothing AndAlso Not TypeOf value Is String AndAlso IsNumeric(value) Then align = TextAlignEnum.RightCenter
             Using sf As StringFormat = MakeFormat(align, st.WordWrap, 0), fb As New SolidBrush(fore)
-                g.DrawString(GetText(r, c), st.Font, fb, RectangleF.op_Implicit(Rectangle.Inflate(rect, -2, 0)), sf)
+                Dim textRect As New Rectangle(rect.X, rect.Y, Math.Max(rect.Width, textWidth), rect.Height)
+                g.DrawString(GetText(r, c), st.Font, fb, RectangleF.op_Implicit(Rectangle.Inflate(textRect, -2, 0)), sf)
             End Using
             Using pen As New Pen(If(fixedCell, SystemColors.ControlDark, SystemColors.ControlLight))
                 If st.Border.Direction <> BorderDirEnum.Vertical Then g.DrawLine(pen, rect.Left, rect.Bottom - 1, rect.Right - 1, rect.Bottom - 1)
@@ -738,8 +740,18 @@ Namespace C1.Win.C1FlexGrid
             End Using
             Dim shown As List(Of Integer()) = CellLayout(False, area.Width, True)
             For Each r As Integer() In CellLayout(True, area.Height, True)
-                For Each c As Integer() In shown
-                    DrawCell(e.Graphics, r(0), c(0), New Rectangle(c(1), r(1), c(2), r(2)), True)
+                ' Right to left, so that with AllowMerging Spill a left-aligned text is drawn over the
+                ' empty cells after it once they are painted.
+                Dim spill As Integer = 0
+                For k As Integer = shown.Count - 1 To 0 Step -1
+                    Dim c As Integer() = shown(k)
+                    Dim text As String = GetText(r(0), c(0))
+                    Dim width As Integer = c(2)
+                    Dim align As TextAlignEnum = EffectiveStyle(r(0), c(0)).TextAlign
+                    If AllowMerging = AllowMergingEnum.Spill AndAlso text <> "" AndAlso r(0) >= Rows.Fixed AndAlso
+                       (align = TextAlignEnum.LeftCenter OrElse (align = 0 AndAlso TypeOf Rows.List(r(0)).Data(c(0)) Is String)) Then width += spill
+                    DrawCell(e.Graphics, r(0), c(0), New Rectangle(c(1), r(1), c(2), r(2)), True, width)
+                    spill = If(text = "", spill + c(2), 0)
                 Next
             Next
             MyBase.OnPaint(e)
