@@ -54,7 +54,7 @@ Public Class cSurveyManager
         Try
             If My.Computer.FileSystem.FileExists(sFile) Then
                 Dim sLine As String
-                Dim oFile As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(sFile, System.Text.Encoding.ASCII)
+                Using oFile As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(sFile, System.Text.Encoding.ASCII)
 
                 'read the heading line
                 sLine = oFile.ReadLine()
@@ -72,8 +72,7 @@ Public Class cSurveyManager
                     ' CBool reads the "True"/"False" text that Save writes with CStr.
                     m_Folders(nCounter - 1).IsDefault = CBool(Folders(2))
                 End While
-                oFile.Close()
-                oFile.Dispose()
+                End Using
 
                 Return True
             End If
