@@ -1,0 +1,270 @@
+Imports System.Windows.Forms
+Imports GarviFen
+
+''' <summary>
+''' The main window's own jobs (J1, J2, J4's sample protection, J11-J14), run on a data folder of
+''' its own: XDG_CONFIG_HOME points the per-user application data folder (modMain.GetDataPath) and
+''' XDG_DATA_HOME the settings file into a temporary folder.
+''' </summary>
+Public Class MainWindowTests
+    Implements IDisposable
+
+    Private ReadOnly m_Root As String = Path.Combine(Path.GetTempPath(), "main-" & Guid.NewGuid().ToString("N")) & "/"
+
+    Public Sub New()
+        Directory.CreateDirectory(m_Root & "Languages")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", m_Root & "config")
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", m_Root & "data")
+        gFileCulture = New Globalization.CultureInfo("en-GB")
+        LanguageLibrary.Initialise(m_Root & "Languages", New ApplicationStrings(), "English")
+        gobjStartLog = New cAppLog()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' Closing the default instance leaves the next test a new main window.
+        MiviVo.My.MyProject.Forms.frmMDIMain = Nothing
+        Directory.Delete(m_Root, True)
+    End Sub
+
+    ''' <summary>Answers the next modal dialog of the given kind from a timer, which ticks inside
+    ''' the dialog's own message loop; the dialog is closed even if the answer fails.</summary>
+    Private Shared Sub AnswerNextDialog(isIt As Func(Of Form, Boolean), answer As Action(Of Form))
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If f.Visible AndAlso f.Modal AndAlso isIt(f) Then
+                        tmr.Stop()
+                        tmr.Dispose()
+                        Try
+                            answer(f)
+                        Finally
+                            If f.DialogResult = DialogResult.None Then f.DialogResult = DialogResult.Cancel
+                        End Try
+                        Exit For
+                    End If
+                Next
+            End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>Shows the main window as the program starts it (My.Forms' instance, which other
+    ''' forms read).</summary>
+    Private Shared Function ShowMainWindow() As frmMDIMain
+        ' The language chosen in Options; the Languages folder beside the test host has no file,
+        ' and Load ends the program when it must pick one from there.
+        MiviVo.My.MySettings.Default.LanguageSet = True
+        MiviVo.My.MySettings.Default.Language = "English"
+        Dim frm As frmMDIMain = MiviVo.My.MyProject.Forms.frmMDIMain
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    ''' <summary>Lets the FTP worker that Load starts finish, then File > Exit.</summary>
+    Private Shared Sub CloseMainWindow(frm As frmMDIMain)
+        Dim dEnd As Date = Now.AddSeconds(8)
+        While frm.WorkerFTP.IsBusy And Now < dEnd
+            Application.DoEvents()
+        End While
+        Application.DoEvents()
+        frm.mnuFileExit.PerformClick()
+        Assert.False(frm.Visible)
+    End Sub
+
+    Private Shared Function IsMessageBox(f As Form) As Boolean
+        Return f.GetType().Name = "MessageBoxForm"
+    End Function
+
+    Private Shared Sub WriteSurvey(sFolder As String, sFile As String, sName As String, sType As String)
+        File.WriteAllText(sFolder & sFile & ".xml", "<?xml version=""1.0""?><cSurvey><LoggerType>" & sType & "</LoggerType>" &
+            "<LoggerSerialNumber>77</LoggerSerialNumber><LogStartDate>2020-03-01T10:00:00</LogStartDate>" &
+            "<FileName>" & sFile & "</FileName><SurveyName>" & sName & "</SurveyName></cSurvey>")
+        File.WriteAllText(sFolder & sFile & ".csv", "1,2,3,")
+    End Sub
+
+    ''' <summary>J2: a fresh start writes SurveyFolders.txt with My Surveys (the default) and
+    ''' Samples and makes both folders; the Find Survey dialog's folders are saved over the old
+    ''' file and read back.</summary>
+    <Fact>
+    Public Sub SurveyFolderFileIsMadeOnAFreshStartThenRewrittenAndReadBack()
+        Dim sFile As String = GetDataPath() & "SurveyFolders.txt"
+        Assert.StartsWith(m_Root & "config/", GetDataPath())
+
+        Dim oManager As New cSurveyManager()
+        Dim oFolders() As cSurveyManager.SurveyFolder = oManager.GetSurveyFolders()
+        Assert.Equal({"My Surveys", "Samples"}, oFolders.Select(Function(f) f.DisplayName))
+        Assert.True(Directory.Exists(oFolders(0).Path) And Directory.Exists(oFolders(1).Path))
+        Assert.Equal({"DisplayName|Path|IsDefault", "My Surveys|" & oFolders(0).Path & "|True", "Samples|" & oFolders(1).Path & "|False"},
+                     File.ReadAllLines(sFile))
+
+        ' As frmMDIMain.btnSurveyFolders_Click saves what the dialog returns.
+        ReDim Preserve oFolders(2)
+        oFolders(0).IsDefault = False
+        oFolders(2) = New cSurveyManager.SurveyFolder With {.DisplayName = "Site A", .Path = m_Root & "Site A", .IsDefault = True}
+        oManager.SetSurveyFolders(oFolders)
+        oManager.Save()
+
+        Dim oRead As New cSurveyManager()
+        Assert.Equal("Site A", oRead.GetDefaultFolderName())
+        Assert.Equal(m_Root & "Site A", oRead.GetDefaultFolderPath())
+        Assert.Equal(oFolders(1).Path, oRead.GetFolderPath("Samples"))
+        Assert.Equal(3, File.ReadAllLines(sFile).Length - 1)
+    End Sub
+
+    ''' <summary>A line that cannot be read gives the defaults in memory and leaves the file as it
+    ''' is; with no folder marked default the first is taken, and the combo selects the last one
+    ''' marked.</summary>
+    <Fact>
+    Public Sub FolderFileRulesForBadLinesAndDefaults()
+        Dim sFile As String = GetDataPath() & "SurveyFolders.txt"
+        File.WriteAllText(sFile, "DisplayName|Path|IsDefault" & vbCrLf & "Broken|/nowhere" & vbCrLf)
+        Dim oManager As New cSurveyManager()
+        Assert.Equal("My Surveys", oManager.GetDefaultFolderName())
+        Assert.Equal("Broken|/nowhere", File.ReadAllLines(sFile)(1))
+        Assert.Equal(String.Empty, oManager.GetFolderPath("Broken"))
+        ' Save then writes the defaults over it.
+        oManager.Save()
+        Assert.Equal("My Surveys", File.ReadAllLines(sFile)(1).Split("|"c)(0))
+
+        File.WriteAllText(sFile, "DisplayName|Path|IsDefault" & vbCrLf & "A|/a|False" & vbCrLf & "B|/b|False" & vbCrLf)
+        oManager = New cSurveyManager()
+        Assert.Equal("A", oManager.GetDefaultFolderName())
+        Assert.Equal("/a", oManager.GetDefaultFolderPath())
+
+        File.WriteAllText(sFile, "DisplayName|Path|IsDefault" & vbCrLf & "A|/a|True" & vbCrLf & "B|/b|True" & vbCrLf)
+        Using cbo As New ComboBox()
+            oManager = New cSurveyManager()
+            oManager.PopulateFoldersCombo(cbo)
+            Assert.Equal("B", cbo.SelectedItem)
+            Assert.Equal("A", oManager.GetDefaultFolderName())
+        End Using
+    End Sub
+
+    ''' <summary>J1/J2 and J4: choosing a folder in the main window's box lists the surveys of its
+    ''' .xml files by name (a file that is not a survey is left out); File > Delete keeps a sample
+    ''' survey and deletes another after the question is answered Yes.</summary>
+    <Fact>
+    Public Sub ChoosingAFolderListsItsSurveysAndSamplesCannotBeDeleted()
+        Dim sSamples As String = GetDataPath() & "Surveys/Samples/"
+        Directory.CreateDirectory(sSamples)
+        WriteSurvey(sSamples, "Mini1", "SPC Mini Sample Survey 1", "SPC Mini")
+        WriteSurvey(sSamples, "Office", "Office", "SPC Pro")
+        File.WriteAllText(sSamples & "Notes.xml", "<notes>")
+
+        Dim frm As frmMDIMain = ShowMainWindow()
+        Assert.Equal("My Surveys", frm.cboSurveyFolders.SelectedItem)
+        Assert.Equal(0, frm.lstSurveys.Items.Count)
+
+        frm.cboSurveyFolders.SelectedItem = "Samples"
+        Dim oItems As List(Of cSurveyDescription) = frm.lstSurveys.Items.Cast(Of cSurveyDescription)().ToList()
+        Assert.Equal({"Office", "SPC Mini Sample Survey 1"}, oItems.Select(Function(d) d.SurveyName))
+        Assert.Equal({"SPC Pro", "SPC Mini"}, oItems.Select(Function(d) d.LoggerType))
+        Assert.Equal(#3/1/2020 10:00:00 AM#, oItems(0).StartDate)
+
+        ' The sample is kept, even with Yes given to whatever message comes up.
+        frm.lstSurveys.SelectedIndex = 1
+        Dim bAsked As Boolean = False
+        AnswerNextDialog(AddressOf IsMessageBox, Sub(f)
+                                                     bAsked = True
+                                                     f.DialogResult = DialogResult.Yes
+                                                 End Sub)
+        frm.mnuFileDelete.PerformClick()
+        Assert.True(bAsked)
+        Assert.True(File.Exists(sSamples & "Mini1.xml") And File.Exists(sSamples & "Mini1.csv"))
+        Assert.Equal(2, frm.lstSurveys.Items.Count)
+
+        frm.lstSurveys.SelectedIndex = 0
+        AnswerNextDialog(AddressOf IsMessageBox, Sub(f) f.DialogResult = DialogResult.Yes)
+        frm.mnuFileDelete.PerformClick()
+        Assert.False(File.Exists(sSamples & "Office.xml") Or File.Exists(sSamples & "Office.csv"))
+        Assert.Equal({"SPC Mini Sample Survey 1"}, frm.lstSurveys.Items.Cast(Of cSurveyDescription)().Select(Function(d) d.SurveyName))
+        CloseMainWindow(frm)
+    End Sub
+
+    ''' <summary>J1, J11, J12, J14: the main window loads at its saved place and size with its
+    ''' tree, folder box and survey list; the View toggles hide and show its parts; options changed
+    ''' in Tools > Options and the window's place are saved on closing and read back from the
+    ''' settings file.</summary>
+    <Fact>
+    Public Sub MainWindowOpensAsSavedAndSavesItsOptionsOnClose()
+        Dim oSettings As MiviVo.My.MySettings = MiviVo.My.MySettings.Default
+        oSettings("MainFormLocation") = New Drawing.Point(30, 40)
+        oSettings("MainFormSize") = New Drawing.Size(900, 700)
+        oSettings("SplitContainerSize") = New Drawing.Size(200, 600)
+        oSettings("SplitterDistance") = 150
+        oSettings("StartupLogging") = False
+        oSettings("OptionDataIntervalSecs") = 0
+
+        Dim frm As frmMDIMain = ShowMainWindow()
+        Assert.Equal(New Drawing.Point(30, 40), frm.Location)
+        Assert.Equal(New Drawing.Size(900, 700), frm.Size)
+        Assert.Equal(150, frm.SplitContainer2.SplitterDistance)
+        Assert.Equal({"USB", "FTP"}, frm.treeLoggers.Nodes("PC").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Name).Where(Function(s) s = "USB" Or s = "FTP"))
+        Assert.Equal({"My Surveys", "Samples"}, frm.cboSurveyFolders.Items.Cast(Of String)())
+        Assert.Equal("My Surveys", frm.cboSurveyFolders.SelectedItem)
+
+        ' View: the survey list, then the toolbar.
+        frm.mnuViewList.PerformClick()
+        Assert.True(frm.SplitContainer2.Panel2Collapsed)
+        Assert.False(frm.mnuViewList.Checked)
+        frm.mnuViewList.PerformClick()
+        Assert.False(frm.SplitContainer2.Panel2Collapsed)
+        frm.mnuViewToolbar.PerformClick()
+        Assert.False(frm.ToolStrip1.Visible Or frm.mnuViewToolbar.Checked)
+
+        ' Tools > Options: start-up logging on, data interval 15 minutes, CO2 factor 0.4.
+        AnswerNextDialog(Function(f) TypeOf f Is frmOptions,
+            Sub(f)
+                Dim o As frmOptions = DirectCast(f, frmOptions)
+                o.chkStartLog.Checked = True
+                o.cboDataInterval.SelectedIndex = 4
+                o.txtCO2Factor.Text = (0.4).ToString()
+                o.OK_Button.PerformClick()
+            End Sub)
+        frm.mnuToolsOptions.PerformClick()
+
+        CloseMainWindow(frm)
+
+        oSettings.Reload()
+        Assert.True(CBool(oSettings("StartupLogging")))
+        Assert.Equal(900, CInt(oSettings("OptionDataIntervalSecs")))
+        Assert.Equal(0.4F, oSettings.DefaultCO2Factor)
+        Assert.Equal(New Drawing.Point(30, 40), CType(oSettings("MainFormLocation"), Drawing.Point))
+        Assert.Equal(New Drawing.Size(200, 600).Width, CType(oSettings("SplitContainerSize"), Drawing.Size).Width)
+    End Sub
+
+    ''' <summary>The options form turns seconds into the interval list and back: any unlisted
+    ''' value shows as Auto, which is kept as -1, and "As survey" as 0.</summary>
+    <Fact>
+    Public Sub OptionsIntervalListMapsToSeconds()
+        Using frm As New frmOptions()
+            frm.Initialize()
+            frm.SetOptions(New cOptions() With {.DataAggregationSecs = 1800})
+            Assert.Equal(6, frm.cboDataInterval.SelectedIndex)
+            frm.SetOptions(New cOptions() With {.DataAggregationSecs = 123})
+            Assert.Equal(0, frm.cboDataInterval.SelectedIndex)
+            Assert.Equal(-1, frm.GetOptions().DataAggregationSecs)
+            frm.cboDataInterval.SelectedIndex = 1
+            Assert.Equal(0, frm.GetOptions().DataAggregationSecs)
+        End Using
+    End Sub
+
+    ''' <summary>J13: Help > System Information lists the data folder and its files with the
+    ''' current user's rights to them.</summary>
+    <Fact>
+    Public Sub SystemInformationListsTheDataFolderWithItsRights()
+        Dim oManager As New cSurveyManager()
+        Using frm As New frmSysInfo()
+            frm.Show()
+            Application.DoEvents()
+            Dim oRows As List(Of DataGridViewRow) = frm.DataGridViewPPP.Rows.Cast(Of DataGridViewRow)().ToList()
+            Dim oData As DataGridViewRow = oRows.Single(Function(r) CStr(r.Cells(0).Value) = New ApplicationStrings().SysInfoDataFolder)
+            Assert.Equal(GetDataPath().TrimEnd("\"c, "/"c), CStr(oData.Cells(1).Value).TrimEnd("\"c, "/"c))
+            Assert.True(CBool(oData.Cells(2).Value) And CBool(oData.Cells(3).Value) And CBool(oData.Cells(4).Value))
+            Assert.Contains(oRows, Function(r) CStr(r.Cells(1).Value).EndsWith("SurveyFolders.txt"))
+            frm.Close()
+        End Using
+    End Sub
+
+End Class
