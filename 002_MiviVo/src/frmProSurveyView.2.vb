@@ -62,8 +62,8 @@ Partial Public Class frmProSurveyView
             m_AlarmManager.SetLowAlarm(1, mobjSurvey.LowCurrent2Alarm)
             m_AlarmManager.SetHighAlarm(2, mobjSurvey.HighCurrent3Alarm)
             m_AlarmManager.SetLowAlarm(2, mobjSurvey.LowCurrent3Alarm)
-            m_AlarmManager.SetHighAlarm(3, mobjSurvey.HighCostAlarm)
-            m_AlarmManager.SetLowAlarm(3, mobjSurvey.LowCostAlarm)
+            m_AlarmManager.SetHighAlarm(7, mobjSurvey.HighCostAlarm)
+            m_AlarmManager.SetLowAlarm(7, mobjSurvey.LowCostAlarm)
         End If
         ' The flag marks the following assignments as programmatic; handlers that test it, such as
         ' cboDataInterval_SelectedIndexChanged, return early instead of reloading data.
@@ -184,6 +184,8 @@ Partial Public Class frmProSurveyView
         C1FlexStatistics.Font = f
         dgvData.Font = f
         dgvSummary.Font = f
+        ' Mono's DataGridView regenerates bound columns when its handle is made, so it is made now.
+        dgvData.Handle.ToInt64()
 
         m_ChartManager = New cProChartManager
         m_ChartManager.Chart = Chart1
@@ -493,8 +495,8 @@ Partial Public Class frmProSurveyView
             m_AlarmManager.SetLowAlarm(1, mobjSurvey.LowCurrent2Alarm)
             m_AlarmManager.SetHighAlarm(2, mobjSurvey.HighCurrent3Alarm)
             m_AlarmManager.SetLowAlarm(2, mobjSurvey.LowCurrent3Alarm)
-            m_AlarmManager.SetHighAlarm(3, mobjSurvey.HighCostAlarm)
-            m_AlarmManager.SetLowAlarm(3, mobjSurvey.LowCostAlarm)
+            m_AlarmManager.SetHighAlarm(7, mobjSurvey.HighCostAlarm)
+            m_AlarmManager.SetLowAlarm(7, mobjSurvey.LowCostAlarm)
         End If
         DrawChart()
         ShowSummary()
