@@ -3,18 +3,18 @@ Imports GarviFen
 
 ''' <summary>
 ''' The main window's own jobs (J1, J2, J4's sample protection, J11-J14), run on a data folder of
-''' its own: XDG_CONFIG_HOME points the per-user application data folder (modMain.GetDataPath) and
-''' XDG_DATA_HOME the settings file into a temporary folder.
+''' its own: XDG_CONFIG_HOME points the per-user application data folder (modMain.GetDataPath) into
+''' a temporary folder. The settings go back to their defaults afterwards.
 ''' </summary>
 Public Class MainWindowTests
     Implements IDisposable
 
     Private ReadOnly m_Root As String = Path.Combine(Path.GetTempPath(), "main-" & Guid.NewGuid().ToString("N")) & "/"
+    Private ReadOnly m_ConfigHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
 
     Public Sub New()
         Directory.CreateDirectory(m_Root & "Languages")
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", m_Root & "config")
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", m_Root & "data")
         gFileCulture = New Globalization.CultureInfo("en-GB")
         LanguageLibrary.Initialise(m_Root & "Languages", New ApplicationStrings(), "English")
         gobjStartLog = New cAppLog()
@@ -23,6 +23,8 @@ Public Class MainWindowTests
     Public Sub Dispose() Implements IDisposable.Dispose
         ' Closing the default instance leaves the next test a new main window.
         MiviVo.My.MyProject.Forms.frmMDIMain = Nothing
+        MiviVo.My.MySettings.Default.Reset()
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", m_ConfigHome)
         Directory.Delete(m_Root, True)
     End Sub
 
