@@ -161,7 +161,8 @@ Public Class frmSurveyFolders
 
             ' Process token is opened for query only, since its virtualization flag is all that is
             ' read.
-            dwResult = OpenProcessToken(System.Diagnostics.Process.GetCurrentProcess.Handle, System.Security.Principal.TokenAccessLevels.Query, pHandle)
+            ' advapi32 is Windows' own: under Mono on Unix (no UAC) the token is not asked for.
+            If Environment.OSVersion.Platform <> PlatformID.Unix Then dwResult = OpenProcessToken(System.Diagnostics.Process.GetCurrentProcess.Handle, System.Security.Principal.TokenAccessLevels.Query, pHandle)
             If dwResult = True Then    'First, need to check whether the UAC is applied on this machine
                 iStatusSize = 256
                 pVirtualisationStatus = Marshal.AllocHGlobal(iStatusSize)

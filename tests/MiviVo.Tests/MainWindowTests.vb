@@ -145,7 +145,8 @@ Public Class MainWindowTests
 
     ''' <summary>J1/J2 and J4: choosing a folder in the main window's box lists the surveys of its
     ''' .xml files by name (a file that is not a survey is left out); File > Delete keeps a sample
-    ''' survey and deletes another after the question is answered Yes.</summary>
+    ''' survey and deletes another after the question is answered Yes; Find Survey sets the
+    ''' default folder.</summary>
     <Fact>
     Public Sub ChoosingAFolderListsItsSurveysAndSamplesCannotBeDeleted()
         Dim sSamples As String = GetDataPath() & "Surveys/Samples/"
@@ -181,6 +182,20 @@ Public Class MainWindowTests
         frm.mnuFileDelete.PerformClick()
         Assert.False(File.Exists(sSamples & "Office.xml") Or File.Exists(sSamples & "Office.csv"))
         Assert.Equal({"SPC Mini Sample Survey 1"}, frm.lstSurveys.Items.Cast(Of cSurveyDescription)().Select(Function(d) d.SurveyName))
+
+        ' Find Survey: Samples set as the default, Go to selected location (Windows Explorer, which
+        ' isn't here), then OK saves the folder file.
+        AnswerNextDialog(Function(f) TypeOf f Is frmSurveyFolders,
+            Sub(f)
+                Dim d As frmSurveyFolders = DirectCast(f, frmSurveyFolders)
+                d.lstFolders.SelectedIndex = 1
+                d.btnSetDefault.PerformClick()
+                d.btnOpen.PerformClick()
+                d.btnSave.PerformClick()
+            End Sub)
+        frm.btnSurveyFolders.PerformClick()
+        Assert.Equal("Samples", New cSurveyManager().GetDefaultFolderName())
+        Assert.Equal("Samples", frm.cboSurveyFolders.SelectedItem)
         CloseMainWindow(frm)
     End Sub
 
