@@ -90,7 +90,7 @@ Public Class cCalValManager
 
         Try
             ' The old file goes to the Recycle Bin rather than being removed outright.
-            If My.Computer.FileSystem.FileExists(strFile) Then My.Computer.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+            If My.Computer.FileSystem.FileExists(strFile) Then FileIO.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             Dim sw As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
             Dim strHeader As String
 

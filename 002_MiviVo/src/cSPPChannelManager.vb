@@ -189,7 +189,7 @@ Public Class cSPPChannelManager
                 If My.Computer.FileSystem.FileExists(strLoc) Then
                     ' The old file is sent to the Recycle Bin rather than overwritten in place.
                     ' The shell shows its own dialog only on error.
-                    My.Computer.FileSystem.DeleteFile(strLoc, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                    FileIO.FileSystem.DeleteFile(strLoc, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
                 End If
 
                 ' The serializer uses the runtime type of oChannel. A Nothing channel raises here
@@ -222,7 +222,7 @@ Public Class cSPPChannelManager
 
             Try
                 If My.Computer.FileSystem.FileExists(strLoc) Then
-                    My.Computer.FileSystem.DeleteFile(strLoc, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                    FileIO.FileSystem.DeleteFile(strLoc, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
                 End If
 
                 Dim objSerializer As New XmlSerializer(oChannel.GetType)

@@ -131,7 +131,7 @@ Public Class cUnitsManager
         ' memory stays unchanged.
         Try
             ' The old file goes to the recycle bin rather than being deleted permanently.
-            If My.Computer.FileSystem.FileExists(strFile) Then My.Computer.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+            If My.Computer.FileSystem.FileExists(strFile) Then FileIO.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             Dim sWriter As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
             Dim str As String
             ' The first line is a header, and ReadDefaults skips it.

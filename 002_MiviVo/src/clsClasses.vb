@@ -244,7 +244,7 @@ Public Class cCO2Manager
 
             If My.Computer.FileSystem.FileExists(strFile) Then
                 'delete the file
-                My.Computer.FileSystem.DeleteFile(strFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                FileIO.FileSystem.DeleteFile(strFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
 
             End If
 
