@@ -216,7 +216,7 @@ Public Class cSurvey
         End Set
     End Property
     ''' <summary>
-    ''' Stored as the enum but exposed as Integer for ISurvey. CType does not check that the value
+    ''' Stored as the enum but exposed as Integer. CType does not check that the value
     ''' is a defined member.
     ''' </summary>
     Public Property SurveySupplyType() As Integer

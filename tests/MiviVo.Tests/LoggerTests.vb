@@ -353,4 +353,26 @@ Public Class LoggerTests
         End Using
     End Sub
 
+    ''' <summary>J28, SPC Pulse: the download's channel settings are kept as the unit's defaults
+    ''' (frmDownloadSPP.SaveChannelDefaults), a later save replacing the earlier file.</summary>
+    <Fact>
+    Public Sub PulseChannelDefaultsAreSavedOverTheEarlierOnesAndReadBack()
+        Dim sConfigHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", m_Folder & "config")
+        Try
+            Dim oManager As New cSPPChannelManager("PU0042")
+            For Each sDescription As String In {"Boiler gas", "Boiler house gas"}
+                Dim oChannel As New cPulseChannel()
+                oChannel.Description = sDescription
+                oChannel.PulsesPerUnit = 100
+                oManager.SaveLoggerChannel(2, oChannel)
+            Next
+
+            Assert.Equal("Boiler house gas", oManager.GetDefaultChannel(2).Description)
+            Assert.Equal("Boiler house gas", New cSPPChannelManager("PU0099").GetDefaultChannel(2).Description)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", sConfigHome)
+        End Try
+    End Sub
+
 End Class
