@@ -173,7 +173,7 @@ Public Class frmDownload
                 ' A blank name keeps the one the survey already has.
                 If txtSurveyName.Text.Trim = String.Empty Then txtSurveyName.Text = mobjSurvey.SurveyName
             Case 3
-                If Not CheckVoltage() Then Return
+                If Not CheckVoltage(txtVoltage, AppStrings) Then Return
             Case 5
                 If Not CheckCTRatio() Then Return
         End Select
@@ -367,28 +367,6 @@ Public Class frmDownload
         ProgressBar1.Refresh()
     End Sub
 
-    ''' <summary>
-    ''' The voltage must be a number; one outside 200 to 260 V is queried, since the wanted figure
-    ''' is the phase-to-neutral voltage (about 240 V), not the line voltage.
-    ''' </summary>
-    Private Function CheckVoltage() As Boolean
-        Dim sngVoltage As Single
-
-        If Not IsNumeric(txtVoltage.Text) Then
-            MsgBox(AppStrings.DfMsg2, MsgBoxStyle.Exclamation)
-            txtVoltage.Focus()
-            Return False
-        End If
-        sngVoltage = CSng(txtVoltage.Text)
-        If sngVoltage < 200 Or sngVoltage > 260 Then
-            If MsgBox(AppStrings.DfMsg1, MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then
-                txtVoltage.Focus()
-                Return False
-            End If
-        End If
-        Return True
-    End Function
-
     Private Function CheckCTRatio() As Boolean
         If optExternalCT.Checked Then
             If Not IsNumeric(txtPrimaryCT.Text) Then
@@ -414,19 +392,7 @@ Public Class frmDownload
     ''' Lists the electricity tariffs, selecting the survey's own one when it is among them.
     ''' </summary>
     Private Sub PopulateTariffs()
-        Dim objTariff As cTariff
-
-        cboTariff.Items.Clear()
-        For Each objTariff In gobjTariffManager.Tariffs
-            If objTariff.Utility.ToUpper = AppStrings.Electricity.ToUpper Then
-                cboTariff.Items.Add(objTariff)
-                If objTariff.ID = mobjSurvey.TariffID Then cboTariff.SelectedItem = objTariff
-            End If
-        Next
-        If cboTariff.Items.Count = 0 Then
-            cboTariff.Items.Add(AppStrings.DownloadNoneAvailable)
-        End If
-        If cboTariff.SelectedIndex < 0 Then cboTariff.SelectedIndex = 0
+        FillTariffCombo(cboTariff, AppStrings.Electricity, mobjSurvey.TariffID, AppStrings.DownloadNoneAvailable)
     End Sub
 #End Region
 

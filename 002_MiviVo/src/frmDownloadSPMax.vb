@@ -174,7 +174,7 @@ Public Class frmDownloadSPMax
                 ' A blank name keeps the one the survey already has.
                 If txtSurveyName.Text.Trim = String.Empty Then txtSurveyName.Text = mobjSurvey.SurveyName
             Case 2
-                If Not CheckVoltage() Then Return
+                If Not CheckVoltage(txtVoltage, AppStrings) Then Return
                 If Not m_bLive Then
                     ShowPage(4)
                     Return
@@ -350,27 +350,6 @@ Public Class frmDownloadSPMax
         ProgressBar1.Refresh()
     End Sub
 
-    ''' <summary>
-    ''' The voltage must be a number; one outside 200 to 260 V is queried, since the wanted figure
-    ''' is the phase-to-neutral voltage (about 240 V), not the line voltage.
-    ''' </summary>
-    Private Function CheckVoltage() As Boolean
-        Dim sngVoltage As Single
-
-        If Not IsNumeric(txtVoltage.Text) Then
-            MsgBox(AppStrings.DfMsg2, MsgBoxStyle.Exclamation)
-            txtVoltage.Focus()
-            Return False
-        End If
-        sngVoltage = CSng(txtVoltage.Text)
-        If sngVoltage < 200 Or sngVoltage > 260 Then
-            If MsgBox(AppStrings.DfMsg1, MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then
-                txtVoltage.Focus()
-                Return False
-            End If
-        End If
-        Return True
-    End Function
 #End Region
 
 #Region "Voltage phase page"

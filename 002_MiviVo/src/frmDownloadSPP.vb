@@ -395,23 +395,12 @@ Public Class frmDownloadSPP
     ''' own tariff selected when it is among them.
     ''' </summary>
     Private Sub PopulateTariffs()
-        Dim objTariff As cTariff
         Dim objChannel As cPulseChannel
         Dim i As Integer
 
         For i = 0 To 2
             objChannel = GetChannel(i)
-            m_cboTariff(i).Items.Clear()
-            For Each objTariff In gobjTariffManager.Tariffs
-                If objTariff.Utility.ToUpper = objChannel.Utility.ToUpper Then
-                    m_cboTariff(i).Items.Add(objTariff)
-                    If objTariff.ID = objChannel.TariffID Then m_cboTariff(i).SelectedItem = objTariff
-                End If
-            Next
-            If m_cboTariff(i).Items.Count = 0 Then
-                m_cboTariff(i).Items.Add(AppStrings.DownloadNoneAvailable)
-            End If
-            If m_cboTariff(i).SelectedIndex < 0 Then m_cboTariff(i).SelectedIndex = 0
+            FillTariffCombo(m_cboTariff(i), objChannel.Utility, objChannel.TariffID, AppStrings.DownloadNoneAvailable)
         Next
     End Sub
 #End Region
