@@ -203,8 +203,12 @@ Public Class LoggerTests
 
             Assert.True(oLogger.ReadPulseCounts())
             Dim nFirst As Long = oLogger(1)
-            Thread.Sleep(1500)
-            Assert.True(oLogger.ReadPulseCounts())
+            ' The simulated meters pulse slowest at night: read until they have counted, 10 s at most.
+            For i As Integer = 1 To 20
+                Thread.Sleep(500)
+                Assert.True(oLogger.ReadPulseCounts())
+                If oLogger(1) + oLogger(2) + oLogger(3) > 0 Then Exit For
+            Next
             Assert.InRange(oLogger(1), nFirst, nFirst + 100)
             Assert.True(oLogger(1) + oLogger(2) + oLogger(3) > 0)
         End Using
