@@ -504,7 +504,9 @@ Public Class cPulseChartManager
         Dim x, y, nWidth, nHeight As Integer
 
         ' Legend positions are percentages of the chart and are converted here to pixels. Legend
-        ' Y1 exists only after SetLegends has run, so this needs a non-pie DrawData first.
+        ' Y1 exists only after SetLegends has run (a non-pie DrawData): before that, as when Mono
+        ' maximises a new window beside a maximised one after its Load, there is nothing to align to.
+        If m_Chart.Legends.FindByName("Y1") Is Nothing Then Exit Sub
         x = CInt(m_Chart.Legends("Y1").Position.ToRectangleF.Left * m_Chart.Width / 100.0!)
         y = CInt(m_Chart.Legends("Y1").Position.ToRectangleF.Top * m_Chart.Height / 100.0!)
         With m_CoordsLabel
@@ -524,8 +526,7 @@ Public Class cPulseChartManager
     Public Sub SetTrackingMode(ByVal bTracking As Boolean)
         m_TrackingMode = bTracking
         m_CoordsLabel.Visible = bTracking
-        ' PositionCoordLabel runs whether tracking is switched on or off, so tracking can only be
-        ' toggled once the legends exist.
+        ' PositionCoordLabel runs whether tracking is switched on or off.
         PositionCoordLabel()
         With m_CoordsLabel
             .AutoSize = False
