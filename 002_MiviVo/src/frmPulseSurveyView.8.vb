@@ -175,9 +175,9 @@ Partial Public Class frmPulseSurveyView
             ' The consumption column is hidden when the channel has no utility. It is also hidden
             ' when the channel already counts in kWh, because the energy column shows the same
             ' figure.
-            .Cols.Item("C1 Consumption").Visible = Not m_Survey.PulseChannel1.Utility = AppStrings.None And Not m_Survey.PulseChannel1.Units = AppStrings.KiloWattHour
-            .Cols.Item("C2 Consumption").Visible = Not m_Survey.PulseChannel2.Utility = AppStrings.None And Not m_Survey.PulseChannel2.Units = AppStrings.KiloWattHour
-            .Cols.Item("C3 Consumption").Visible = Not m_Survey.PulseChannel3.Utility = AppStrings.None And Not m_Survey.PulseChannel3.Units = AppStrings.KiloWattHour
+            .Cols.Item("C1 Consumption").Visible = Not m_Survey.PulseChannel1.Utility = AppStrings.None And Not m_Survey.PulseChannel1.Units = AppStrings.KiloWattHour.Trim
+            .Cols.Item("C2 Consumption").Visible = Not m_Survey.PulseChannel2.Utility = AppStrings.None And Not m_Survey.PulseChannel2.Units = AppStrings.KiloWattHour.Trim
+            .Cols.Item("C3 Consumption").Visible = Not m_Survey.PulseChannel3.Utility = AppStrings.None And Not m_Survey.PulseChannel3.Units = AppStrings.KiloWattHour.Trim
 
             ' A channel whose utility is None loses all four of its columns.
             .Cols.Item("C1 Energy").Visible = Not m_Survey.PulseChannel1.Utility = AppStrings.None
