@@ -546,9 +546,10 @@ Partial Public Class frmPulseSurveyView
 
 
         If TabControl.SelectedTab.Name = "TabPageStatistics" Then
-            ' Statistics also cover only the visible chart range.
+            ' Statistics also cover only the visible chart range, so the data is filtered to it.
             d1 = Date.FromOADate(Chart1.ChartAreas(0).AxisX.ScaleView.ViewMinimum)
             d2 = Date.FromOADate(Chart1.ChartAreas(0).AxisX.ScaleView.ViewMaximum)
+            SetDataDateFilter(d1, d2)
             ShowSelectionStats(d1, d2)
         End If
 

@@ -590,10 +590,11 @@ Partial Public Class frmPulseSurveyView
         Dim dEndDate As Date
 
         ' The X values are OA dates, so the visible range converts directly to the start and end
-        ' used for the statistics.
+        ' used for the statistics, and the data is filtered to it.
         dStartDate = Date.FromOADate(Chart1.ChartAreas(0).AxisX.ScaleView.ViewMinimum)
         dEndDate = Date.FromOADate(Chart1.ChartAreas(0).AxisX.ScaleView.ViewMaximum)
 
+        SetDataDateFilter(dStartDate, dEndDate)
         ShowSelectionStats(dStartDate, dEndDate)
 
     End Sub

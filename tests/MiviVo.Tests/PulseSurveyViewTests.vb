@@ -267,6 +267,50 @@ Public Class PulseSurveyViewTests
         End Try
     End Sub
 
+    ''' <summary>The view shown and given the tariffs and the survey as frmMDIMain.OpenSurvey does, with the chart
+    ''' settings it starts with for these channels so that closing it asks nothing.</summary>
+    Private Shared Function ShowView(oSurvey As cPulseSurvey, aTariffs() As cTariffs, oSettings As cChartSettings) As frmPulseSurveyView
+        oSettings.Y1AxisVar = 1
+        oSettings.Y2AxisVar = 1
+        oSurvey.ChartSettings = oSettings
+        Dim oView As New frmPulseSurveyView()
+        oView.SetSurveyListener(New cSurveyListener())
+        oView.ShowView()
+        oView.SetTariffsEx(aTariffs)
+        oView.SetSurvey(oSurvey)
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Next
+        Return oView
+    End Function
+
+    ''' <summary>J17: straight after a zoom the statistics are the zoomed range's, and after zooming out the whole survey's.</summary>
+    <Fact>
+    Public Sub StatisticsFollowTheZoomedRange()
+        gobjTariffManager = New cTariffManager()
+        Dim oSurvey As cPulseSurvey = OpenSurvey()
+        Dim aTariffs() As cTariffs = Tariffs()
+        oSurvey.LoadData(aTariffs)
+        Dim oView As frmPulseSurveyView = ShowView(oSurvey, aTariffs, New cChartSettings() With {.C1Y1 = True, .C2Y2 = True, .Y1AxisUnits = "kWh", .Y2AxisUnits = "m3"})
+        Try
+            ' The chart zoomed to 01:00-02:30 as a selection zooms it: the readings of 01:30 to 02:30 (15, 0 and 15 kWh).
+            Dim oAxisX As Axis = oView.Chart1.ChartAreas(0).AxisX
+            oAxisX.ScaleView.Zoom(#1/5/2026 1:00:00 AM#.ToOADate(), #1/5/2026 2:30:00 AM#.ToOADate())
+            oView.TabControl.SelectedIndex = 3
+            Assert.Equal(3, CInt(oView.C1FlexStatistics(5, 1)))
+            Assert.Equal(30.0, CDbl(oView.C1FlexStatistics(21, "C1 Consumption")), 3)
+
+            oView.TabControl.SelectedIndex = 0
+            oAxisX.ScaleView.ZoomReset(1)
+            oView.TabControl.SelectedIndex = 3
+            Assert.Equal(8, CInt(oView.C1FlexStatistics(5, 1)))
+            Assert.Equal(55.0, CDbl(oView.C1FlexStatistics(21, "C1 Consumption")), 3)
+        Finally
+            oView.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>The counts: a count lower than the last gives 0, the first reading gives 0, and a last line
     ''' without its line end is read when it holds three counts.</summary>
     <Fact>
