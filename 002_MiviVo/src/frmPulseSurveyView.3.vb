@@ -36,7 +36,7 @@ Partial Public Class frmPulseSurveyView
                 ' selected, only the survey level TariffID changes before saving.
                 m_Survey.TariffID = mobjCurrentTariff.ID
                 'Save tariff ids now in survey
-                Select Case cboChannels.SelectedIndex
+                Select Case ChannelListIndex(cboChannels.SelectedIndex, 1)
                     Case Is = 0
                         m_Survey.PulseChannel1.TariffID = mobjCurrentTariff.ID
                     Case Is = 1

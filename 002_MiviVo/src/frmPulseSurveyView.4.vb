@@ -242,6 +242,19 @@ Partial Public Class frmPulseSurveyView
 
 
     ''' <summary>
+    ''' cboChannels (one entry a channel) and cboAlarmSel (four) leave out the channels whose utility
+    ''' is None: this gives the index a list position has with all three channels listed, so with
+    ''' channel 1 unused position 0 gives channel 2's index. Position -1 stays -1.
+    ''' </summary>
+    Private Function ChannelListIndex(ByVal iPosition As Integer, ByVal nPerChannel As Integer) As Integer
+        Dim aUtilities() As String = {m_Survey.PulseChannel1.Utility, m_Survey.PulseChannel2.Utility, m_Survey.PulseChannel3.Utility}
+        For i As Integer = 0 To 2
+            If aUtilities(i) = AppStrings.None AndAlso iPosition >= i * nPerChannel Then iPosition += nPerChannel
+        Next
+        Return iPosition
+    End Function
+
+    ''' <summary>
     ''' Setting SelectedIndex below raises cboTariffs_SelectedIndexChanged, because mbCascadeFlag is
     ''' not set here. That handler then checks for unsaved changes and loads the costs for the
     ''' channel's tariff.
@@ -260,7 +273,7 @@ Partial Public Class frmPulseSurveyView
 
         lTariffID = 0
         sUtility = String.Empty
-        Select Case cboChannels.SelectedIndex
+        Select Case ChannelListIndex(cboChannels.SelectedIndex, 1)
             Case 0 'Channel 1
                 lTariffID = m_Survey.PulseChannel1.TariffID
                 sUtility = m_Survey.PulseChannel1.Utility
@@ -275,9 +288,9 @@ Partial Public Class frmPulseSurveyView
         'Re=Load the combo box using the appropriate tariff list
         With cboTariffs
             .Items.Clear()
-            ' mobjTariffs uses the same 0 to 2 index as cboChannels. Only tariffs for the
-            ' channel's current utility are offered.
-            For Each oTariff In mobjTariffs(cboChannels.SelectedIndex)
+            ' mobjTariffs is indexed by channel, 0 to 2. Only tariffs for the channel's current
+            ' utility are offered.
+            For Each oTariff In mobjTariffs(ChannelListIndex(cboChannels.SelectedIndex, 1))
                 If oTariff.Utility = sUtility Then
                     .Items.Add(oTariff)
                 End If
@@ -337,7 +350,7 @@ Partial Public Class frmPulseSurveyView
         m_Survey.TariffID = mobjCurrentTariff.ID
         ' Runs on both paths. After a cancel, the unchanged current tariff's ID is written back to
         ' the channel and to the survey.
-        Select Case cboChannels.SelectedIndex
+        Select Case ChannelListIndex(cboChannels.SelectedIndex, 1)
             Case 0 'Channel 1
                 m_Survey.PulseChannel1.TariffID = mobjCurrentTariff.ID
             Case 1 'Channel 2
@@ -571,13 +584,12 @@ Partial Public Class frmPulseSurveyView
     End Sub
 
     ''' <summary>
-    ''' The combo index is passed straight to the alarm manager, so cboAlarmSel's items must follow
-    ''' the manager's 0 to 11 index order.
+    ''' The alarm manager takes its 0 to 11 index, the combo position with unused channels counted in.
     ''' </summary>
     Private Sub BindAlarms()
         Dim lIndex As Integer
 
-        lIndex = cboAlarmSel.SelectedIndex
+        lIndex = ChannelListIndex(cboAlarmSel.SelectedIndex, 4)
 
         txtHighAlarm.Text = Format(m_AlarmManager.GetHighAlarm(lIndex), AppStrings.StrDecimal3Format)
         txtLowAlarm.Text = Format(m_AlarmManager.GetLowAlarm(lIndex), AppStrings.StrDecimal3Format)

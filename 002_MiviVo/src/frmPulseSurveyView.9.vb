@@ -388,10 +388,9 @@ Partial Public Class frmPulseSurveyView
 
         CursorWait()
 
-        ' SelectedIndex is passed where an ePulseUnits value is expected, so the items in
-        ' cboAlarmSel must follow the enum's numbering.
-        dHighAlarm = m_AlarmManager.GetHighAlarm(cboAlarmSel.SelectedIndex)
-        dLowAlarm = m_AlarmManager.GetLowAlarm(cboAlarmSel.SelectedIndex)
+        ' The list position, with unused channels counted in, is the ePulseUnits value.
+        dHighAlarm = m_AlarmManager.GetHighAlarm(ChannelListIndex(cboAlarmSel.SelectedIndex, 4))
+        dLowAlarm = m_AlarmManager.GetLowAlarm(ChannelListIndex(cboAlarmSel.SelectedIndex, 4))
 
         ' Non-numeric input keeps the stored value, and the boxes are then rewritten to show the
         ' value actually kept.
@@ -407,15 +406,15 @@ Partial Public Class frmPulseSurveyView
         txtLowAlarm.Text = dLowAlarm
 
         'Save the values
-        m_AlarmManager.SetHighAlarm(cboAlarmSel.SelectedIndex, dHighAlarm)
-        m_AlarmManager.SetLowAlarm(cboAlarmSel.SelectedIndex, dLowAlarm)
+        m_AlarmManager.SetHighAlarm(ChannelListIndex(cboAlarmSel.SelectedIndex, 4), dHighAlarm)
+        m_AlarmManager.SetLowAlarm(ChannelListIndex(cboAlarmSel.SelectedIndex, 4), dLowAlarm)
 
         'Update the alarm percentage flags
         m_AlarmManager.ShowHigh = chkHighAlarm.Checked
         m_AlarmManager.ShowLow = chkLowAlarm.Checked
 
         'Redraw the alarms
-        m_AlarmManager.DisplayAlarms(cboAlarmSel.SelectedIndex, chkHighAlarm.Checked, chkLowAlarm.Checked)
+        m_AlarmManager.DisplayAlarms(ChannelListIndex(cboAlarmSel.SelectedIndex, 4), chkHighAlarm.Checked, chkLowAlarm.Checked)
 
         'Update the alarm zone rectangles
         ShowAlarmZones(AlarmsToolStripButton.Checked)
