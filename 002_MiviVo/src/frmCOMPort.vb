@@ -191,8 +191,8 @@ Public Class frmCOMPort
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        mobjLogger = New cLogger(AppStrings)
         PopulateString()
+        mobjLogger = New cLogger(AppStrings)
 
     End Sub
     Private Sub PopulateString()

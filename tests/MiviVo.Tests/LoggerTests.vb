@@ -214,6 +214,47 @@ Public Class LoggerTests
         End Using
     End Sub
 
+    ''' <summary>J23: with a Mini on COM96 of the working folder, the logger tree (BuildCOMTree) lists
+    ''' COM96, and ScanCOM on that node (as its context menu and the start-up rescan call it) finds
+    ''' the unit: frmCOMPort turns to its found mode and the unit shows under COM96.</summary>
+    <Fact>
+    Public Sub ComScanOfTheTreesPortFindsTheMini()
+        Dim sConfigHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", m_Folder & "config")
+        Directory.CreateDirectory(m_Folder & "Languages")
+        GarviFen.LanguageLibrary.Initialise(m_Folder & "Languages", New ApplicationStrings(), "English")
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Try
+            Using oUnit As New SimulatedLogger("mini", 96, "MT0096", m_Folder), oMain As New frmMDIMain(), oCOMPort As New frmCOMPort()
+                GetType(frmMDIMain).GetMethod("BuildCOMTree", flags).Invoke(oMain, Nothing)
+                Dim nodCOM As Windows.Forms.TreeNode = oMain.treeLoggers.Nodes("PC").Nodes("COM96")
+                Assert.NotNull(nodCOM)
+                oMain.treeLoggers.SelectedNode = nodCOM
+                GetType(frmMDIMain).GetProperty("mfrmCOMPort", flags).SetValue(oMain, oCOMPort)
+
+                ' The dialog is closed once it shows the unit found, or after 10 s.
+                Dim bFound As Boolean
+                Dim datGiveUp As Date = Date.Now.AddSeconds(10)
+                Using tmr As New Windows.Forms.Timer With {.Interval = 50}
+                    AddHandler tmr.Tick,
+                        Sub()
+                            If oCOMPort.Visible AndAlso (oCOMPort.cmdStatus.Visible OrElse Date.Now > datGiveUp) Then
+                                tmr.Stop()
+                                bFound = oCOMPort.cmdStatus.Visible
+                                oCOMPort.DialogResult = Windows.Forms.DialogResult.Cancel
+                            End If
+                        End Sub
+                    tmr.Start()
+                    GetType(frmMDIMain).GetMethod("ScanCOM", flags).Invoke(oMain, New Object() {96})
+                End Using
+                Assert.True(bFound)
+                Assert.Equal("SPC Mini", nodCOM.Nodes("COM96").Text)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", sConfigHome)
+        End Try
+    End Sub
+
     ''' <summary>J27: Set Up resets the Mini, then sets its clock (BCD) and interval; it logs.</summary>
     <Fact>
     Public Sub MiniSetUpSetsTheClockAndIntervalAndStartsLogging()
