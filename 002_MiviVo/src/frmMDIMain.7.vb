@@ -646,8 +646,8 @@ Partial Public Class frmMDIMain
         If nodePC.Nodes.ContainsKey(strKey) Then
             nodeDevice = nodePC.Nodes.Item(strKey)
             If nodeDevice.Nodes.ContainsKey(strKey) Then
-                nodeDevice.Text = strName
                 With nodeDevice.Nodes.Item(strKey)
+                    .Text = strName
                     .BackColor = .BackColor
                 End With
 

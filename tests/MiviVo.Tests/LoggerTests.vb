@@ -216,7 +216,7 @@ Public Class LoggerTests
 
     ''' <summary>J23: with a Mini on COM96 of the working folder, the logger tree (BuildCOMTree) lists
     ''' COM96, and ScanCOM on that node (as its context menu and the start-up rescan call it) finds
-    ''' the unit: frmCOMPort turns to its found mode and the unit shows under COM96.</summary>
+    ''' the unit: frmCOMPort turns to its found mode and the unit stays shown under COM96.</summary>
     <Fact>
     Public Sub ComScanOfTheTreesPortFindsTheMini()
         Dim sConfigHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
@@ -248,6 +248,14 @@ Public Class LoggerTests
                     GetType(frmMDIMain).GetMethod("ScanCOM", flags).Invoke(oMain, New Object() {96})
                 End Using
                 Assert.True(bFound)
+
+                ' ScanCOM starts the scan again after the dialog: its next find keeps the port's name.
+                Dim datEnd As Date = Date.Now.AddSeconds(4)
+                Do While Date.Now < datEnd
+                    Windows.Forms.Application.DoEvents()
+                    Thread.Sleep(10)
+                Loop
+                Assert.Equal("COM96", nodCOM.Text)
                 Assert.Equal("SPC Mini", nodCOM.Nodes("COM96").Text)
             End Using
         Finally
