@@ -389,6 +389,8 @@ Partial Public Class frmMDIMain
         Dim ProSurveyView As frmProSurveyView
         Dim objProSurvey As cProSurvey
 
+        Dim PulseSurveyView As frmPulseSurveyView
+        Dim objPulseSurvey As cPulseSurvey
 
         ' DoEvents below can run a second Save click before this one ends, and the flag makes that
         ' click return at once. The flag is cleared only at the end of this method.
@@ -453,6 +455,29 @@ Partial Public Class frmMDIMain
                     End If ' edited
                 End If
             End If
+
+            If (TypeOf Child Is frmPulseSurveyView) Then
+                PulseSurveyView = CType(Child, frmPulseSurveyView)
+                strTabName = PulseSurveyView.TabControl.SelectedTab.Name
+                If strTabName = "TabPageSummary" Then
+                    PulseSurveyView.dgvSummary.EndEdit()
+                    System.Windows.Forms.Application.DoEvents()
+
+                    If PulseSurveyView.SurveyEdited() Then
+                        strOriginalName = PulseSurveyView.GetSurveyName()
+                        objPulseSurvey = PulseSurveyView.GetSurvey()
+                        If objPulseSurvey.SurveyName <> vbNullString Then
+                            mobjActiveSurvey = objPulseSurvey
+                            objPulseSurvey.Save(True)
+                            strNewName = objPulseSurvey.SurveyName
+
+                            If strNewName <> strOriginalName Then
+                                UpdateSurveyName(strOriginalName, strNewName)
+                            End If
+                        End If
+                    End If ' edited
+                End If
+            End If
         End If
         ShowStatus(Nothing, -1)
         mbInSaveFlag = False
@@ -490,7 +515,7 @@ Partial Public Class frmMDIMain
     End Sub
 
     ''' <summary>
-    ''' Returns Nothing for pulse views and any other child, so Save As does nothing for them.
+    ''' Returns Nothing for any child that is not a survey view, so Save As does nothing for it.
     ''' </summary>
     Private Function GetActiveSurvey() As ISurvey
         Dim Child As System.Windows.Forms.Form
@@ -500,6 +525,8 @@ Partial Public Class frmMDIMain
         Dim ProSurveyView As frmProSurveyView
         Dim objProSurvey As cProSurvey
 
+        Dim PulseSurveyView As frmPulseSurveyView
+        Dim objPulseSurvey As cPulseSurvey
 
         Child = Me.ActiveMdiChild
         If Child IsNot Nothing Then
@@ -514,6 +541,12 @@ Partial Public Class frmMDIMain
                 ProSurveyView = CType(Child, frmProSurveyView)
                 objProSurvey = ProSurveyView.GetSurvey()
                 Return objProSurvey
+            End If
+
+            If (TypeOf Child Is frmPulseSurveyView) Then
+                PulseSurveyView = CType(Child, frmPulseSurveyView)
+                objPulseSurvey = PulseSurveyView.GetSurvey()
+                Return objPulseSurvey
             End If
         End If
         Return Nothing

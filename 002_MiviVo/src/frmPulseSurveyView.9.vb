@@ -503,6 +503,14 @@ Partial Public Class frmPulseSurveyView
                                 gobjTariffManager.Update(mobjCurrentTariff.Clone)
                                 gobjTariffManager.SaveTariffs()
                                 m_Survey.TariffID = mobjCurrentTariff.ID
+                                Select Case cboChannels.SelectedIndex
+                                    Case 0 'Channel 1
+                                        m_Survey.PulseChannel1.TariffID = mobjCurrentTariff.ID
+                                    Case 1 'Channel 2
+                                        m_Survey.PulseChannel2.TariffID = mobjCurrentTariff.ID
+                                    Case 2 'Channel 3
+                                        m_Survey.PulseChannel3.TariffID = mobjCurrentTariff.ID
+                                End Select
                                 m_Survey.Save(bUpdateGUI)
                             End If
 
@@ -521,6 +529,14 @@ Partial Public Class frmPulseSurveyView
                             gobjTariffManager.SaveTariffs()
                             Me.cboTariffs.Items.Add(objNewTariff)
                             m_Survey.TariffID = objNewTariff.ID
+                            Select Case cboChannels.SelectedIndex
+                                Case 0 'Channel 1
+                                    m_Survey.PulseChannel1.TariffID = objNewTariff.ID
+                                Case 1 'Channel 2
+                                    m_Survey.PulseChannel2.TariffID = objNewTariff.ID
+                                Case 2 'Channel 3
+                                    m_Survey.PulseChannel3.TariffID = objNewTariff.ID
+                            End Select
                             m_Survey.Save(bUpdateGUI)
                             SaveTariff = DialogResult.Yes
                             Exit Do

@@ -284,4 +284,109 @@ Public Class MainWindowTests
         End Using
     End Sub
 
+    ''' <summary>Copies the sample SPC Pulse survey into Samples before the main window starts, then
+    ''' lists that folder and opens the survey with File > Open, as a user would.</summary>
+    Private Shared Function OpenPulseSample(ByRef frm As frmMDIMain) As frmPulseSurveyView
+        Const Name As String = "SPC Pulse Sample Survey"
+        Dim sSamples As String = GetDataPath() & "Surveys/Samples/"
+        Directory.CreateDirectory(sSamples)
+        For Each sExt As String In {".xml", ".csv"}
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Surveys", "Samples", Name & sExt), sSamples & Name & sExt)
+        Next
+        frm = ShowMainWindow()
+        frm.cboSurveyFolders.SelectedItem = "Samples"
+        frm.lstSurveys.SelectedIndex = 0
+        frm.mnuFileOpen.PerformClick()
+        Dim oView As frmPulseSurveyView = CType(frm.ActiveMdiChild, frmPulseSurveyView)
+        ' The view's start-up timer fills the tabs one by one, the alarms tab last.
+        Dim dEnd As Date = Now.AddSeconds(8)
+        While oView.TabControl.TabPages(5).Text = "" And Now < dEnd
+            Application.DoEvents()
+        End While
+        Return oView
+    End Function
+
+    ''' <summary>J5: File > Save with an SPC Pulse survey open saves the name typed on its Summary
+    ''' tab, clears the red marks and renames the survey in the list.</summary>
+    <Fact>
+    Public Sub FileSaveSavesAPulseSurveysSummaryEdit()
+        Dim frm As frmMDIMain = Nothing
+        Dim oView As frmPulseSurveyView = OpenPulseSample(frm)
+        oView.TabControl.SelectedTab = oView.TabPageSummary
+        oView.dgvSummary.CurrentCell = oView.dgvSummary.Rows(1).Cells(1)
+        Assert.True(oView.dgvSummary.BeginEdit(True))
+        oView.dgvSummary.EditingControl.Text = "Plant room week"
+        frm.mnuFile.PerformClick()
+        frm.mnuFileSave.PerformClick()
+
+        Assert.False(oView.SurveyEdited())
+        Dim oDesc As cSurveyDescription = CType(frm.lstSurveys.Items(0), cSurveyDescription)
+        Assert.Equal("Plant room week", oDesc.SurveyName)
+        Assert.Contains("<SurveyName>Plant room week</SurveyName>", File.ReadAllText(oDesc.Folder & oDesc.FileName & ".xml"))
+    End Sub
+
+    ''' <summary>J6: File > Save As with an SPC Pulse survey open copies its .xml and .csv under the
+    ''' name given, and the copy is listed beside it.</summary>
+    <Fact>
+    Public Sub FileSaveAsCopiesAPulseSurvey()
+        Dim frm As frmMDIMain = Nothing
+        OpenPulseSample(frm)
+        Dim sSamples As String = GetDataPath() & "Surveys/Samples/"
+        ' The file dialog: its name box holds the survey's name; a new name, then Save; then OK to
+        ' the note that a survey is two files.
+        AnswerNextDialog(Function(f) Not IsMessageBox(f),
+            Sub(f)
+                Dim oControls As New List(Of Control)({f})
+                Dim i As Integer = 0
+                While i < oControls.Count
+                    oControls.AddRange(oControls(i).Controls.Cast(Of Control)())
+                    i += 1
+                End While
+                oControls.OfType(Of ComboBox)().Single(Function(c) c.Text = "SPC Pulse Sample Survey").Text = "Plant room copy"
+                AnswerNextDialog(AddressOf IsMessageBox, Sub(m) m.DialogResult = DialogResult.OK)
+                oControls.OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
+            End Sub)
+        frm.mnuFile.PerformClick()
+        frm.mnuFileSaveAs.PerformClick()
+
+        Assert.True(File.Exists(sSamples & "Plant room copy.csv"))
+        Assert.Contains("<SurveyName>Plant room copy</SurveyName>", File.ReadAllText(sSamples & "Plant room copy.xml"))
+        Assert.Equal({"Plant room copy", "SPC Pulse Sample Survey"}, frm.lstSurveys.Items.Cast(Of cSurveyDescription)().Select(Function(d) d.SurveyName).OrderBy(Function(s) s))
+    End Sub
+
+    ''' <summary>J18: on an SPC Pulse survey's Costs tab, a rate edited for channel 1, Recalculate, then
+    ''' leaving the tab saves the tariff under a new name; opened again, the survey prices channel 1
+    ''' with that tariff.</summary>
+    <Fact>
+    Public Sub ATariffSavedUnderANewNameIsTheChannelsAfterReopening()
+        Dim frm As frmMDIMain = Nothing
+        Dim oView As frmPulseSurveyView = OpenPulseSample(frm)
+        oView.TabControl.SelectedTab = oView.TabPageCosts
+        Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = oView.C1FlexCosts
+        grid(1, "Rate") = 20.0
+        GetType(frmPulseSurveyView).GetMethod("C1FlexCosts_AfterEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oView,
+            New Object() {grid, New C1.Win.C1FlexGrid.RowColEventArgs(1, grid.Cols("Rate").Index)})
+        oView.btnRecalc.PerformClick()
+
+        ' Save the changed tariff? Yes, under a new name.
+        AnswerNextDialog(AddressOf IsMessageBox,
+            Sub(f)
+                f.DialogResult = DialogResult.Yes
+                AnswerNextDialog(Function(g) TypeOf g Is frmSaveTariff,
+                    Sub(g)
+                        DirectCast(g, frmSaveTariff).TextBox1.Text = "Plant room rate"
+                        DirectCast(g, frmSaveTariff).OK_Button.PerformClick()
+                    End Sub)
+            End Sub)
+        oView.TabControl.SelectedTab = oView.TabPageChart
+
+        frm.mnuFileOpen.PerformClick()
+        Dim oReopened As frmPulseSurveyView = CType(frm.ActiveMdiChild, frmPulseSurveyView)
+        Assert.NotSame(oView, oReopened)
+        oReopened.TabControl.SelectedTab = oReopened.TabPageCosts
+        Assert.Equal("Plant room rate", CType(oReopened.cboTariffs.SelectedItem, cTariff).Name)
+        Assert.Equal(20.0, CDbl(oReopened.C1FlexCosts(1, "Rate")), 4)
+        Assert.Equal(CDbl(oReopened.C1FlexCosts(1, "Energy")) * 0.2, CDbl(oReopened.C1FlexCosts(1, "Cost")), 3)
+    End Sub
+
 End Class
