@@ -301,12 +301,12 @@ Partial Public Class frmPulseSurveyView
             .Item(9, "C1 Consumption") = dC1
             .Item(9, "C2 Consumption") = dC2
             .Item(9, "C3 Consumption") = dC3
-            ' Channel energy is consumption * CalorificValue * CalorificValuekWhFactor, for
-            ' example 10 * 2 * 3 = 60. The same product is applied to the average, mid-range, max,
-            ' min and total rows.
-            .Item(9, "C1 Energy") = dC1 * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
-            .Item(9, "C2 Energy") = dC2 * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
-            .Item(9, "C3 Energy") = dC3 * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
+            ' Channel energy is consumption * StandardUnitsFactor * CalorificValue *
+            ' CalorificValuekWhFactor, for example 10 * 0.5 * 2 * 3 = 30. The same product is applied
+            ' to the average, mid-range, max, min, deviation and total rows.
+            .Item(9, "C1 Energy") = dC1 * m_Survey.PulseChannel1.StandardUnitsFactor * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
+            .Item(9, "C2 Energy") = dC2 * m_Survey.PulseChannel2.StandardUnitsFactor * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
+            .Item(9, "C3 Energy") = dC3 * m_Survey.PulseChannel3.StandardUnitsFactor * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
             .Item(9, "C1 Cost") = dCost1
             .Item(9, "C2 Cost") = dCost2
             .Item(9, "C3 Cost") = dCost3
@@ -323,9 +323,9 @@ Partial Public Class frmPulseSurveyView
             .Item(10, "C1 Consumption") = (iMaxC1 + iMinC1) / 2
             .Item(10, "C2 Consumption") = (iMaxC2 + iMinC2) / 2
             .Item(10, "C3 Consumption") = (iMaxC3 + iMinC3) / 2
-            .Item(10, "C1 Energy") = .Item(10, "C1 Consumption") * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
-            .Item(10, "C2 Energy") = .Item(10, "C2 Consumption") * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
-            .Item(10, "C3 Energy") = .Item(10, "C3 Consumption") * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
+            .Item(10, "C1 Energy") = .Item(10, "C1 Consumption") * m_Survey.PulseChannel1.StandardUnitsFactor * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
+            .Item(10, "C2 Energy") = .Item(10, "C2 Consumption") * m_Survey.PulseChannel2.StandardUnitsFactor * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
+            .Item(10, "C3 Energy") = .Item(10, "C3 Consumption") * m_Survey.PulseChannel3.StandardUnitsFactor * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
             .Item(10, "C1 Cost") = (iMaxCost1 + iMinCost1) / 2
             .Item(10, "C2 Cost") = (iMaxCost2 + iMinCost2) / 2
             .Item(10, "C3 Cost") = (iMaxCost3 + iMinCost3) / 2
@@ -342,9 +342,9 @@ Partial Public Class frmPulseSurveyView
             ' The time of the maximum consumption also marks the maximum energy. This holds
             ' because the conversion factor is a constant multiplier, which keeps the order when
             ' it is positive.
-            .Item(12, "C1 Energy") = iMaxC1 * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
-            .Item(12, "C2 Energy") = iMaxC2 * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
-            .Item(12, "C3 Energy") = iMaxC3 * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
+            .Item(12, "C1 Energy") = iMaxC1 * m_Survey.PulseChannel1.StandardUnitsFactor * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
+            .Item(12, "C2 Energy") = iMaxC2 * m_Survey.PulseChannel2.StandardUnitsFactor * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
+            .Item(12, "C3 Energy") = iMaxC3 * m_Survey.PulseChannel3.StandardUnitsFactor * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
             .Item(12, "C1 Cost") = iMaxCost1
             .Item(12, "C2 Cost") = iMaxCost2
             .Item(12, "C3 Cost") = iMaxCost3
@@ -388,9 +388,9 @@ Partial Public Class frmPulseSurveyView
             .Item(15, "C1 Consumption") = iMinC1
             .Item(15, "C2 Consumption") = iMinC2
             .Item(15, "C3 Consumption") = iMinC3
-            .Item(15, "C1 Energy") = iMinC1 * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
-            .Item(15, "C2 Energy") = iMinC2 * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
-            .Item(15, "C3 Energy") = iMinC3 * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
+            .Item(15, "C1 Energy") = iMinC1 * m_Survey.PulseChannel1.StandardUnitsFactor * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
+            .Item(15, "C2 Energy") = iMinC2 * m_Survey.PulseChannel2.StandardUnitsFactor * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
+            .Item(15, "C3 Energy") = iMinC3 * m_Survey.PulseChannel3.StandardUnitsFactor * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
             .Item(15, "C1 Cost") = iMinCost1
             .Item(15, "C2 Cost") = iMinCost2
             .Item(15, "C3 Cost") = iMinCost3
@@ -491,19 +491,19 @@ Partial Public Class frmPulseSurveyView
                 ' When the channel conversion factor is zero or negative, the energy and CO2
                 ' deviation cells are left as they were.
                 If m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor > 0 Then
-                    .Item(19, "C1 Energy") = dStdDev * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
+                    .Item(19, "C1 Energy") = dStdDev * m_Survey.PulseChannel1.StandardUnitsFactor * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
                     .Item(19, "C1 CO2") = .Item(19, "C1 Energy") * m_Survey.PulseChannel1.CO2Factor
                 End If
                 dStdDev = (System.Math.Sqrt(sum1C2 - sumC2 * dC2) / n)
                 .Item(19, "C2 Consumption") = dStdDev
                 If m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor > 0 Then
-                    .Item(19, "C2 Energy") = dStdDev * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
+                    .Item(19, "C2 Energy") = dStdDev * m_Survey.PulseChannel2.StandardUnitsFactor * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
                     .Item(19, "C2 CO2") = .Item(19, "C2 Energy") * m_Survey.PulseChannel2.CO2Factor
                 End If
                 dStdDev = (System.Math.Sqrt(sum1C3 - sumC3 * dC3) / n)
                 .Item(19, "C3 Consumption") = dStdDev
                 If m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor > 0 Then
-                    .Item(19, "C3 Energy") = dStdDev * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
+                    .Item(19, "C3 Energy") = dStdDev * m_Survey.PulseChannel3.StandardUnitsFactor * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
                     .Item(19, "C3 CO2") = .Item(19, "C3 Energy") * m_Survey.PulseChannel3.CO2Factor
                 End If
 
@@ -523,9 +523,9 @@ Partial Public Class frmPulseSurveyView
             .Item(21, "C1 Consumption") = sumC1
             .Item(21, "C2 Consumption") = sumC2
             .Item(21, "C3 Consumption") = sumC3
-            .Item(21, "C1 Energy") = sumC1 * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
-            .Item(21, "C2 Energy") = sumC2 * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
-            .Item(21, "C3 Energy") = sumC3 * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
+            .Item(21, "C1 Energy") = sumC1 * m_Survey.PulseChannel1.StandardUnitsFactor * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
+            .Item(21, "C2 Energy") = sumC2 * m_Survey.PulseChannel2.StandardUnitsFactor * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
+            .Item(21, "C3 Energy") = sumC3 * m_Survey.PulseChannel3.StandardUnitsFactor * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
             .Item(21, "C1 Cost") = sumCost1
             .Item(21, "C2 Cost") = sumCost2
             .Item(21, "C3 Cost") = sumCost3

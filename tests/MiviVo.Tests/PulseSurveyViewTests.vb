@@ -313,4 +313,35 @@ Public Class PulseSurveyViewTests
         Assert.Equal(New Single() {10, 20, 20}, Enumerable.Range(0, 3).Select(Function(i) oData.Consumption(1, i)).ToArray())
     End Sub
 
+    ''' <summary>J17, J20: with the gas channel counted in cu ft (0.02832 m3 a cu ft), its kWh and CO2
+    ''' columns in the Statistics agree with the survey's energy total.</summary>
+    <Fact>
+    Public Sub AChannelInCubicFeetHasItsKWhColumnAgreeWithTheTotal()
+        gobjTariffManager = New cTariffManager()
+        Dim oSurvey As cPulseSurvey = OpenSurvey()
+        oSurvey.PulseChannel2.Units = "cu ft"
+        oSurvey.PulseChannel2.StandardUnitsFactor = 0.02832
+        Dim aTariffs() As cTariffs = Tariffs()
+        oSurvey.LoadData(aTariffs)
+        Dim oView As New frmPulseSurveyView()
+        Try
+            oView.SetSurveyListener(New cSurveyListener())
+            oView.ShowView()
+            oView.SetTariffsEx(aTariffs)
+            oView.SetSurvey(oSurvey)
+            For i As Integer = 1 To 20
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            Next
+
+            oView.TabControl.SelectedIndex = 3
+            Dim dGas As Double = 11 * 0.02832 * GasKWhPerM3
+            Assert.Equal(55 + dGas, CDbl(oView.C1FlexStatistics(21, "Energy")), 3)
+            Assert.Equal(dGas, CDbl(oView.C1FlexStatistics(21, "C2 Energy")), 3)
+            Assert.Equal(dGas * 0.2, CDbl(oView.C1FlexStatistics(21, "C2 CO2")), 3)
+        Finally
+            oView.Dispose()
+        End Try
+    End Sub
+
 End Class
