@@ -495,14 +495,14 @@ Partial Public Class frmPulseSurveyView
 
                             ' The global tariff list and the survey are saved only if the
                             ' channel's list accepts the update; Yes is returned either way.
-                            If mobjTariffs(cboChannels.SelectedIndex).Update(mobjCurrentTariff) = True Then
+                            If mobjTariffs(ChannelListIndex(cboChannels.SelectedIndex, 1)).Update(mobjCurrentTariff) = True Then
                                 mobjCurrentTariff.SetDirtyFlag(False)
                                 ' The global manager gets a clone rather than the instance held by
                                 ' the channel list.
                                 gobjTariffManager.Update(mobjCurrentTariff.Clone)
                                 gobjTariffManager.SaveTariffs()
                                 m_Survey.TariffID = mobjCurrentTariff.ID
-                                Select Case cboChannels.SelectedIndex
+                                Select Case ChannelListIndex(cboChannels.SelectedIndex, 1)
                                     Case 0 'Channel 1
                                         m_Survey.PulseChannel1.TariffID = mobjCurrentTariff.ID
                                     Case 1 'Channel 2
@@ -522,13 +522,13 @@ Partial Public Class frmPulseSurveyView
                             ' only the name and bands come from the user.
                             objNewTariff = gobjTariffManager.Add(sTariffName, mobjCurrentTariff.Supplier, mobjCurrentTariff.Utility)
                             objNewTariff.TariffItems = GetTariffItemsFromGrid()
-                            mobjTariffs(cboChannels.SelectedIndex).Add(objNewTariff)
+                            mobjTariffs(ChannelListIndex(cboChannels.SelectedIndex, 1)).Add(objNewTariff)
                             mobjCurrentTariff.SetDirtyFlag(False)
                             gobjTariffManager.Update(objNewTariff)
                             gobjTariffManager.SaveTariffs()
                             Me.cboTariffs.Items.Add(objNewTariff)
                             m_Survey.TariffID = objNewTariff.ID
-                            Select Case cboChannels.SelectedIndex
+                            Select Case ChannelListIndex(cboChannels.SelectedIndex, 1)
                                 Case 0 'Channel 1
                                     m_Survey.PulseChannel1.TariffID = objNewTariff.ID
                                 Case 1 'Channel 2
