@@ -69,8 +69,8 @@ Public Class frmNewSurveyFolder
     End Sub
 
     ''' <summary>
-    ''' btnOK carries DialogResult.OK, so every press starts a close; this is what stops it after
-    ''' validation fails.
+    ''' After a rejected OK press this stops any other close (the window's close box) until OK
+    ''' passes or Cancel is pressed.
     ''' </summary>
     Private Sub frmNewSurveyFolder_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If m_CancelFlag Then
@@ -104,7 +104,9 @@ Public Class frmNewSurveyFolder
             m_CancelFlag = True
         End If
 
-
+        ' The buttons carry no DialogResult: Mono closes a dialog as soon as a button's
+        ' DialogResult is set, before its Click handler runs, so each handler closes it here.
+        If Not m_CancelFlag Then Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
     ''' <summary>
@@ -126,6 +128,7 @@ Public Class frmNewSurveyFolder
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         m_CancelFlag = False
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
     ''' <summary>

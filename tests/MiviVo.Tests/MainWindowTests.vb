@@ -199,6 +199,34 @@ Public Class MainWindowTests
         CloseMainWindow(frm)
     End Sub
 
+    ''' <summary>J2: Find Survey > Add with the name left empty: OK gives its message and the
+    ''' dialog stays open; Cancel then closes it and no folder is added.</summary>
+    <Fact>
+    Public Sub AddingAFolderWithNoNameKeepsTheDialogOpenAndAddsNothing()
+        Dim frm As frmMDIMain = ShowMainWindow()
+        Dim bAsked As Boolean = False
+        Dim bStillOpen As Boolean = False
+        AnswerNextDialog(Function(f) TypeOf f Is frmSurveyFolders,
+            Sub(f)
+                Dim d As frmSurveyFolders = DirectCast(f, frmSurveyFolders)
+                AnswerNextDialog(Function(g) TypeOf g Is frmNewSurveyFolder,
+                    Sub(g)
+                        Dim n As frmNewSurveyFolder = DirectCast(g, frmNewSurveyFolder)
+                        n.TextBox1.Text = String.Empty
+                        AnswerNextDialog(AddressOf IsMessageBox, Sub(m) bAsked = True)
+                        n.btnOK.PerformClick()
+                        bStillOpen = n.Visible And n.DialogResult = DialogResult.None
+                        n.btnCancel.PerformClick()
+                    End Sub)
+                d.btnAdd.PerformClick()
+                Assert.Equal(2, d.lstFolders.Items.Count)
+            End Sub)
+        frm.btnSurveyFolders.PerformClick()
+        Assert.True(bAsked)
+        Assert.True(bStillOpen)
+        CloseMainWindow(frm)
+    End Sub
+
     ''' <summary>J1, J11, J12, J14: the main window loads at its saved place and size with its
     ''' tree, folder box and survey list; the View toggles hide and show its parts; options changed
     ''' in Tools > Options and the window's place are saved on closing and read back from the
