@@ -11,6 +11,7 @@ Public Class frmSetUpSurveySPC2
 
     Private m_StopCascadeFlag As Boolean = False
     Private m_DurationSecs As Long
+    Private m_LimitMessageDue As Boolean
 
     Private ReadOnly Property AppStrings() As ApplicationStrings
         Get
@@ -259,10 +260,10 @@ Public Class frmSetUpSurveySPC2
             If oLogger.IsMark2 Then
                 ' Below one second per record the interval stays at its 1 s minimum.
                 If nDurationSecs < oLogger.MaxRecords Then
-                    MsgBox("Minimum survey length reached.", MsgBoxStyle.Information)
+                    ShowLimitMessage("Minimum survey length reached.")
                     m_IntervalSecs = 1
                 ElseIf nDurationSecs > 86400& * 28& * 3& Then
-                    MsgBox("Maximum survey length reached.", MsgBoxStyle.Information)
+                    ShowLimitMessage("Maximum survey length reached.")
                     m_IntervalSecs = 36
                 Else
                     ' The interval is the duration spread over the logger's record capacity. With
@@ -286,6 +287,23 @@ Public Class frmSetUpSurveySPC2
         End If
     End Sub
 
+    ''' <summary>
+    ''' Shows a survey length message once the up-down's event has returned and the mouse button
+    ''' is up. Mono's up-down repeats while its button is held, and a box shown before it has seen
+    ''' the button's release takes that release away, so it would repeat for ever. Repeats while
+    ''' the message is due show no second box.
+    ''' </summary>
+    Private Sub ShowLimitMessage(ByVal sMessage As String)
+        If m_LimitMessageDue Then Return
+        m_LimitMessageDue = True
+        Me.BeginInvoke(New MethodInvoker(Sub()
+                                             Do While Control.MouseButtons <> MouseButtons.None
+                                                 Application.DoEvents()
+                                             Loop
+                                             MsgBox(sMessage, MsgBoxStyle.Information)
+                                             m_LimitMessageDue = False
+                                         End Sub))
+    End Sub
 
     Private Sub ShowInfo()
         Dim sInfo As String = String.Empty
