@@ -49,6 +49,10 @@ Public Module Program
         End If
         If lstArgs.Count > 2 Then
             objUnit.Serial = lstArgs(2)
+        ElseIf TypeOf objUnit Is SimMini Then
+            ' An SPC Mini's serial is a number with no leading zero, 100000 plus n: the program
+            ' keys the unit's USB node by it and finds the node again by its Val.
+            objUnit.Serial = (100000 + nCOM).ToString()
         ElseIf String.IsNullOrEmpty(objUnit.Serial) Then
             objUnit.Serial = lstArgs(0).Substring(0, 2).ToUpperInvariant() & nCOM.ToString("0000")
         End If
