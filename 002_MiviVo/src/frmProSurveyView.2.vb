@@ -62,8 +62,18 @@ Partial Public Class frmProSurveyView
             m_AlarmManager.SetLowAlarm(1, mobjSurvey.LowCurrent2Alarm)
             m_AlarmManager.SetHighAlarm(2, mobjSurvey.HighCurrent3Alarm)
             m_AlarmManager.SetLowAlarm(2, mobjSurvey.LowCurrent3Alarm)
+            m_AlarmManager.SetHighAlarm(3, mobjSurvey.HighVoltageAlarm)
+            m_AlarmManager.SetLowAlarm(3, mobjSurvey.LowVoltageAlarm)
+            m_AlarmManager.SetHighAlarm(4, mobjSurvey.HighPowerFactorAlarm)
+            m_AlarmManager.SetLowAlarm(4, mobjSurvey.LowPowerFactorAlarm)
+            m_AlarmManager.SetHighAlarm(5, mobjSurvey.HighEnergyAlarm)
+            m_AlarmManager.SetLowAlarm(5, mobjSurvey.LowEnergyAlarm)
+            m_AlarmManager.SetHighAlarm(6, mobjSurvey.HighPowerAlarm)
+            m_AlarmManager.SetLowAlarm(6, mobjSurvey.LowPowerAlarm)
             m_AlarmManager.SetHighAlarm(7, mobjSurvey.HighCostAlarm)
             m_AlarmManager.SetLowAlarm(7, mobjSurvey.LowCostAlarm)
+            m_AlarmManager.SetHighAlarm(8, mobjSurvey.HighCO2Alarm)
+            m_AlarmManager.SetLowAlarm(8, mobjSurvey.LowCO2Alarm)
         End If
         ' The flag marks the following assignments as programmatic; handlers that test it, such as
         ' cboDataInterval_SelectedIndexChanged, return early instead of reloading data.
@@ -428,7 +438,8 @@ Partial Public Class frmProSurveyView
         TabControl.TabPages(4).Text = AppStrings.SurveyCommonTabCost
         TabControl.Refresh()
 
-        cboAlarmSel.SelectedIndex = 0
+        ' After a reload the alarm variable shown before stays chosen.
+        If cboAlarmSel.SelectedIndex = -1 Then cboAlarmSel.SelectedIndex = 0
         TabControl.TabPages(5).Text = AppStrings.SurveyCommonTabAlarm
         TabControl.Refresh()
 

@@ -80,7 +80,7 @@ Partial Public Class frmProSurveyView
         Dim liIndex As Integer
 
 
-        ' Skipped while Reload clears the selection to -1, which is not a valid alarm index.
+        ' Skipped while mbCascadeFlag marks a programmatic change.
         If Not mbCascadeFlag Then
             liIndex = cboAlarmSel.SelectedIndex
 
@@ -475,7 +475,7 @@ Partial Public Class frmProSurveyView
     End Sub
 
     Private Sub UpdateAlarms()
-        ' Skipped during Reload's programmatic reset of the selector.
+        ' Skipped while SetSurvey sets the ticks.
         If mbCascadeFlag = False Then
             cursorwait()
 
@@ -562,12 +562,6 @@ Partial Public Class frmProSurveyView
         ' Grids are unbound before LoadData so they are not bound to data that is being replaced.
         dgvData.DataSource = Nothing
         C1FlexAlarms.DataSource = Nothing
-        ' The flag is raised around the programmatic index change so
-        ' cboAlarmSel_SelectedIndexChanged skips it. Without it, the handler would ask the alarm
-        ' manager for index -1.
-        mbCascadeFlag = True
-        cboAlarmSel.SelectedIndex = -1
-        mbCascadeFlag = False
         mobjSurvey.LoadData(mobjCurrentTariff)
         SetSurvey(mobjSurvey)
 
@@ -644,8 +638,18 @@ Partial Public Class frmProSurveyView
             m_AlarmManager.SetLowAlarm(1, mobjSurvey.LowCurrent2Alarm)
             m_AlarmManager.SetHighAlarm(2, mobjSurvey.HighCurrent3Alarm) 'current 3
             m_AlarmManager.SetLowAlarm(2, mobjSurvey.LowCurrent3Alarm)
+            m_AlarmManager.SetHighAlarm(3, mobjSurvey.HighVoltageAlarm) 'voltage
+            m_AlarmManager.SetLowAlarm(3, mobjSurvey.LowVoltageAlarm)
+            m_AlarmManager.SetHighAlarm(4, mobjSurvey.HighPowerFactorAlarm) 'power factor
+            m_AlarmManager.SetLowAlarm(4, mobjSurvey.LowPowerFactorAlarm)
+            m_AlarmManager.SetHighAlarm(5, mobjSurvey.HighEnergyAlarm) 'energy
+            m_AlarmManager.SetLowAlarm(5, mobjSurvey.LowEnergyAlarm)
+            m_AlarmManager.SetHighAlarm(6, mobjSurvey.HighPowerAlarm) 'power
+            m_AlarmManager.SetLowAlarm(6, mobjSurvey.LowPowerAlarm)
             m_AlarmManager.SetHighAlarm(7, mobjSurvey.HighCostAlarm)
             m_AlarmManager.SetLowAlarm(7, mobjSurvey.LowCostAlarm)
+            m_AlarmManager.SetHighAlarm(8, mobjSurvey.HighCO2Alarm) 'CO2
+            m_AlarmManager.SetLowAlarm(8, mobjSurvey.LowCO2Alarm)
 
         End If
         DrawChart()

@@ -137,6 +137,33 @@ Public Class ProSurveyViewTests
         WaitForWorkers()
     End Sub
 
+    ''' <summary>Answers the next modal dialog of the given kind from a timer, which ticks inside
+    ''' the dialog's own message loop.</summary>
+    Private Shared Sub AnswerNextDialog(isIt As Func(Of Form, Boolean), answer As DialogResult)
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If f.Visible AndAlso f.Modal AndAlso isIt(f) Then
+                        tmr.Stop()
+                        tmr.Dispose()
+                        f.DialogResult = answer
+                        Exit For
+                    End If
+                Next
+            End Sub
+        tmr.Start()
+    End Sub
+
+    Private Shared Function IsMessageBox(f As Form) As Boolean
+        Return f.GetType().Name = "MessageBoxForm"
+    End Function
+
+    ''' <summary>Raises a control's key event (OnKeyPress, OnKeyDown) as the keyboard does.</summary>
+    Private Shared Sub Press(c As Control, sMethod As String, e As EventArgs)
+        GetType(Control).GetMethod(sMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
     ' ---- one test a job ----
 
     ''' <summary>J15: the readings become power, apparent power, reactive energy, power factor,
@@ -327,6 +354,69 @@ Public Class ProSurveyViewTests
         frm.cboAlarmSel.SelectedIndex = 7
         Assert.Equal(oSaved.HighCostAlarm, CDbl(frm.txtHighAlarm.Text), 3)
         Assert.Equal(oSaved.LowCostAlarm, CDbl(frm.txtLowAlarm.Text), 3)
+    End Sub
+
+    ''' <summary>J18, J19: a rate typed on the Costs tab and saved as the tariff on going to the
+    ''' Alarms tab (Yes, then OK to its name) saves and reloads the survey; the view goes on with the
+    ''' alarm variable it showed and that variable's readings.</summary>
+    <Fact>
+    Public Sub SavingAnEditedTariffOnGoingToTheAlarmsTabKeepsTheViewOnItsAlarmVariable()
+        Dim sConfigHome As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", m_Folder & "config")
+        Try
+            gobjTariffManager = New cTariffManager()
+            Dim frm As frmProSurveyView = OpenView(WriteSurvey())
+            frm.TabControl.SelectedIndex = 5
+            frm.cboAlarmSel.SelectedIndex = 3
+            ' Voltage above 249 or below 231: the readings of 230, 250 and 250 V.
+            Assert.Equal(4, frm.C1FlexAlarms.Rows.Count)
+
+            frm.TabControl.SelectedIndex = 4
+            Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = frm.C1FlexCosts
+            Dim nRate As Integer = grid.Cols("Rate").Index
+            grid.Select(grid.GetCellRange(1, nRate, 1, nRate), True)
+            Press(grid, "OnKeyPress", New KeyPressEventArgs("2"c))
+            AnswerNextDialog(AddressOf IsMessageBox, DialogResult.Yes)
+            AnswerNextDialog(Function(f) TypeOf f Is frmSaveTariff, DialogResult.OK)
+            frm.TabControl.SelectedIndex = 5
+            WaitForTabs()
+
+            Assert.False(frm.IsDisposed)
+            Assert.Equal(2.0, CDbl(grid(1, "Rate")), 4)
+            Assert.Equal(3, frm.cboAlarmSel.SelectedIndex)
+            Assert.Equal(4, frm.C1FlexAlarms.Rows.Count)
+            Assert.Equal(230.0, CDbl(frm.C1FlexAlarms(1, "Voltage")), 4)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", sConfigHome)
+        End Try
+    End Sub
+
+    ''' <summary>J19: levels of every kind typed on the Alarms tab (Enter after each) are kept with
+    ''' the survey when the view is closed (Yes to saving them) and are shown when it is opened
+    ''' again.</summary>
+    <Fact>
+    Public Sub AlarmLevelsOfEveryKindAreKeptOverCloseAndReopen()
+        ' High and low of currents 1-3, voltage, power factor, energy, power, cost and CO2.
+        Dim aLevels As Double(,) = {{25, 5}, {26, 6}, {27, 7}, {245, 239}, {0.9, 0.6}, {2.4, 1.3}, {14, 7.5}, {0.24, 0.13}, {1.2, 0.65}}
+        Dim frm As frmProSurveyView = OpenView(WriteSurvey())
+        frm.TabControl.SelectedIndex = 5
+        For i As Integer = 0 To 8
+            frm.cboAlarmSel.SelectedIndex = i
+            frm.txtHighAlarm.Text = CStr(aLevels(i, 0))
+            frm.txtLowAlarm.Text = CStr(aLevels(i, 1))
+            Press(frm.txtLowAlarm, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Next
+        AnswerNextDialog(AddressOf IsMessageBox, DialogResult.Yes)
+        frm.Close()
+        Assert.True(frm.IsDisposed)
+
+        frm = OpenView(ReadSurvey(m_Folder))
+        frm.TabControl.SelectedIndex = 5
+        For i As Integer = 0 To 8
+            frm.cboAlarmSel.SelectedIndex = i
+            Assert.Equal(aLevels(i, 0), CDbl(frm.txtHighAlarm.Text), 3)
+            Assert.Equal(aLevels(i, 1), CDbl(frm.txtLowAlarm.Text), 3)
+        Next
     End Sub
 
     ''' <summary>J20: the summary's typed edits are marked and come back through GetSurvey: the
