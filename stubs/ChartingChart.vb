@@ -128,11 +128,17 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End Select
         End Function
 
-        ''' <summary>The legend's rectangle in percent of the chart's size (empty when no legend is drawn).</summary>
+        ''' <summary>
+        ''' The legend's rectangle in percent of the chart's size (empty when no legend is drawn). MS Chart
+        ''' keeps a third of a "W" of the legend's font above and below the items, where ZedGraph's box
+        ''' fits them closely; without it a label laid over the legend (the cross-hair read-out) is too
+        ''' low for a line of text, which Mono then leaves out.
+        ''' </summary>
         Friend Function LegendRectPercent() As RectangleF
             Dim pane As ZedGraph.GraphPane = LayoutPane()
             If Not pane.Legend.IsVisible Then Return RectangleF.Empty
             Dim r As RectangleF = pane.Legend.Rect
+            r.Inflate(0, CSng(Math.Ceiling(pane.Legend.FontSpec.Size / 3)))
             Dim w As Single = Math.Max(1, Width)
             Dim h As Single = Math.Max(1, Height)
             Return New RectangleF(r.X * 100 / w, r.Y * 100 / h, r.Width * 100 / w, r.Height * 100 / h)
