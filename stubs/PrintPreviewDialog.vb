@@ -1,6 +1,7 @@
 ' Stand-in for the Print button of System.Windows.Forms.PrintPreviewDialog: Mono's dialog draws the
 ' button but leaves it unimplemented (it writes "do print here" to the console and prints nothing).
-' This dialog is the same dialog with that button printing the previewed document. It is declared
+' This dialog is the same dialog with that button printing the previewed document, landscape pages
+' previewed whole and the document's controller given back on closing (see below). It is declared
 ' in the program's root namespace MiviVo, so the program's "New PrintPreviewDialog" finds it before
 ' the imported System.Windows.Forms one; the grid stand-in's preview uses it too. A base dialog
 ' without Mono's ToolBar (.NET's has a working ToolStrip) gets nothing added. PicturePrintController,
@@ -13,12 +14,31 @@ Namespace MiviVo
     Public Class PrintPreviewDialog
         Inherits System.Windows.Forms.PrintPreviewDialog
 
+        Private m_Controller As PrintController
+
+        ' Mono's preview control (its controller in the field "controller") gets one that turns the
+        ' paper of landscape pages, as .NET's preview does.
+        Public Sub New()
+            Dim f As Reflection.FieldInfo = GetType(PrintPreviewControl).GetField("controller", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If f IsNot Nothing Then f.SetValue(PrintPreviewControl, New TurnedPreviewController())
+        End Sub
+
+        ' Mono's preview control puts its controller on the document only when the document holds
+        ' none of that kind, and leaves it there: a later preview of the same document drew into the
+        ' earlier preview and stayed blank. The document gets its own controller back on closing, as
+        ' .NET's preview gives it back.
         Protected Overrides Sub OnLoad(e As EventArgs)
+            If Document IsNot Nothing Then m_Controller = Document.PrintController
             MyBase.OnLoad(e)
             For Each c As Control In Controls
                 Dim bar As ToolBar = TryCast(c, ToolBar)
                 If bar IsNot Nothing Then AddHandler bar.ButtonClick, AddressOf ToolBarButtonClick
             Next
+        End Sub
+
+        Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
+            If Document IsNot Nothing Then Document.PrintController = m_Controller
+            MyBase.OnFormClosed(e)
         End Sub
 
         ' Mono tags its buttons 0 (Print) to 6; only Print is handled here, the others stay Mono's.
@@ -39,6 +59,21 @@ Namespace MiviVo
                 doc.PrintController = preview
             End Try
         End Sub
+    End Class
+
+    ''' <summary>
+    ''' Mono's preview pictures are as big as the paper standing upright, which cut off the right of a
+    ''' landscape page; for a landscape page this controller has them made with the paper turned.
+    ''' </summary>
+    Friend Class TurnedPreviewController
+        Inherits PreviewPrintController
+
+        Public Overrides Function OnStartPage(document As PrintDocument, e As PrintPageEventArgs) As Graphics
+            If Not e.PageSettings.Landscape Then Return MyBase.OnStartPage(document, e)
+            Dim turned As PageSettings = CType(e.PageSettings.Clone(), PageSettings)
+            turned.PaperSize = New PaperSize(turned.PaperSize.PaperName, turned.PaperSize.Height, turned.PaperSize.Width)
+            Return MyBase.OnStartPage(document, New PrintPageEventArgs(e.Graphics, e.MarginBounds, e.PageBounds, turned))
+        End Function
     End Class
 
     ''' <summary>
