@@ -45,6 +45,7 @@ Partial Public Class frmPulseSurveyView
 
         ' Channels whose utility is None are left out, so position 0 holds the first active
         ' channel, not always channel 1.
+        m_ListedUtilities = {m_Survey.PulseChannel1.Utility, m_Survey.PulseChannel2.Utility, m_Survey.PulseChannel3.Utility}
         cboChannels.Items.Clear()
         If m_Survey.PulseChannel1.Utility <> AppStrings.None Then
             cboChannels.Items.Add(m_Survey.PulseChannel1.Description)

@@ -241,15 +241,19 @@ Partial Public Class frmPulseSurveyView
 #End Region
 
 
+    ' The channels' utilities when SetSurvey (and the Timer1 tick it starts) filled cboChannels and
+    ' cboAlarmSel; a later Summary change does not refill the two lists.
+    Private m_ListedUtilities() As String
+
     ''' <summary>
     ''' cboChannels (one entry a channel) and cboAlarmSel (four) leave out the channels whose utility
-    ''' is None: this gives the index a list position has with all three channels listed, so with
-    ''' channel 1 unused position 0 gives channel 2's index. Position -1 stays -1.
+    ''' was None when they were filled: this gives the index a list position has with all three
+    ''' channels listed, so with channel 1 unused position 0 gives channel 2's index. Position -1
+    ''' stays -1.
     ''' </summary>
     Private Function ChannelListIndex(ByVal iPosition As Integer, ByVal nPerChannel As Integer) As Integer
-        Dim aUtilities() As String = {m_Survey.PulseChannel1.Utility, m_Survey.PulseChannel2.Utility, m_Survey.PulseChannel3.Utility}
         For i As Integer = 0 To 2
-            If aUtilities(i) = AppStrings.None AndAlso iPosition >= i * nPerChannel Then iPosition += nPerChannel
+            If m_ListedUtilities(i) = AppStrings.None AndAlso iPosition >= i * nPerChannel Then iPosition += nPerChannel
         Next
         Return iPosition
     End Function

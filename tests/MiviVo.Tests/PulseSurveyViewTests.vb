@@ -312,30 +312,43 @@ Public Class PulseSurveyViewTests
     End Sub
 
     ''' <summary>J18, J19: with channel 1 unused the Costs and Alarms lists start at the gas channel, and its entries
-    ''' show the gas channel's tariff and alarm levels.</summary>
+    ''' show the gas channel's tariff and alarm levels. Channel 1 set to None on the Summary tab and saved keeps
+    ''' its entries till the survey is opened again, and the gas entries still show the gas channel.</summary>
     <Fact>
     Public Sub WithChannel1UnusedTheGasEntriesShowTheGasChannel()
-        gobjTariffManager = New cTariffManager()
-        Dim oSurvey As cPulseSurvey = OpenSurvey()
-        oSurvey.PulseChannel1.Utility = "None"
-        oSurvey.PulseChannel1.Units = "None"
-        Dim aTariffs() As cTariffs = Tariffs()
-        oSurvey.LoadData(aTariffs)
-        Dim oView As frmPulseSurveyView = ShowView(oSurvey, aTariffs, New cChartSettings() With {.C2Y1 = True, .Y1AxisUnits = "m3"})
-        Try
-            oView.TabControl.SelectedIndex = 4
-            Assert.Equal("Office gas", oView.cboChannels.Text)
-            Assert.Equal(2, CInt(CType(oView.cboTariffs.SelectedItem, cTariff).ID))
-            Assert.Equal(3.0, CDbl(oView.C1FlexCosts(1, "Rate")), 3)
-            Assert.Equal(11 * GasKWhPerM3, CDbl(oView.C1FlexCosts(1, "Energy")), 3)
+        For Each bInSummary As Boolean In {False, True}
+            gobjTariffManager = New cTariffManager()
+            Dim oSurvey As cPulseSurvey = OpenSurvey()
+            If Not bInSummary Then
+                oSurvey.PulseChannel1.Utility = "None"
+                oSurvey.PulseChannel1.Units = "None"
+            End If
+            Dim aTariffs() As cTariffs = Tariffs()
+            oSurvey.LoadData(aTariffs)
+            Dim oView As frmPulseSurveyView = ShowView(oSurvey, aTariffs, New cChartSettings() With {.C2Y1 = True, .Y1AxisUnits = "m3"})
+            Try
+                ' The gas entries' positions in the two lists.
+                Dim iGas As Integer = 0
+                If bInSummary Then
+                    ' As a saved Summary edit leaves the view's survey.
+                    oSurvey.PulseChannel1.Utility = "None"
+                    iGas = 1
+                End If
+                oView.TabControl.SelectedIndex = 4
+                oView.cboChannels.SelectedIndex = iGas
+                Assert.Equal("Office gas", oView.cboChannels.Text)
+                Assert.Equal(2, CInt(CType(oView.cboTariffs.SelectedItem, cTariff).ID))
+                Assert.Equal(3.0, CDbl(oView.C1FlexCosts(1, "Rate")), 3)
+                Assert.Equal(11 * GasKWhPerM3, CDbl(oView.C1FlexCosts(1, "Energy")), 3)
 
-            ' The first alarm entry, gas consumption: 95 % of its range, 2.85 m3.
-            oView.TabControl.SelectedIndex = 5
-            Assert.Equal(0, oView.cboAlarmSel.SelectedIndex)
-            Assert.Equal(2.85, CDbl(oView.txtHighAlarm.Text), 3)
-        Finally
-            oView.Dispose()
-        End Try
+                ' The first gas alarm entry, gas consumption: 95 % of its range, 2.85 m3.
+                oView.TabControl.SelectedIndex = 5
+                oView.cboAlarmSel.SelectedIndex = iGas * 4
+                Assert.Equal(2.85, CDbl(oView.txtHighAlarm.Text), 3)
+            Finally
+                oView.Dispose()
+            End Try
+        Next
     End Sub
 
     ''' <summary>The counts: a count lower than the last gives 0, the first reading gives 0, and a last line
