@@ -34,16 +34,8 @@ Partial Public Class frmPulseSurveyView
             Else
                 ' The tariff ID goes to the channel picked in cboChannels. With no channel
                 ' selected, only the survey level TariffID changes before saving.
-                m_Survey.TariffID = mobjCurrentTariff.ID
                 'Save tariff ids now in survey
-                Select Case ChannelListIndex(cboChannels.SelectedIndex, 1)
-                    Case Is = 0
-                        m_Survey.PulseChannel1.TariffID = mobjCurrentTariff.ID
-                    Case Is = 1
-                        m_Survey.PulseChannel2.TariffID = mobjCurrentTariff.ID
-                    Case Is = 2
-                        m_Survey.PulseChannel3.TariffID = mobjCurrentTariff.ID
-                End Select
+                SetChannelTariffID(mobjCurrentTariff.ID)
                 m_Survey.Save(False)
             End If
         ElseIf TabControl.SelectedTab.Name = "TabPageSummary" Then

@@ -259,6 +259,22 @@ Partial Public Class frmPulseSurveyView
     End Function
 
     ''' <summary>
+    ''' Gives the survey, and the channel picked in cboChannels, the tariff ID. With no channel
+    ''' picked only the survey's TariffID changes.
+    ''' </summary>
+    Private Sub SetChannelTariffID(ByVal lTariffID As Long)
+        m_Survey.TariffID = lTariffID
+        Select Case ChannelListIndex(cboChannels.SelectedIndex, 1)
+            Case 0 'Channel 1
+                m_Survey.PulseChannel1.TariffID = lTariffID
+            Case 1 'Channel 2
+                m_Survey.PulseChannel2.TariffID = lTariffID
+            Case 2 'Channel 3
+                m_Survey.PulseChannel3.TariffID = lTariffID
+        End Select
+    End Sub
+
+    ''' <summary>
     ''' Setting SelectedIndex below raises cboTariffs_SelectedIndexChanged, because mbCascadeFlag is
     ''' not set here. That handler then checks for unsaved changes and loads the costs for the
     ''' channel's tariff.
@@ -351,17 +367,9 @@ Partial Public Class frmPulseSurveyView
         End If
 
         'Update the survey object and associated channel object with the new tariff
-        m_Survey.TariffID = mobjCurrentTariff.ID
         ' Runs on both paths. After a cancel, the unchanged current tariff's ID is written back to
         ' the channel and to the survey.
-        Select Case ChannelListIndex(cboChannels.SelectedIndex, 1)
-            Case 0 'Channel 1
-                m_Survey.PulseChannel1.TariffID = mobjCurrentTariff.ID
-            Case 1 'Channel 2
-                m_Survey.PulseChannel2.TariffID = mobjCurrentTariff.ID
-            Case 2 'Channel 3
-                m_Survey.PulseChannel3.TariffID = mobjCurrentTariff.ID
-        End Select
+        SetChannelTariffID(mobjCurrentTariff.ID)
 
         'Show the recalc button enabling the user to recalculate
         btnRecalc.Visible = True

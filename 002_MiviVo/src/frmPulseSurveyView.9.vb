@@ -501,15 +501,7 @@ Partial Public Class frmPulseSurveyView
                                 ' the channel list.
                                 gobjTariffManager.Update(mobjCurrentTariff.Clone)
                                 gobjTariffManager.SaveTariffs()
-                                m_Survey.TariffID = mobjCurrentTariff.ID
-                                Select Case ChannelListIndex(cboChannels.SelectedIndex, 1)
-                                    Case 0 'Channel 1
-                                        m_Survey.PulseChannel1.TariffID = mobjCurrentTariff.ID
-                                    Case 1 'Channel 2
-                                        m_Survey.PulseChannel2.TariffID = mobjCurrentTariff.ID
-                                    Case 2 'Channel 3
-                                        m_Survey.PulseChannel3.TariffID = mobjCurrentTariff.ID
-                                End Select
+                                SetChannelTariffID(mobjCurrentTariff.ID)
                                 m_Survey.Save(bUpdateGUI)
                             End If
 
@@ -527,15 +519,7 @@ Partial Public Class frmPulseSurveyView
                             gobjTariffManager.Update(objNewTariff)
                             gobjTariffManager.SaveTariffs()
                             Me.cboTariffs.Items.Add(objNewTariff)
-                            m_Survey.TariffID = objNewTariff.ID
-                            Select Case ChannelListIndex(cboChannels.SelectedIndex, 1)
-                                Case 0 'Channel 1
-                                    m_Survey.PulseChannel1.TariffID = objNewTariff.ID
-                                Case 1 'Channel 2
-                                    m_Survey.PulseChannel2.TariffID = objNewTariff.ID
-                                Case 2 'Channel 3
-                                    m_Survey.PulseChannel3.TariffID = objNewTariff.ID
-                            End Select
+                            SetChannelTariffID(objNewTariff.ID)
                             m_Survey.Save(bUpdateGUI)
                             SaveTariff = DialogResult.Yes
                             Exit Do
