@@ -30,7 +30,7 @@ Public Class MainWindowTests
 
     ''' <summary>Answers the next modal dialog of the given kind from a timer, which ticks inside
     ''' the dialog's own message loop; the dialog is closed even if the answer fails.</summary>
-    Private Shared Sub AnswerNextDialog(isIt As Func(Of Form, Boolean), answer As Action(Of Form))
+    Friend Shared Sub AnswerNextDialog(isIt As Func(Of Form, Boolean), answer As Action(Of Form))
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick,
             Sub()
@@ -74,7 +74,7 @@ Public Class MainWindowTests
         Assert.False(frm.Visible)
     End Sub
 
-    Private Shared Function IsMessageBox(f As Form) As Boolean
+    Friend Shared Function IsMessageBox(f As Form) As Boolean
         Return f.GetType().Name = "MessageBoxForm"
     End Function
 

@@ -137,28 +137,6 @@ Public Class ProSurveyViewTests
         WaitForWorkers()
     End Sub
 
-    ''' <summary>Answers the next modal dialog of the given kind from a timer, which ticks inside
-    ''' the dialog's own message loop.</summary>
-    Private Shared Sub AnswerNextDialog(isIt As Func(Of Form, Boolean), answer As DialogResult)
-        Dim tmr As New Timer With {.Interval = 50}
-        AddHandler tmr.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms
-                    If f.Visible AndAlso f.Modal AndAlso isIt(f) Then
-                        tmr.Stop()
-                        tmr.Dispose()
-                        f.DialogResult = answer
-                        Exit For
-                    End If
-                Next
-            End Sub
-        tmr.Start()
-    End Sub
-
-    Private Shared Function IsMessageBox(f As Form) As Boolean
-        Return f.GetType().Name = "MessageBoxForm"
-    End Function
-
     ''' <summary>Raises a control's key event (OnKeyPress, OnKeyDown) as the keyboard does.</summary>
     Private Shared Sub Press(c As Control, sMethod As String, e As EventArgs)
         GetType(Control).GetMethod(sMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
@@ -376,8 +354,8 @@ Public Class ProSurveyViewTests
             Dim nRate As Integer = grid.Cols("Rate").Index
             grid.Select(grid.GetCellRange(1, nRate, 1, nRate), True)
             Press(grid, "OnKeyPress", New KeyPressEventArgs("2"c))
-            AnswerNextDialog(AddressOf IsMessageBox, DialogResult.Yes)
-            AnswerNextDialog(Function(f) TypeOf f Is frmSaveTariff, DialogResult.OK)
+            MainWindowTests.AnswerNextDialog(AddressOf MainWindowTests.IsMessageBox, Sub(f) f.DialogResult = DialogResult.Yes)
+            MainWindowTests.AnswerNextDialog(Function(f) TypeOf f Is frmSaveTariff, Sub(f) f.DialogResult = DialogResult.OK)
             frm.TabControl.SelectedIndex = 5
             WaitForTabs()
 
@@ -406,7 +384,7 @@ Public Class ProSurveyViewTests
             frm.txtLowAlarm.Text = CStr(aLevels(i, 1))
             Press(frm.txtLowAlarm, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Next
-        AnswerNextDialog(AddressOf IsMessageBox, DialogResult.Yes)
+        MainWindowTests.AnswerNextDialog(AddressOf MainWindowTests.IsMessageBox, Sub(f) f.DialogResult = DialogResult.Yes)
         frm.Close()
         Assert.True(frm.IsDisposed)
 

@@ -221,25 +221,8 @@ Public Class PulseSurveyViewTests
         Dim aTariffs() As cTariffs = Tariffs()
         oSurvey.LoadData(aTariffs)
         ' The chart settings the view starts with for these channels, so that closing it asks nothing.
-        Dim oSettings As New cChartSettings()
-        oSettings.C1Y1 = True
-        oSettings.C2Y2 = True
-        oSettings.Y1AxisUnits = "kWh"
-        oSettings.Y2AxisUnits = "m3"
-        oSettings.Y1AxisVar = 1
-        oSettings.Y2AxisVar = 1
-        oSurvey.ChartSettings = oSettings
-        Dim oView As New frmPulseSurveyView()
+        Dim oView As frmPulseSurveyView = ShowView(oSurvey, aTariffs, New cChartSettings() With {.C1Y1 = True, .C2Y2 = True, .Y1AxisUnits = "kWh", .Y2AxisUnits = "m3"})
         Try
-            oView.SetSurveyListener(New cSurveyListener())
-            oView.ShowView()
-            oView.SetTariffsEx(aTariffs)
-            oView.SetSurvey(oSurvey)
-            For i As Integer = 1 To 20
-                Application.DoEvents()
-                Threading.Thread.Sleep(10)
-            Next
-
             oView.TabControl.SelectedIndex = 3
             Assert.Equal(55.0, CDbl(oView.C1FlexStatistics(21, "C1 Consumption")), 3)
             Assert.Equal(11 * GasKWhPerM3, CDbl(oView.C1FlexStatistics(21, "C2 Energy")), 3)
@@ -407,17 +390,8 @@ Public Class PulseSurveyViewTests
         oSurvey.PulseChannel2.StandardUnitsFactor = 0.02832
         Dim aTariffs() As cTariffs = Tariffs()
         oSurvey.LoadData(aTariffs)
-        Dim oView As New frmPulseSurveyView()
+        Dim oView As frmPulseSurveyView = ShowView(oSurvey, aTariffs, New cChartSettings() With {.C1Y1 = True, .C2Y2 = True, .Y1AxisUnits = "kWh", .Y2AxisUnits = "cu ft"})
         Try
-            oView.SetSurveyListener(New cSurveyListener())
-            oView.ShowView()
-            oView.SetTariffsEx(aTariffs)
-            oView.SetSurvey(oSurvey)
-            For i As Integer = 1 To 20
-                Application.DoEvents()
-                Threading.Thread.Sleep(10)
-            Next
-
             oView.TabControl.SelectedIndex = 3
             Dim dGas As Double = 11 * 0.02832 * GasKWhPerM3
             Assert.Equal(55 + dGas, CDbl(oView.C1FlexStatistics(21, "Energy")), 3)
