@@ -1217,7 +1217,7 @@ Partial Public Class ApplicationStrings
         m_surveyFoldersMsg1 = "Folder no longer exists."
         m_surveyFoldersMsg2 = "Please enter new name:"
         m_surveyFoldersMsg3 = "A survey folder with that name already exists. Duplicate names are not permitted."
-        m_surveyFoldersMsg4 = "Survey folder "
+        m_surveyFoldersMsg4 = "Survey folder '"
         m_surveyFoldersMsg5 = "' will be removed from the list but no survey files will be deleted. Are you sure?"
         m_surveyFoldersMsg6 = "No survey folders configured."
         m_surveyFoldersTitle = "Manage Survey Folders"
