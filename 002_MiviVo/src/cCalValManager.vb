@@ -91,7 +91,7 @@ Public Class cCalValManager
         Try
             ' The old file goes to the Recycle Bin rather than being removed outright.
             If My.Computer.FileSystem.FileExists(strFile) Then FileIO.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
-            Dim sw As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
+            Using sw As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
             Dim strHeader As String
 
             strHeader = AppStrings.CalorificValuesHeader
@@ -111,6 +111,7 @@ Public Class cCalValManager
             sw.Flush()
             sw.Close()
             sw.Dispose()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -119,7 +120,7 @@ Public Class cCalValManager
     Private Function ReadDefaults(ByVal strFile As String) As Boolean
         Try
             If My.Computer.FileSystem.FileExists(strFile) Then
-                Dim sw As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.ASCII)
+                Using sw As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.ASCII)
 
                 ' The first line is the header and is skipped.
                 Dim strHeader As String = sw.ReadLine
@@ -150,6 +151,7 @@ Public Class cCalValManager
                 sw.Dispose()
 
                 Return True
+                End Using
             End If
         Catch ex As Exception
 
