@@ -72,7 +72,7 @@ Public Class cCalibration
     Public Sub WriteToFile(ByVal strFile As String)
         Dim asciiEncoding As New System.Text.ASCIIEncoding
         Try
-            Dim sw As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False, asciiEncoding)
+            Using sw As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False, asciiEncoding)
             sw.WriteLine("Logger Version: " & LoggerVersion.ToString)
             Dim I As Short
             For I = 0 To 7
@@ -80,6 +80,7 @@ Public Class cCalibration
             Next I
             sw.Flush()
             sw.Close()
+            End Using
         Catch ex As Exception
 
         End Try
