@@ -429,6 +429,7 @@ Friend Class cData
 		If nFormat = 0 Then
 			
 			FileOpen(nFileNum, vstrFile, OpenMode.Binary)
+			Try
 			lngFileSize = CInt(LOF(nFileNum))
 			
 			Do 
@@ -504,6 +505,7 @@ Friend Class cData
 						dFileDateTime = DateAdd(Microsoft.VisualBasic.DateInterval.Second, mnIntervalSecs, dFileDateTime)
 						dblCurrent = Double.Parse(strBufferEdited, gFileCulture)
 						dblCurrent = dblCurrent * msngCurrentMultiplier
+						dblCost = objTariff.GetCost(dFileDateTime, kWhFromCurrent(dblCurrent), kWhFromCurrent(dblCurrent), nTariff)
 						If lngCount = 0 Then
 							mdblMax = dblCurrent
 							mdblMin = dblCurrent
@@ -570,7 +572,9 @@ Friend Class cData
 				
 			Loop 
 			
-			FileClose(nFileNum)
+			Finally
+				FileClose(nFileNum)
+			End Try
 			
 		End If
 		
@@ -604,23 +608,23 @@ Friend Class cData
 			
 			'Calculate start and end point
 			dbl = CDbl(mdatStartDate.ToOADate)
-			dLeft = dbl - CLng(dbl)
+			dLeft = dbl - Math.Floor(dbl)
 			dLeft = dLeft * 86400
 			' Floors the start to a bucket boundary. Example: 10:17:30 is 37050 s into the day;
 			' 37050 Mod 1800 = 1050, so the start becomes 36000 s, which is 10:00.
 			dLeft = dLeft - (dLeft Mod lngAggregationInterval)
 			dLeft = dLeft / 86400
-			dbl = CLng(dbl) + dLeft
+			dbl = Math.Floor(dbl) + dLeft
 			d1 = Date.FromOADate(dbl)
 			
 			dbl = CDbl(mdatEndDate.ToOADate)
-			dRight = dbl - CLng(dbl)
+			dRight = dbl - Math.Floor(dbl)
 			dRight = dRight * 86400
 			' Rounds the end up to the next boundary. An end already on a boundary still moves a
 			' full bucket on, so 14:30 becomes 15:00.
 			dRight = dRight + lngAggregationInterval - (dRight Mod lngAggregationInterval)
 			dRight = dRight / 86400
-			dbl = CLng(dbl) + dRight
+			dbl = Math.Floor(dbl) + dRight
 			d2 = Date.FromOADate(dbl)
 			
 			mdblTotal = 0
