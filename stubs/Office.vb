@@ -297,6 +297,13 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Sub Activate(ByVal wb As Workbook)
             m_ActiveWorkbook = wb
         End Sub
+
+        ' Ends this host: its open workbooks close without saving.
+        Public Sub Quit()
+            While m_ActiveWorkbook IsNot Nothing
+                m_ActiveWorkbook.Close(False)
+            End While
+        End Sub
     End Class
 
     Public Class ApplicationClass

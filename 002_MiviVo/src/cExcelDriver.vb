@@ -102,8 +102,8 @@ Friend Class cExcelDriver
 	'template (.XLT file) in order perform additional modifications for the particular
 	'log output.
 	Public Function LoadTemplate(ByVal vTemplate As String, ByRef _appStrings As ApplicationStrings) As String
-		' The result is a message for the caller, and an empty string means success. Both failure
-		' paths return one of the application strings instead.
+		' The result is a message for the caller, and an empty string means success. Each failure
+		' path returns one of the application strings instead.
 		If vTemplate = vbNullString Then
 			LoadTemplate = _appStrings.ExcelNoFileSpecified
 			Exit Function
@@ -121,9 +121,8 @@ Friend Class cExcelDriver
 		'Load the template file
 		On Error Resume Next
 		mobjExcel.Workbooks.Open(vTemplate)
-		' Only error 1004 is reported as a missing file. Any other error from Open is passed over,
-		' and the code goes on with whatever workbook is active.
-		If Err.Number = 1004 Then
+		' Any error from Open is reported as a missing file, and the code stops there.
+		If Err.Number <> 0 Then
 			LoadTemplate = _appStrings.ExcelFileNotFound
 			Exit Function
 		End If
@@ -147,7 +146,10 @@ Friend Class cExcelDriver
 		Loop Until (Err.Number = 0) Or (Err.Number = 53)
 		On Error GoTo 0
 		' Saving under the temporary name means later saves never write over the template itself.
-		SaveAs(mvarTempfile)
+		If Not SaveAs(mvarTempfile) Then
+			LoadTemplate = _appStrings.ExcelFileNotFound
+			Exit Function
+		End If
 		
 		LoadTemplate = vbNullString
 	End Function
@@ -368,6 +370,7 @@ Friend Class cExcelDriver
 		' of the current reference.
 		If mobjExcel.Workbooks.Count = 0 Then
 			'opps Excel is not running we need to add a wb - this should only happen if its closed before the log has ended
+			mobjExcel.Quit()
 			mobjExcel = New Excel.ApplicationClass
 			mobjExcel.Workbooks.Add()
 		End If
