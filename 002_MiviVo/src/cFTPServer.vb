@@ -659,8 +659,10 @@ Public Class cFTPServer
             request.Credentials = New NetworkCredential(m_UserName, m_Password)
 
             response = CType(request.GetResponse(), FtpWebResponse)
+            Dim sStatus As String = response.StatusDescription
+            response.Close()
             ' Only a 250 reply counts as deleted. Any other reply or any exception returns False.
-            If response.StatusDescription.StartsWith("250") Then
+            If sStatus.StartsWith("250") Then
                 DeleteFile = True
                 Exit Function
             End If
@@ -982,6 +984,8 @@ Public Class cFTPServer
                         End If
                     End If
                 Loop
+                reader.Close()
+                ftpResponse.Close()
 
 
                 'Get File Dates
@@ -1014,6 +1018,8 @@ Public Class cFTPServer
                         End If
                     Catch ex As Exception
                         Dim sMsg As String = ex.Message
+                    Finally
+                        ftpResponse.Close()
                     End Try
 
                 Next i
@@ -1041,6 +1047,8 @@ Public Class cFTPServer
                         End If
                     Catch ex As Exception
                         Dim sMsg As String = ex.Message
+                    Finally
+                        ftpResponse.Close()
                     End Try
 
                 Next j
