@@ -5,10 +5,11 @@ Imports LeoLanguage.cLanguage
 
 ''' <summary>
 ''' Holds the server list in memory and mirrors it to FTPServers.txt in the data path. Every add,
-''' update and delete rewrites the whole file.
+''' update and delete rewrites the whole file, unless the file could not be read at startup.
 ''' </summary>
 Public Class cFTPServerManager
     Private m_Servers() As FTPServer
+    Private m_bReadFailed As Boolean
 
     Public Structure FTPServer
         Dim ServerName As String
@@ -32,12 +33,16 @@ Public Class cFTPServerManager
         If My.Computer.FileSystem.FileExists(l_strFile) = False Then
 
             CreateDefaults()
-            WriteDefaults(l_strFile)
+            Try
+                WriteDefaults(l_strFile)
+            Catch ex As Exception
+            End Try
 
         Else
             ' A file with only its header line reads back as True but leaves the list Nothing, so
             ' the demo entry is used then too.
-            If ReadDefaults(l_strFile) = False Or (m_Servers Is Nothing) Then
+            m_bReadFailed = Not ReadDefaults(l_strFile)
+            If m_bReadFailed Or (m_Servers Is Nothing) Then
                 CreateDefaults()
             End If
 
@@ -129,6 +134,10 @@ Public Class cFTPServerManager
         Dim lCounter As Integer
 
         Try
+            If m_bReadFailed Then
+                Throw New IO.IOException("FTPServers.txt could not be read and is left unchanged.")
+            End If
+
             ' The old file goes to the Recycle Bin before the new one is written from scratch.
             If My.Computer.FileSystem.FileExists(strFile) Then
                 Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
@@ -168,7 +177,7 @@ Public Class cFTPServerManager
 
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -348,7 +357,10 @@ Public Class cFTPServerManager
             End If
         Next l_Iyectr
 
-        WriteDefaults(GetFile)
+        Try
+            WriteDefaults(GetFile)
+        Catch ex As Exception
+        End Try
 
     End Sub
 
