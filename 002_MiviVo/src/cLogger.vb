@@ -274,9 +274,9 @@ Public Class cLogger
         Set(ByVal value As String)
             mstrLoggerName = value
             If Not mobjLoggerListener Is Nothing Then
-                ' Assumes a Bluetooth device is set whenever a listener is attached; otherwise
-                ' Address is read from Nothing.
-                mobjLoggerListener.ChangeLoggerName(mstrLoggerName, mobjDevice.Address.ToString)
+                ' Uses the same key as the status reads, so COM, USB and Bluetooth loggers all
+                ' match.
+                mobjLoggerListener.ChangeLoggerName(mstrLoggerName, Key)
             End If
         End Set
     End Property
@@ -616,9 +616,10 @@ Public Class cLogger
         ' Send the get status message, process the reply and return when successful.
         For nAttempt = 1 To vnAttempts
             Application.DoEvents()
-            ' Asks for 45 reply bytes with a 1 s timeout. A timeout returns a 1-byte array,
-            ' which counts as a failed attempt.
-            arrStatus = SendMessage(arrCommand, 45, 1)    ' Reply size: 45 or 46 bytes
+            ' Asks for up to 46 reply bytes with a 1 s timeout, so a 45-byte reply ends at the
+            ' timeout. A timeout with no data returns a 1-byte array, which counts as a failed
+            ' attempt.
+            arrStatus = SendMessage(arrCommand, 46, 1)    ' Reply size: 45 or 46 bytes
             If arrStatus.Length = 45 Or arrStatus.Length = 46 Then
                 ' Success: 45 or 46 bytes (46 with new DateDiff bytes - DDv3)
                 ' Test the difference between 45 and the actual length:
@@ -1217,7 +1218,12 @@ Public Class cLogger
         objStream = My.Computer.FileSystem.OpenTextFileWriter(strOutFile, False, encTemp)
 
         ' load the bytes of the file
-        arrBytes = My.Computer.FileSystem.ReadAllBytes(m_DownloadFile)
+        Try
+            arrBytes = My.Computer.FileSystem.ReadAllBytes(m_DownloadFile)
+        Catch objException As Exception
+            objStream.Close()
+            Throw
+        End Try
         ' loop to read cal data from the file
         If arrBytes.Length >= 64 Then
             For nTestBytes = 0 To 7
