@@ -228,7 +228,7 @@ Public Class cProChartManager
 
             ' On a single day the header shows one date with start and end times; otherwise the
             ' end also gets its own day name and date.
-            If DatePart(DateInterval.DayOfYear, dMin) = DatePart(DateInterval.DayOfYear, dMax) Then
+            If dMin.Date = dMax.Date Then
                 m_Chart.Titles(0).Text = Format(dMin, "Short Date") & "  " & Format(dMin, AppStrings.StrTimeFormat24) & " - " & Format(dMax, AppStrings.StrTimeFormat24)
             Else
                 m_Chart.Titles(0).Text = Format(dMin, "Short Date") & "  " & Format(dMin, AppStrings.StrTimeFormat24) & " - " & Format(dMax, "dddd") & " " & Format(dMax, "Short Date") & " " & Format(dMax, AppStrings.StrTimeFormat24)
