@@ -961,15 +961,22 @@ Friend Class cProData
                                 sngPF2 = msngNominalPowerFactor
                                 sngPF3 = msngNominalPowerFactor
                             Else
-                                sngPF1 = Cos(sngAngle1)
-                                sngPF2 = Cos(sngAngle2)
-                                sngPF3 = Cos(sngAngle3)
+                                sngPF1 = GetPowerFactor(1, CType(sngAngle1, Single))
+                                sngPF2 = GetPowerFactor(2, CType(sngAngle2, Single))
+                                sngPF3 = GetPowerFactor(3, CType(sngAngle3, Single))
                             End If
 
                             'Work out the various power and energy parameters for the current read and the one that it overwrote
                             sngEnergy1 = kWhFromCurrent(dblCurrent1, sngVoltage, sngPF1)
                             sngEnergy2 = kWhFromCurrent(dblCurrent2, sngVoltage, sngPF2)
                             sngEnergy3 = kWhFromCurrent(dblCurrent3, sngVoltage, sngPF3)
+
+                            sngReactiveEnergy1 = (dblCurrent1 * sngVoltage * Sqrt(1 - (sngPF1 * sngPF1))) / 1000
+                            If sngPF1 < 0 Then sngReactiveEnergy1 = -sngReactiveEnergy1
+                            sngReactiveEnergy2 = (dblCurrent2 * sngVoltage * Sqrt(1 - (sngPF2 * sngPF2))) / 1000
+                            If sngPF2 < 0 Then sngReactiveEnergy2 = -sngReactiveEnergy2
+                            sngReactiveEnergy3 = (dblCurrent3 * sngVoltage * Sqrt(1 - sngPF3 * sngPF3)) / 1000
+                            If sngPF3 < 0 Then sngReactiveEnergy3 = -sngReactiveEnergy3
 
                             'Calculate the cost of the current read.
                             sngCost = objTariff.GetCost(datDate, sngEnergy1 + sngEnergy2 + sngEnergy3, sngEnergy1 + sngEnergy2 + sngEnergy3, nTariffItem)
@@ -1109,10 +1116,12 @@ Friend Class cProData
                     End If
                 Loop
 
-                FileClose(nFile)
             Catch ex As IOException
                 MsgBox("Error opening survey." & vbNewLine & ex.Message, vbExclamation)
             Catch ex As Exception
+                MsgBox("Error reading survey." & vbNewLine & ex.Message, vbExclamation)
+            Finally
+                FileClose(nFile)
             End Try
         End If
 
@@ -1134,15 +1143,19 @@ Friend Class cProData
                 mnAggregateSecs = mnIntervalSecs
                 'Don't aggregate if 4 hours of data or less.
             End If
+        ElseIf nError > 0 Then
+            mnAggregateSecs = nError
+        Else
+            mnAggregateSecs = mnIntervalSecs
         End If
 
-        If nError > 0 Then
+        If nError > 0 AndAlso mdtData.Rows.Count > 0 Then
 
             ' The start moves back to a whole multiple of the period within its day. For example,
             ' with 1800 s, 06:10:00 is 22200 s, and 22200 Mod 1800 = 600 leaves 21600 s, which is
             ' 06:00:00.
             Dim startD As Double = mdatStartDate.ToOADate
-            Dim startDecimal As Double = startD - CLng(startD)
+            Dim startDecimal As Double = startD - Math.Floor(startD)
 
             'now the whole days worth are converted to seconds
             startDecimal = startDecimal * 86400
@@ -1155,7 +1168,7 @@ Friend Class cProData
             startDecimal = startDecimal / 86400
 
             'recombine the two parts of a single precision value for the date/time.
-            startD = CLng(startD) + startDecimal
+            startD = Math.Floor(startD) + startDecimal
 
             'recreate the new time
             Dim sDate As System.DateTime = System.DateTime.FromOADate(startD)
@@ -1164,7 +1177,7 @@ Friend Class cProData
             ' 36600 + 1800 - 600 = 37800 s, which is 10:30:00. An end already on a boundary still
             ' moves a full period on, so 10:00:00 becomes 10:30:00.
             Dim endD As Double = mdatEndDate.ToOADate
-            Dim endDecimal As Double = endD - CLng(endD)
+            Dim endDecimal As Double = endD - Math.Floor(endD)
 
             'now the whole days worth are converted to seconds
             endDecimal = endDecimal * 86400
@@ -1177,7 +1190,7 @@ Friend Class cProData
             endDecimal = endDecimal / 86400
 
             'recombine the two parts of a single precision value for the date/time.
-            endD = CLng(endD) + endDecimal
+            endD = Math.Floor(endD) + endDecimal
 
             'recreate the new time
             Dim eDate As Date = System.DateTime.FromOADate(endD)
@@ -1216,7 +1229,7 @@ Friend Class cProData
             For nRowNum = 0 To mdtData.Rows.Count - 1
                 Dim tempRow As Data.DataRow = mdtData.Rows.Item(nRowNum)
                 ' A reading past the bucket end closes the bucket, and that reading then starts
-                ' the next one. Only one period is stepped for each closing reading.
+                ' the next one. The bucket end is stepped on until it covers that reading.
                 If tempRow("DateTime") > dblNextDate Then
                     If lngReadCount > 0 Then
                         totalRow("Current1") = totalRow("Current1") / lngReadCount
@@ -1295,6 +1308,8 @@ Friend Class cProData
                         mdblCO2Min = totalRow("CO2")
                         mdblKVAMax = totalRow("kVA")
                         mdblKVAMin = totalRow("kVA")
+                        mdblKVArhMax = totalRow("kVArh")
+                        mdblKVArhMin = totalRow("kVArh")
 
                     Else
                         If totalRow("Current1") > mdblCurrent1Max Then
@@ -1347,9 +1362,16 @@ Friend Class cProData
                         ElseIf totalRow("kVA") < mdblKVAMin Then
                             mdblKVAMin = totalRow("kVA")
                         End If
+                        If totalRow("kVArh") > mdblKVArhMax Then
+                            mdblKVArhMax = totalRow("kVArh")
+                        ElseIf totalRow("kVArh") < mdblKVArhMin Then
+                            mdblKVArhMin = totalRow("kVArh")
+                        End If
                     End If
 
-                    dblNextDate = DateAdd(Microsoft.VisualBasic.DateInterval.Second, nError, dblNextDate)
+                    Do
+                        dblNextDate = DateAdd(Microsoft.VisualBasic.DateInterval.Second, nError, dblNextDate)
+                    Loop While tempRow("DateTime") > dblNextDate
 
                     totalRow = NewDataTable.NewRow
                     lngIntervalCount = lngIntervalCount + 1
@@ -1461,6 +1483,11 @@ Friend Class cProData
                 mdblKVAMax = totalRow("kVA")
             ElseIf totalRow("kVA") < mdblKVAMin Then
                 mdblKVAMin = totalRow("kVA")
+            End If
+            If totalRow("kVArh") > mdblKVArhMax Then
+                mdblKVArhMax = totalRow("kVArh")
+            ElseIf totalRow("kVArh") < mdblKVArhMin Then
+                mdblKVArhMin = totalRow("kVArh")
             End If
 
             ' From here on the interval is the bucket length, so kWhFromkW, DateFromIndex and any
