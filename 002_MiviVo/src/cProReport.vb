@@ -133,6 +133,7 @@ Public Class cProReport
 
         ' Show the dialog.
         dlg.ShowDialog()
+        dlg.Dispose()
 
     End Sub
 
@@ -185,7 +186,7 @@ Public Class cProReport
         Dim nIndex As Integer
 
         'Calculate point from which to draw (i.e. allow for margins
-        With mobjPrintDocument.PrinterSettings.DefaultPageSettings
+        With mobjPrintDocument.DefaultPageSettings
 
             mnPrintAreaHeight = .PaperSize.Height - .Margins.Top - .Margins.Bottom
             mnPrintAreaWidth = .PaperSize.Width - .Margins.Left - .Margins.Right
@@ -381,9 +382,9 @@ Public Class cProReport
                             ' Each row builds a new font from the previous one with an explicit
                             ' style, so row 7 alone is bold. The bold font left over from page 2
                             ' does not carry into this table.
-                            mobjBodyFont = New Font(mobjBodyFont, FontStyle.Bold)
+                            SetBodyFontStyle(FontStyle.Bold)
                         Else
-                            mobjBodyFont = New Font(mobjBodyFont, FontStyle.Regular)
+                            SetBodyFontStyle(FontStyle.Regular)
                         End If
                         msX = mnMarginLeft + mnTextMargin
                         ' Item returns an Object, and Option Strict Off lets it pass as the string
@@ -553,15 +554,16 @@ Public Class cProReport
         ' Notes are measured with LineLimit so that only whole lines are counted. The measured
         ' line count is what moves msY past the notes. Empty notes count as 0 lines, so msY only
         ' advances by twice the spacing.
-        Dim bounds As New SizeF(mnPrintAreaWidth - mnCol2X, mnPrintAreaHeight - msY)
+        Dim bounds As New SizeF(mnPrintAreaWidth - (2 * mnTextMargin) - mnCol2X, mnMarginTop + mnPrintAreaHeight - msY)
 
         mobje.Graphics.MeasureString(mobjProSurvey.SurveyNotes, mobjBodyFont, bounds, strFormat, nCharactersFitted, nNumberOfLinesFilled)
 
         msX = mnMarginLeft + mnTextMargin + mnCol2X
         ' The notes box starts at column 2 and spans the rest of the text width, so long notes
         ' wrap inside it.
-        Dim rect As Rectangle = New Rectangle(msX, msY, mnPrintAreaWidth - (2 * mnTextMargin) - mnCol2X, mnPrintAreaHeight - msY)
+        Dim rect As Rectangle = New Rectangle(msX, msY, mnPrintAreaWidth - (2 * mnTextMargin) - mnCol2X, mnMarginTop + mnPrintAreaHeight - msY)
         mobje.Graphics.DrawString(mobjProSurvey.SurveyNotes, mobjBodyFont, Brushes.Black, rect, strFormat)
+        strFormat.Dispose()
 
         msX = mnMarginLeft + mnTextMargin
         msY = msY + (nNumberOfLinesFilled * mobjBodyFont.Height) + (mnLineSpacing * 2)
@@ -592,7 +594,7 @@ Public Class cProReport
         nColSpace = CInt(mnPrintAreaWidth / 8)
 
         ' Draw column headings
-        mobjBodyFont = New Font(mobjBodyFont, FontStyle.Bold)
+        SetBodyFontStyle(FontStyle.Bold)
 
         ' =============================================
         ' Energy column heading
@@ -616,7 +618,7 @@ Public Class cProReport
         mobje.Graphics.DrawLine(Pens.Black, msX, msY, mnMarginLeft + mnPrintAreaWidth - mnTextMargin, msY)
 
         ' Regular font for the values
-        mobjBodyFont = New Font(mobjBodyFont, FontStyle.Regular)
+        SetBodyFontStyle(FontStyle.Regular)
 
         ' SubSection heading
         msX = mnMarginLeft + mnTextMargin
@@ -717,7 +719,7 @@ Public Class cProReport
 
         ' SubSection heading
         msY = msY + mobjBodyFont.Height + mnLineSpacing
-        mobjBodyFont = New Font(mobjBodyFont, FontStyle.Bold)
+        SetBodyFontStyle(FontStyle.Bold)
         mobje.Graphics.DrawString("Total:", mobjBodyFont, Brushes.Black, msX, msY)
 
         ' Energy total
@@ -751,6 +753,12 @@ Public Class cProReport
 
         Return mobjProSurvey.SurveyData.GetValueTime(nVar, dblValueToFind).ToString()
     End Function
+
+    Private Sub SetBodyFontStyle(ByVal style As FontStyle)
+        Dim objOldFont As Font = mobjBodyFont
+        mobjBodyFont = New Font(objOldFont, style)
+        objOldFont.Dispose()
+    End Sub
 
     Private Sub DrawPageTitle(ByVal strTitle As String)
 
