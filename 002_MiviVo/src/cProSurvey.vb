@@ -686,21 +686,29 @@ Public Class cProSurvey
                 End While
 
                 'rename data file and xml
+                Dim bCsvRenamed As Boolean = False
                 Try
                     ' RenameFile takes only the new name, not a path, so the file stays in the
                     ' same folder. The CSV is renamed first because it always exists for a loaded
                     ' survey.
-                    My.Computer.FileSystem.RenameFile(m_FilePath & mstrFileName & ".csv", strCleanName & ".csv")
+                    If My.Computer.FileSystem.FileExists(m_FilePath & mstrFileName & ".csv") Then
+                        My.Computer.FileSystem.RenameFile(m_FilePath & mstrFileName & ".csv", strCleanName & ".csv")
+                        bCsvRenamed = True
+                    End If
                     ' The XML may not exist yet if the survey has never been saved, so it is
                     ' renamed only when present.
                     If My.Computer.FileSystem.FileExists(m_FilePath & mstrFileName & ".xml") Then
                         My.Computer.FileSystem.RenameFile(m_FilePath & mstrFileName & ".xml", strCleanName & ".xml")
                     End If
                     ' FileName, and with it Key, changes only after the renames above succeed. If
-                    ' a rename throws, the exception is swallowed and FileName keeps its old
-                    ' value.
+                    ' a rename throws, the CSV is given back its old name, FileName keeps its old
+                    ' value and the XML is written under that old name.
                     mstrFileName = strCleanName
                 Catch ex As Exception
+                    If bCsvRenamed Then
+                        My.Computer.FileSystem.RenameFile(m_FilePath & strCleanName & ".csv", mstrFileName & ".csv")
+                    End If
+                    fs = m_FilePath & mstrFileName & ".xml"
                 End Try
             Else
                 If My.Computer.FileSystem.FileExists(fs) Then
