@@ -559,7 +559,7 @@ Public Class cPulseChartManager
                     low_stripLine.TextAlignment = StringAlignment.Near
                     low_stripLine.TextLineAlignment = StringAlignment.Near
                     low_stripLine.Text = AppStrings.SurveyCommonLowAlarm + " - " + Description
-                    low_stripLine.TextOrientation = CType(180, TextOrientation)
+                    low_stripLine.TextOrientation = TextOrientation.Auto
                     low_stripLine.ForeColor = Color.Black
                     low_stripLine.Font = New Font("Arial", 8, FontStyle.Bold)
 
@@ -578,7 +578,7 @@ Public Class cPulseChartManager
                     high_stripLine.TextAlignment = StringAlignment.Near
                     high_stripLine.TextLineAlignment = StringAlignment.Far
                     high_stripLine.Text = AppStrings.SurveyCommonHighAlarm + " - " + Description
-                    high_stripLine.TextOrientation = CType(180, TextOrientation)
+                    high_stripLine.TextOrientation = TextOrientation.Auto
                     high_stripLine.ForeColor = Color.Black
                     high_stripLine.Font = New Font("Arial", 8, FontStyle.Bold)
 
