@@ -311,6 +311,7 @@ Public Class cPulseData
         nHandle = FreeFile()
         sOneValue = Nothing
         FileOpen(nHandle, vstrFile, OpenMode.Binary)
+        Try
         nFullFileSize = LOF(nHandle)
 
         'Loop until we have read the file
@@ -680,7 +681,9 @@ Public Class cPulseData
             End If
         Loop
 
-        FileClose(nHandle)
+        Finally
+            FileClose(nHandle)
+        End Try
 
 
     End Sub
@@ -744,6 +747,7 @@ Public Class cPulseData
 
         ' An iSecs of 0 leaves the table as read.
         If iSecs > 0 Then
+            m_AggregationSecs = iSecs
             'Find date to start taking readings from
             Dim dtEndDate As DateTime
             Dim dtRow As DataRow
