@@ -90,6 +90,7 @@ Public Class cPulseReport
 
         printPreviewDlg.Document = mobjPrintDocument
         printPreviewDlg.ShowDialog()
+        printPreviewDlg.Dispose()
 
     End Sub
 
@@ -97,6 +98,8 @@ Public Class cPulseReport
 
         ' Resetting the counter here makes every print or preview run start again at page 1.
         mnPageCount = 0
+        If mobjTitleFont IsNot Nothing Then mobjTitleFont.Dispose()
+        If mobjBodyFont IsNot Nothing Then mobjBodyFont.Dispose()
         mobjTitleFont = New Font("Arial", 24, FontStyle.Regular)
         mobjBodyFont = New Font("Arial", 10, FontStyle.Regular)
 
@@ -235,11 +238,13 @@ Public Class cPulseReport
                     ' Row 7 is bold. Every other row must switch back to regular, because
                     ' mobjBodyFont is replaced and keeps its last style for the following rows and
                     ' for page 4.
+                    Dim objOldFont As Font = mobjBodyFont
                     If j = 7 Then
                         mobjBodyFont = New Font(mobjBodyFont, FontStyle.Bold)
                     Else
                         mobjBodyFont = New Font(mobjBodyFont, FontStyle.Regular)
                     End If
+                    objOldFont.Dispose()
                     msX = mnMarginLeft + mnTextMargin
                     e.Graphics.DrawString(CStr(grdC1FlexGrid(j, 0)), mobjBodyFont, Brushes.Black, msX, msY)
                     msX = mnMarginLeft + mnTextMargin + mnCol2X
@@ -425,12 +430,12 @@ Public Class cPulseReport
         ' LineLimit lays out only whole lines, so a partly fitting last line of notes is dropped.
         sFormat = New StringFormat(StringFormatFlags.LineLimit)
 
-        printSizeF = New SizeF(mnPrintAreaWidth - mnCol2X, mnPrintAreaHeight - msY)
+        printSizeF = New SizeF(mnPrintAreaWidth - 2 * mnTextMargin - mnCol2X, mnMarginTop + mnPrintAreaHeight - msY)
         ' nLines returns the number of note lines that fit. It is used below to move msY past the
         ' notes.
         mobje.Graphics.MeasureString(mobjPulseSurvey.SurveyNotes, mobjBodyFont, printSizeF, sFormat, nWidth, nLines)
         msX = mnMarginLeft + mnTextMargin + mnCol2X
-        Dim notesRect As Drawing.Rectangle = New Drawing.Rectangle(msX, msY, mnPrintAreaWidth - 2 * mnTextMargin - mnCol2X, mnPrintAreaHeight - msY)
+        Dim notesRect As Drawing.Rectangle = New Drawing.Rectangle(msX, msY, mnPrintAreaWidth - 2 * mnTextMargin - mnCol2X, mnMarginTop + mnPrintAreaHeight - msY)
         mobje.Graphics.DrawString(mobjPulseSurvey.SurveyNotes, mobjBodyFont, Brushes.Black, notesRect, sFormat)
 
         msX = mnMarginLeft + mnTextMargin
