@@ -694,9 +694,9 @@ Public Class cPulseSurvey
 
                 sFullPath = m_FilePath + sFileName + ".xml"
 
-                ' Appends _1, _2 and so on until no XML with that name exists. Only the XML name
-                ' is checked for a clash, not the CSV.
-                While My.Computer.FileSystem.FileExists(sFullPath)
+                ' Appends _1, _2 and so on until no XML with that name exists, or the name is the
+                ' survey's own current name. Only the XML name is checked for a clash, not the CSV.
+                While My.Computer.FileSystem.FileExists(sFullPath) AndAlso Not sFileName = m_FileName
                     lIndex += 1
                     sFileName = CleanseFileName(m_SurveyName) + "_" + lIndex.ToString
                     sFullPath = m_FilePath + sFileName + ".xml"
@@ -706,6 +706,7 @@ Public Class cPulseSurvey
 
                     ' The CSV is renamed first, and the data is required. If it is missing, the
                     ' exception skips the XML rename and the file name update.
+                    If Not sFileName = m_FileName Then
                     My.Computer.FileSystem.RenameFile(m_FilePath + m_FileName + ".csv", sFileName + ".csv")
 
                     If My.Computer.FileSystem.FileExists(m_FilePath + m_FileName + ".xml") Then
@@ -716,9 +717,11 @@ Public Class cPulseSurvey
                     ' The file name changes only after both renames have succeeded, so a later
                     ' LoadData still finds the CSV under the name it has.
                     m_FileName = sFileName
+                    End If
 
                 Catch ex As Exception
-
+                    ' Keep writing under the current name so the files stay together.
+                    sFullPath = m_FilePath + m_FileName + ".xml"
 
                 End Try
 
