@@ -299,7 +299,7 @@ Public Class cRENLABEX
 			' Passed ByRef, so a port reopened here replaces m_COMPort for the rest of the
 			' operation.
 			If objPort.IsOpen = False Then
-				objPort = My.Computer.Ports.OpenSerialPort(objPort.PortName, 57600, Parity.None, 8, StopBits.One)
+				objPort = My.Computer.Ports.OpenSerialPort(objPort.PortName, 115200, Parity.None, 8, StopBits.One)
 			End If
 			If objPort.IsOpen = True Then
 				objPort.DtrEnable = True
@@ -523,6 +523,9 @@ Public Class cRENLABEX
 			Else
 				gobjCommsLog.Entry("Invalid reply length (" & arrReply.Length & ") : " & gobjCommsLog.FormatByteArray(arrReply))
 				Call FinalizeComms()
+				If m_KillComms = True Then
+					Exit For
+				End If
 			End If
 		Next j
 		gobjCommsLog.Entry("cRENLABEX_ReadInternetSettings exit - return " & bConnected.ToString)
