@@ -102,6 +102,7 @@ Public Class cReport
         objPrintPreview = New PrintPreviewDialog
         objPrintPreview.Document = mobjPrintDocument
         objPrintPreview.ShowDialog()
+        objPrintPreview.Dispose()
     End Sub
 
 
@@ -111,6 +112,8 @@ Public Class cReport
     ''' </summary>
     Private Sub mobjPrintDocument_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles mobjPrintDocument.BeginPrint
         mnPageCount = 0
+        If mobjTitleFont IsNot Nothing Then mobjTitleFont.Dispose()
+        If mobjBodyFont IsNot Nothing Then mobjBodyFont.Dispose()
         mobjTitleFont = New Font("Arial", 24, FontStyle.Regular)
         mobjBodyFont = New Font("Arial", 10, FontStyle.Regular)
     End Sub
@@ -131,6 +134,7 @@ Public Class cReport
         Dim nXPos As Single
         Dim objSettings As System.Drawing.Printing.PageSettings
         Dim objFlex As C1.Win.C1FlexGrid.C1FlexGrid
+        Dim objOldFont As Font
 
         ' The helpers draw through mobje, so it must hold this page's event args before any of
         ' them is called.
@@ -263,6 +267,7 @@ Public Class cReport
                 objFlex = mobjSurveyView.C1FlexStatistics
                 With objFlex
                     For nRow = 0 To .Rows.Count - 1
+                        objOldFont = mobjBodyFont
                         If nRow = 7 Then
                             ' A new font is built from the current one, so family and size stay
                             ' the same. The field keeps the last row's style, and page 4 inherits
@@ -271,6 +276,7 @@ Public Class cReport
                         Else
                             mobjBodyFont = New Font(mobjBodyFont, FontStyle.Regular)
                         End If
+                        objOldFont.Dispose()
 
                         msX = mnMarginLeft + mnTextMargin
                         e.Graphics.DrawString(.Item(nRow, 0), mobjBodyFont, Brushes.Black, msX, msY)
@@ -514,17 +520,17 @@ Public Class cReport
         ' LineLimit shows only whole lines that fit. nLinesFit then moves msY past exactly the
         ' lines drawn.
         objStringFormat = New StringFormat(StringFormatFlags.LineLimit)
-        objSizef = New SizeF(mnPrintAreaWidth - mnCol2X, mnPrintAreaHeight - msY)
+        objSizef = New SizeF(mnPrintAreaWidth - (2 * mnTextMargin) - mnCol2X, mnMarginTop + mnPrintAreaHeight - msY)
         mobje.Graphics.MeasureString(mobjSurvey.SurveyNotes, mobjBodyFont, objSizef, objStringFormat, nCharsFit, nLinesFit)
         msX = mnMarginLeft + mnTextMargin + mnCol2X
-        objRect = New Rectangle(msX, msY, mnPrintAreaWidth - (2 * mnTextMargin) - mnCol2X, mnPrintAreaHeight - msY)
+        objRect = New Rectangle(msX, msY, mnPrintAreaWidth - (2 * mnTextMargin) - mnCol2X, mnMarginTop + mnPrintAreaHeight - msY)
         mobje.Graphics.DrawString(mobjSurvey.SurveyNotes, mobjBodyFont, Brushes.Black, objRect, objStringFormat)
 
         msX = mnMarginLeft + mnTextMargin
         msY = msY + (nLinesFit * mobjBodyFont.Height) + (mnLineSpacing * 2)
-        ' The closing rule is drawn only when at least 100 units remain above the print area
-        ' height.
-        If msY < mnPrintAreaHeight - 100 Then
+        ' The closing rule is drawn only when at least 100 units remain above the bottom of the
+        ' print area.
+        If msY < mnMarginTop + mnPrintAreaHeight - 100 Then
             mobje.Graphics.DrawLine(Pens.Black, msX, msY, mnMarginLeft + mnPrintAreaWidth - mnTextMargin, msY)
         End If
     End Sub
