@@ -491,8 +491,7 @@ Public Class cSPP
     Public Function RefreshStatusFromFile(ByVal sFile As String) As Boolean
         If My.Computer.FileSystem.FileExists(sFile) Then
             ' The file must be longer than 50 bytes, and only the first 50 are parsed. A missing
-            ' or short file returns False. Read errors are swallowed, leaving the rest of arrData
-            ' zero.
+            ' or short file returns False. A read error also returns False.
             If My.Computer.FileSystem.GetFileInfo(sFile).Length > 50 Then
                 Dim arrData(49) As Byte
 
@@ -504,6 +503,7 @@ Public Class cSPP
                         arrData(b) = fileStream.ReadByte()
                     Next
                 Catch Ex As Exception
+                    Return False
                 Finally
                     If (fileStream IsNot Nothing) Then fileStream.Close()
                 End Try
@@ -660,9 +660,9 @@ Public Class cSPP
         If arrBytes.Length = 15 Then
             ' Three 4-byte counters, low byte first, at bytes 2, 6 and 10. On a short reply the
             ' previous counts are kept.
-            m_nPulseCounts(0) = arrBytes(2) + (arrBytes(3) * 256) + (arrBytes(4) * 256 * 256) + (arrBytes(5) * 256 * 256 * 256)
-            m_nPulseCounts(1) = arrBytes(6) + (arrBytes(7) * 256) + (arrBytes(8) * 256 * 256) + (arrBytes(9) * 256 * 256 * 256)
-            m_nPulseCounts(2) = arrBytes(10) + (arrBytes(11) * 256) + (arrBytes(12) * 256 * 256) + (arrBytes(13) * 256 * 256 * 256)
+            m_nPulseCounts(0) = arrBytes(2) + (arrBytes(3) * 256) + (arrBytes(4) * 256 * 256) + (CLng(arrBytes(5)) * 256 * 256 * 256)
+            m_nPulseCounts(1) = arrBytes(6) + (arrBytes(7) * 256) + (arrBytes(8) * 256 * 256) + (CLng(arrBytes(9)) * 256 * 256 * 256)
+            m_nPulseCounts(2) = arrBytes(10) + (arrBytes(11) * 256) + (arrBytes(12) * 256 * 256) + (CLng(arrBytes(13)) * 256 * 256 * 256)
         End If
 
         FinalizeComms()
