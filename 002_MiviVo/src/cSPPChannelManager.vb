@@ -93,6 +93,7 @@ Public Class cSPPChannelManager
             If My.Computer.FileSystem.FileExists(strLoc) Then
                 ' Any read or parse failure is swallowed and returns Nothing, so GetDefaultChannel
                 ' falls through to the next source.
+                objRead = Nothing
                 Try
                     objChan = New cPulseChannel
                     objSerializer = New XmlSerializer(GetType(cPulseChannel))
@@ -101,7 +102,8 @@ Public Class cSPPChannelManager
                     objRead.Close()
                     Return objChan
                 Catch ex As Exception
-                    'Do nowt!
+                    If Not objRead Is Nothing Then objRead.Close()
+                    'Otherwise do nowt!
                 End Try
             End If
         End If
@@ -118,6 +120,7 @@ Public Class cSPPChannelManager
         If My.Computer.FileSystem.DirectoryExists(strLoc) Then
             strLoc = strLoc & "Channel" & nIndex & ".xml"
             If My.Computer.FileSystem.FileExists(strLoc) Then
+                objRead = Nothing
                 Try
                     objChan = New cPulseChannel
                     objSerializer = New XmlSerializer(GetType(cPulseChannel))
@@ -126,7 +129,8 @@ Public Class cSPPChannelManager
                     objRead.Close()
                     Return objChan
                 Catch ex As Exception
-                    'Do nowt!
+                    If Not objRead Is Nothing Then objRead.Close()
+                    'Otherwise do nowt!
                 End Try
             End If
         End If
