@@ -498,17 +498,23 @@ Public Class cSurvey
                 ' on, until no XML of that name exists.
                 While My.Computer.FileSystem.FileExists(strXML)
                     nExtension = nExtension + 1
-                    strNewName = mstrSurveyName & "_" & nExtension.ToString
+                    strNewName = modMain.CleanseFileName(mstrSurveyName) & "_" & nExtension.ToString
                     strXML = m_FilePath & strNewName & ".xml"
                 End While
                 Try
                     'Rename CSV
                     My.Computer.FileSystem.RenameFile(m_FilePath & mstrFileName & ".csv", strNewName & ".csv")
                     ' Updated only after the rename succeeds. If the rename throws, the file name
-                    ' and Key keep the old name, while the XML below is still written to the new
+                    ' and Key keep the old name, and the XML below is written to the old
                     ' name.
+                    Dim strOldXML As String = m_FilePath & mstrFileName & ".xml"
                     mstrFileName = strNewName
+                    'Delete old XML so LoadSurveys() doesn't load it again
+                    If My.Computer.FileSystem.FileExists(strOldXML) Then
+                        FileIO.FileSystem.DeleteFile(strOldXML, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                    End If
                 Catch ex As Exception
+                    strXML = m_FilePath & mstrFileName & ".xml"
                 End Try
             Else
                 If My.Computer.FileSystem.FileExists(strXML) Then
