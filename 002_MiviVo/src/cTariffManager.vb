@@ -181,7 +181,7 @@ Public Class cTariffManager
         Try
             If My.Computer.FileSystem.FileExists(strFile) Then
 
-                Dim sReader As IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.ASCII)
+                Using sReader As IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.ASCII)
 
                 Dim str As String
                 str = sReader.ReadLine
@@ -200,10 +200,12 @@ Public Class cTariffManager
                     m_DefaultCosts(i - 1).unitCost = Double.Parse(aryStr(1))
                     m_DefaultCosts(i - 1).units = aryStr(2)
                 End While
+                If i = 0 Then Return False
 
                 sReader.Close()
                 sReader.Dispose()
                 Return True
+                End Using
             End If
         Catch ex As Exception
         End Try
@@ -241,7 +243,7 @@ Public Class cTariffManager
 
         gobjStartLog.Entry("Tariff file retrieval - " & files.Count & " files.")
 
-        Dim xmlread As XmlTextReader
+        Dim xmlread As XmlTextReader = Nothing
         Dim serializer As New XmlSerializer(GetType(cTariff))
         Dim objTariff As cTariff
         Dim strFile As String
@@ -256,6 +258,8 @@ Public Class cTariffManager
             Catch ex As Exception
                 gobjStartLog.Entry("Exception loading tariffs.")
                 gobjStartLog.LogException(ex)
+            Finally
+                If xmlread IsNot Nothing Then xmlread.Close()
             End Try
         Next
 
