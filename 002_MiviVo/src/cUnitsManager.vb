@@ -161,8 +161,8 @@ Public Class cUnitsManager
         Try
             If My.Computer.FileSystem.FileExists(strFile) Then
 
-                ' Decoded as ASCII, so only ASCII text reads back unchanged.
-                Dim sReader As IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.ASCII)
+                ' Decoded as UTF-8, the same encoding WriteDefaults uses.
+                Using sReader As IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.UTF8)
 
                 ReDim m_Units(0)
                 m_Units(0).utility = AppStrings.None
@@ -191,6 +191,7 @@ Public Class cUnitsManager
 
                 sReader.Close()
                 sReader.Dispose()
+                End Using
                 Return True
             End If
         Catch ex As Exception
