@@ -339,7 +339,7 @@ Public Class frmBluetooth
                     objLogger = New cLogger(AppStrings)
                     ' A logger is listed only when SetDevice and its first RefreshStatus both
                     ' succeed, so a failed probe leaves no trace.
-                    If objLogger.SetDevice(objDevice) Then
+                    If mobjLoggers.ContainsName(objDevice.Name) = False AndAlso objLogger.SetDevice(objDevice) Then
                         If objLogger.RefreshStatus(ReadMode.OK) Then
                             mobjLoggers.Add(objLogger)
                             cboLoggers.Items.Add(objLogger.LoggerName)
@@ -358,7 +358,7 @@ Public Class frmBluetooth
                 Dim discoveryEventArgs2 As DiscoveryEventArgs = CType(eventArgs, DiscoveryEventArgs)
                 Dim objDevice2 As Device = DirectCast(discoveryEventArgs2.Discovery, Device)
 
-                If InStr(objDevice2.Name.ToLower, "spcmini") > 0 Then
+                If objDevice2.Name IsNot Nothing AndAlso InStr(objDevice2.Name.ToLower, "spcmini") > 0 Then
                     paramList = New Object() {"SPC Mini found - connecting..."}
                     Label1.Invoke(New SetLabel1Delegate(AddressOf SetLabel1), paramList)
                 End If
@@ -408,6 +408,8 @@ Public Class frmBluetooth
         cboLoggers.Items.Clear()
     End Sub
 
+    Private Delegate Sub DiscoveryCompletedDelegate(ByVal sender As Object, ByVal eventArgs As Franson.BlueTools.BlueToolsEventArgs)
+
     Private Sub m_network_DeviceDiscoveryCompleted(ByVal sender As Object, ByVal eventArgs As Franson.BlueTools.BlueToolsEventArgs) Handles m_network.DeviceDiscoveryCompleted
 
         Dim bSpcFound As Boolean
@@ -418,6 +420,11 @@ Public Class frmBluetooth
         Dim bSpcFoundInThisChunk As Boolean
 
         If mbKillFlag = True Then
+            Exit Sub
+        End If
+
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New DiscoveryCompletedDelegate(AddressOf m_network_DeviceDiscoveryCompleted), sender, eventArgs)
             Exit Sub
         End If
 
@@ -440,7 +447,7 @@ Public Class frmBluetooth
                 gobjCommsLog.Entry("Device name = " & objDevice.Name)
 
 
-                If objDevice.Name = Nothing And objDevice.DeviceClass = DeviceClass.Uncategorized Then ''7servers crash when no name devices are asked for attributes
+                If objDevice.Name = Nothing Then ''7servers crash when no name devices are asked for attributes
                     DiscoverDevices()
                     Exit Sub
                 End If
@@ -472,7 +479,7 @@ Public Class frmBluetooth
                             cboLoggers.Items.Add(objLogger.LoggerName)
                             RaiseEvent DeviceFound(objLogger.Key, objLogger.LoggerName)
                         Else
-                            bFound = False
+                            gobjCommsLog.Entry("No status reply from " & objDevice.Name)
                         End If
                     End If
                 Else
