@@ -41,6 +41,7 @@ Public Class frmFTPDownload
 
         lstFiles.Items.Clear()
         lstFiles.Items.Add(AppStrings.FtpDownloadCheckingServer)
+        lstFiles.Enabled = False
 
     End Sub
 
