@@ -190,7 +190,8 @@ Public Class frmFTPServer
         '
         ' Number of days for retention is numeric
         '
-        If (IsNumeric(txtNumDays.Text)) = False Then
+        Dim iNumDays As Integer
+        If (Integer.TryParse(txtNumDays.Text, iNumDays)) = False Then
             MsgBox(AppStrings.FTPServerNumberOfDays, MsgBoxStyle.Exclamation)
             ' Select the whole entry so the user can retype it directly.
             txtNumDays.SelectionStart = 0
