@@ -74,7 +74,7 @@ Partial Public Class frmMDIMain
             If Not diLastDir Is Nothing Then
                 If Not CopyDirectory(diLastDir.FullName, diDataDir.FullName,
                             True) Then
-                    MsgBox(AppStrings.Msg30, MsgBoxStyle.Exclamation)
+                    MsgBox(If(AppStrings, New ApplicationStrings()).Msg30, MsgBoxStyle.Exclamation)
                 Else
                     ' Copy successful - need to update paths in SurveyFolders.txt
                     Dim sFoldersFile As String = GetDataPath() & "SurveyFolders.txt"
@@ -626,9 +626,11 @@ Partial Public Class frmMDIMain
             ' Update phase colour information
             frmOptions.UpdateColours(gobjPhaseColours)
             ' Parsed with the current culture, the same culture ToString used to fill the box; for
-            ' example, "0,5" in a comma-decimal culture gives 0.5. Zero keeps the previous factor.
-            If Single.Parse(frmOptions.txtCO2Factor.Text) <> 0 Then
-                gDefaultCO2Factor = (Single.Parse(frmOptions.txtCO2Factor.Text))
+            ' example, "0,5" in a comma-decimal culture gives 0.5. Zero or an unreadable value keeps
+            ' the previous factor.
+            Dim sngCO2Factor As Single
+            If Single.TryParse(frmOptions.txtCO2Factor.Text, sngCO2Factor) AndAlso sngCO2Factor <> 0 Then
+                gDefaultCO2Factor = sngCO2Factor
                 My.Settings.DefaultCO2Factor = gDefaultCO2Factor
             End If
 
