@@ -23,7 +23,9 @@ Partial Public Class frmMDIMain
                 ' simple data grid
                 Dim dgv As DataGridView = oControlWithFocus
                 dgv.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
-                My.Computer.Clipboard.SetDataObject(dgv.GetClipboardContent)
+                Dim oContent As DataObject = dgv.GetClipboardContent
+                If oContent Is Nothing Then Return False
+                My.Computer.Clipboard.SetDataObject(oContent)
                 Return True
             ElseIf TypeOf oControlWithFocus Is C1.Win.C1FlexGrid.C1FlexGrid Then
                 ' FlexGrid DOESN'T Fix column headers on paste to another grid - why?
@@ -117,6 +119,7 @@ Partial Public Class frmMDIMain
                 End If
             Else
                 ' just try to copy as text
+                If oControlWithFocus Is Nothing Then Return False
                 My.Computer.Clipboard.SetText(oControlWithFocus.Text)
                 Return True
             End If
@@ -166,6 +169,7 @@ Partial Public Class frmMDIMain
             Dim oSurvey As ISurvey
 
             ' survey objects are identical to the file's XML - only the root object name changes
+            Try
             If oEntry.LoggerType = "SPC Mini" Then
                 Dim objSurveySerializer As New System.Xml.Serialization.XmlSerializer(GetType(cSurvey))
                 oSurvey = CType(objSurveySerializer.Deserialize(objReader), cSurvey)
@@ -182,6 +186,9 @@ Partial Public Class frmMDIMain
                 oSurvey.FilePath = strSurveyPath
                 objReader.Close()
             End If
+            Finally
+                objReader.Close()
+            End Try
 
             ' assign the active survey before assigning options and loading data
             mobjActiveSurvey = oSurvey
@@ -215,6 +222,8 @@ Partial Public Class frmMDIMain
                     frmSurvey.ShowView()
                     frmSurvey.SetTariffsEx(aTariffs)
                     frmSurvey.SetSurvey(oSurvey)
+                Else
+                    DirectCast(frmSurvey, Form).Dispose()
                 End If
             Else
                 ' Load the survey's data
@@ -222,6 +231,8 @@ Partial Public Class frmMDIMain
                     frmSurvey.ShowView()
                     frmSurvey.SetTariffs(oTariffs)
                     frmSurvey.SetSurvey(oSurvey)
+                Else
+                    DirectCast(frmSurvey, Form).Dispose()
                 End If
             End If
 
@@ -822,7 +833,7 @@ Partial Public Class frmMDIMain
             oParent.Nodes(strKey).Tag = strKey
             Beep()
             ' select it if no logger currently selected
-            If Me.treeLoggers.SelectedNode.ImageKey <> "Logger" Then
+            If Me.treeLoggers.SelectedNode Is Nothing OrElse Me.treeLoggers.SelectedNode.ImageKey <> "Logger" Then
                 Me.treeLoggers.SelectedNode = oParent.Nodes(strKey)
             End If
         ElseIf Not oParent.Nodes.ContainsKey(strKey) Then
@@ -914,13 +925,20 @@ Partial Public Class frmMDIMain
         Me.treeLoggers.Invoke(oDel, oArgs)
 
         ' do the action here
-        If Not Me.mfrmBluetooth.Visible AndAlso Not frmStatus.Visible AndAlso Not frmSetUpSurveyNew.Visible AndAlso Not frmSetUpSurveySPC2.Visible AndAlso Not frmDownloadSPP.Visible AndAlso Not (strKey = strName) Then
+        If Not Me.mfrmBluetooth.Visible AndAlso Not IsFormTypeVisible(GetType(frmStatus)) AndAlso Not IsFormTypeVisible(GetType(frmSetUpSurveyNew)) AndAlso Not IsFormTypeVisible(GetType(frmSetUpSurveySPC2)) AndAlso Not IsFormTypeVisible(GetType(frmDownloadSPP)) AndAlso Not (strKey = strName) Then
             Dim oDel2 As DoLoggerActionHandler
             oDel2 = AddressOf DoLoggerAction
             Me.Invoke(oDel2)
         End If
 
     End Sub
+
+    Private Function IsFormTypeVisible(ByVal oType As Type) As Boolean
+        For Each oOpen As Form In System.Windows.Forms.Application.OpenForms
+            If oType.IsInstanceOfType(oOpen) AndAlso oOpen.Visible Then Return True
+        Next
+        Return False
+    End Function
 
     Private Sub mfrmBluetooth_DeviceLost(ByVal strKey As String) Handles mfrmBluetooth.DeviceLost
         ' removal from the tree does not need a delegate to work
