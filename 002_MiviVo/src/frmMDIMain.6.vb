@@ -123,10 +123,10 @@ Partial Public Class frmMDIMain
                         If treeLoggers.Nodes("PC").Nodes.ContainsKey(sNode) Then
                             'The node exists, so select it and scan
                             treeLoggers.SelectedNode = treeLoggers.Nodes("PC").Nodes(sNode)
-                            ' Substring(3) drops the "COM" prefix: "COM12" gives 12. Any other
-                            ' trailing text makes Integer.Parse throw, and the Catch below absorbs
-                            ' it.
-                            Me.ScanCOM(Integer.Parse(sNode.Substring(3)))
+                            ' Substring(3) drops the "COM" prefix: "COM12" gives 12. Val reads
+                            ' leading digits only, as in cmnuTreeCOM_Click, so trailing text is
+                            ' ignored.
+                            Me.ScanCOM(CInt(Val(sNode.Substring(3))))
                             gobjStartLog.Entry("ScanCOM called.")
                         End If
                     End If
@@ -229,9 +229,9 @@ Partial Public Class frmMDIMain
                 ' OpenSurvey and QueryFileExist events to the handlers below. Only the server last
                 ' assigned raises into this form.
                 m_FTPServer = oServer
-                ' Reports the share of servers finished before this one. Example: 3rd of 4 servers
-                ' gives 100 * (2 / 4) = 50.
-                oWorker.ReportProgress(100 * CSng((m_FTPServerIndex - 1) / m_FTPServerCount))
+                ' Reports 0 within this server. ProgressChanged adds the servers finished before
+                ' this one. Example: 3rd of 4 servers gives 100 * (2 / 4) = 50.
+                oWorker.ReportProgress(0)
                 If oServer.SynchOnStartup Then
                     'Synch the server
                     oServer.Synchronize(oWorker)
@@ -376,7 +376,7 @@ Partial Public Class frmMDIMain
                 Case Else
             End Select
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, AppStrings.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         ' Runs after the dialog closes, even when ShowDialog or the follow-up action threw.
         mfrmCOMPort.tmrScan.Enabled = True
@@ -579,6 +579,7 @@ Partial Public Class frmMDIMain
         End Try
         ' Placed after the Try, so the form is enabled again even when the dialog threw.
         Me.Enabled = True
+        CursorDefault()
 
     End Sub
 
