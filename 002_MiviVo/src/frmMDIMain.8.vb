@@ -135,7 +135,8 @@ Partial Public Class frmMDIMain
         Dim nPC As TreeNode = treeLoggers.Nodes("PC")
         Dim nMemoryStick As TreeNode
 
-        For Each nMemoryStick In nPC.Nodes
+        For i As Integer = nPC.Nodes.Count - 1 To 0 Step -1
+            nMemoryStick = nPC.Nodes(i)
             If nMemoryStick.ImageKey = "MemoryStick" Then
                 nPC.Nodes.Remove(nMemoryStick)
             End If
@@ -162,7 +163,8 @@ Partial Public Class frmMDIMain
 
         'Remove deleted items
         Dim nMemoryStick As TreeNode
-        For Each nMemoryStick In nPC.Nodes
+        For i As Integer = nPC.Nodes.Count - 1 To 0 Step -1
+            nMemoryStick = nPC.Nodes(i)
             If nMemoryStick.ImageKey = "MemoryStick" Then
 
                 Dim bFound As Boolean = False
@@ -185,11 +187,10 @@ Partial Public Class frmMDIMain
         For Each nMemoryStick In nPC.Nodes
             If nMemoryStick.ImageKey = "MemoryStick" Then
                 Dim stick As DriveInfo = New DriveInfo(CType(nMemoryStick.Tag, String))
-                ' Only files in the stick's root folder are scanned. The extension test is a
-                ' case-sensitive string compare, so only ".SPD" written exactly that way is
-                ' listed.
+                ' Only files in the stick's root folder are scanned. The extension test ignores
+                ' case, so ".SPD" is listed however its letters are written.
                 For Each oFile As System.IO.FileInfo In stick.RootDirectory.GetFiles()
-                    If oFile.Extension = ".SPD" Then
+                    If String.Equals(oFile.Extension, ".SPD", StringComparison.OrdinalIgnoreCase) Then
                         Dim sFileName As String = oFile.FullName
                         ' Keying by full path stops repeated scans from adding the same survey
                         ' twice.
@@ -201,7 +202,8 @@ Partial Public Class frmMDIMain
                     End If
                 Next
                 ' Drops survey nodes whose file has disappeared since the last scan.
-                For Each nItem As TreeNode In nMemoryStick.Nodes
+                For j As Integer = nMemoryStick.Nodes.Count - 1 To 0 Step -1
+                    Dim nItem As TreeNode = nMemoryStick.Nodes(j)
                     If Not File.Exists(CType(nItem.Tag, String)) Then
                         nItem.Remove()
                     End If
