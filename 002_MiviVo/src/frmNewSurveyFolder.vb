@@ -69,12 +69,12 @@ Public Class frmNewSurveyFolder
     End Sub
 
     ''' <summary>
-    ''' After a rejected OK press this stops any other close (the window's close box) until OK
-    ''' passes or Cancel is pressed.
+    ''' After a rejected OK press this stops the next close (the window's close box) once.
     ''' </summary>
     Private Sub frmNewSurveyFolder_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If m_CancelFlag Then
             e.Cancel = True
+            m_CancelFlag = False
         End If
     End Sub
 
