@@ -94,6 +94,10 @@ Public Class frmOptions
     ' Create a DirectoryInfo object representing the specified directory.
     objDirInfo = New IO.DirectoryInfo(sTxt)
 
+    ' Add a default language
+    cboLanguage.Items.Clear()
+    cboLanguage.Items.Add("English")
+
     'Is the directory there ?
     If objDirInfo.Exists() Then
 
@@ -106,12 +110,9 @@ Public Class frmOptions
         sDir = objFiles(xFile).Extension
         ' e.g. "Deutsch.xml" with extension ".xml" gives "Deutsch".
         sFileName = sEXt.Replace(sDir, "")
-        cboLanguage.Items.Add(sFileName)
+        If Not cboLanguage.Items.Contains(sFileName) Then cboLanguage.Items.Add(sFileName)
       Next
     End If
-    ' Add a default language
-    cboLanguage.Items.Clear()
-    cboLanguage.Items.Add("English")
     cboLanguage.SelectedIndex = 0
 
   End Sub
