@@ -383,42 +383,42 @@ Partial Public Class frmProSurveyView
       objRng.Style = C1FlexStatistics.Styles("RightAlign")
 
       ' The average-to-peak ratio: an average of 15 against a max of 20 gives 0.75. When the max
-      ' is 0 the cell is not written and keeps its previous content.
-      If dblCur1Max <> 0 Then .Item(18, "Current1") = dblAverage1 / dblCur1Max
-      If dblCur2Max <> 0 Then .Item(18, "Current2") = dblAverage2 / dblCur2Max
-      If dblCur3Max <> 0 Then .Item(18, "Current3") = dblAverage3 / dblCur3Max
-      If dblPFMax <> 0 Then .Item(18, "PF") = dblAveragePF / dblPFMax
-      If dblVMax <> 0 Then .Item(18, "Voltage") = dblAverageV / dblVMax
-      If dblEngyMax <> 0 Then .Item(18, "Energy") = dblAverageEngy / dblEngyMax
-      If dblPowerMax <> 0 Then .Item(18, "Power") = dblAveragePwr / dblPowerMax
-      If dblCostMax <> 0 Then .Item(18, "Cost") = dblAverageCost / dblCostMax
-      If dblCO2Max <> 0 Then .Item(18, "CO2") = dblAverageCO2 / dblCO2Max
-      If dblCurrkVAMax <> 0 Then .Item(18, "kVA") = dblAverageCurrkVA / dblCurrkVAMax
+      ' is 0 the cell shows 0 instead of dividing.
+      If dblCur1Max <> 0 Then .Item(18, "Current1") = dblAverage1 / dblCur1Max Else .Item(18, "Current1") = 0
+      If dblCur2Max <> 0 Then .Item(18, "Current2") = dblAverage2 / dblCur2Max Else .Item(18, "Current2") = 0
+      If dblCur3Max <> 0 Then .Item(18, "Current3") = dblAverage3 / dblCur3Max Else .Item(18, "Current3") = 0
+      If dblPFMax <> 0 Then .Item(18, "PF") = dblAveragePF / dblPFMax Else .Item(18, "PF") = 0
+      If dblVMax <> 0 Then .Item(18, "Voltage") = dblAverageV / dblVMax Else .Item(18, "Voltage") = 0
+      If dblEngyMax <> 0 Then .Item(18, "Energy") = dblAverageEngy / dblEngyMax Else .Item(18, "Energy") = 0
+      If dblPowerMax <> 0 Then .Item(18, "Power") = dblAveragePwr / dblPowerMax Else .Item(18, "Power") = 0
+      If dblCostMax <> 0 Then .Item(18, "Cost") = dblAverageCost / dblCostMax Else .Item(18, "Cost") = 0
+      If dblCO2Max <> 0 Then .Item(18, "CO2") = dblAverageCO2 / dblCO2Max Else .Item(18, "CO2") = 0
+      If dblCurrkVAMax <> 0 Then .Item(18, "kVA") = dblAverageCurrkVA / dblCurrkVAMax Else .Item(18, "kVA") = 0
 
       Dim dblStd As Double
       ' Row 19 is written only when rows exist; otherwise it keeps its previous content.
       If lngCount > 0 Then
         ' The population standard deviation from running sums: sqrt((Σx² − Σx·mean)/n). For
         ' readings 2 and 4 that is sqrt((20 − 6·3)/2) = 1.
-        dblStd = Math.Sqrt((dblTotalCurr1Squared - (dblTotalCurr1 * dblAverage1)) / lngCount)
+        dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalCurr1Squared - (dblTotalCurr1 * dblAverage1)) / lngCount))
         .Item(19, "Current1") = dblStd
-        dblStd = Math.Sqrt((dblTotalCurr2Squared - (dblTotalCurr2 * dblAverage2)) / lngCount)
+        dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalCurr2Squared - (dblTotalCurr2 * dblAverage2)) / lngCount))
         .Item(19, "Current2") = dblStd
-        dblStd = Math.Sqrt((dblTotalCurr3Squared - (dblTotalCurr3 * dblAverage3)) / lngCount)
+        dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalCurr3Squared - (dblTotalCurr3 * dblAverage3)) / lngCount))
         .Item(19, "Current3") = dblStd
-        dblStd = Math.Sqrt((dblTotalPFSquared - (dblTotalPF * dblAveragePF)) / lngCount)
+        dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalPFSquared - (dblTotalPF * dblAveragePF)) / lngCount))
         .Item(19, "PF") = dblStd
-        dblStd = Math.Sqrt((dblTotalVSquared - (dblTotalV * dblAverageV)) / lngCount)
+        dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalVSquared - (dblTotalV * dblAverageV)) / lngCount))
         .Item(19, "Voltage") = dblStd
-        dblStd = Math.Sqrt((dblTotalEngySquared - (dblTotalEngy * dblAverageEngy)) / lngCount)
+        dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalEngySquared - (dblTotalEngy * dblAverageEngy)) / lngCount))
         .Item(19, "Energy") = dblStd
-        dblStd = Math.Sqrt((dblTotalPwrSquared - (dblTotalPwr * dblAveragePwr)) / lngCount)
+        dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalPwrSquared - (dblTotalPwr * dblAveragePwr)) / lngCount))
         .Item(19, "Power") = dblStd
-        dblStd = Math.Sqrt((dblTotalCostSquared - (dblTotalCost * dblAverageCost)) / lngCount)
+        dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalCostSquared - (dblTotalCost * dblAverageCost)) / lngCount))
         .Item(19, "Cost") = dblStd
-        dblStd = Math.Sqrt((dblTotalCO2Squared - (dblTotalCO2 * dblAverageCO2)) / lngCount)
+        dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalCO2Squared - (dblTotalCO2 * dblAverageCO2)) / lngCount))
         .Item(19, "CO2") = dblStd
-        dblStd = Math.Sqrt((dblTotalkVASquared - (dblTotalkVA * dblAverageCurrkVA)) / lngCount)
+        dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalkVASquared - (dblTotalkVA * dblAverageCurrkVA)) / lngCount))
         .Item(19, "kVA") = dblStd
       End If
 
