@@ -176,6 +176,8 @@ Namespace C1.Win.C1FlexGrid
         Public Property Visible As Boolean = True
         ' A .NET format string applied to the column's numbers and dates outside the fixed rows.
         Public Property Format As String
+        ' The type that edited text is converted to; text it can't take is refused.
+        Public Property DataType As Type
 
         Friend Sub New(grid As C1FlexGrid)
             m_Grid = grid
@@ -503,8 +505,17 @@ Namespace C1.Win.C1FlexGrid
             If m_Editor Is Nothing Then Return
             Dim text As String = TakeEditor().Text
             Dim data As Object() = Rows.List(m_EditRow).Data
+            Dim dataType As Type = Cols.List(m_EditCol).DataType
             If text = "" Then
                 data(m_EditCol) = Nothing
+            ElseIf dataType IsNot Nothing Then
+                Try
+                    data(m_EditCol) = Convert.ChangeType(text, dataType)
+                Catch ex As FormatException
+                    ' The cell keeps its value and no AfterEdit is raised.
+                    Invalidate()
+                    Return
+                End Try
             ElseIf Not TypeOf data(m_EditCol) Is String AndAlso IsNumeric(text) Then
                 data(m_EditCol) = CDbl(text)
             Else
