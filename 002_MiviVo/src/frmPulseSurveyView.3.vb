@@ -150,7 +150,7 @@ Partial Public Class frmPulseSurveyView
     End Sub
     Private Sub ThreeDToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ThreeDToolStripButton.Click
         If ThreeDToolStripButton.Checked Then
-            m_ChartManager.Set3D(False)
+            m_ChartManager.Set3D(True)
         Else
             m_ChartManager.Set3D(False)
         End If
