@@ -319,7 +319,7 @@ Partial Public Class frmPulseSurveyView
             ' zoom window, not the whole survey.
             Dim T1 As Date = Date.FromOADate(m_ChartManager.Chart.ChartAreas(0).AxisX.ScaleView.ViewMinimum)
             Dim T2 As Date = Date.FromOADate(m_ChartManager.Chart.ChartAreas(0).AxisX.ScaleView.ViewMaximum)
-            Me.SetDataDateFilter(T1, T2)
+            m_Survey.SurveyData.SetDateFilter(T1, T2)
         End If
 
         ' Draw data
