@@ -476,17 +476,17 @@ Partial Public Class frmPulseSurveyView
             ' With no records the deviation row is not written and keeps its previous contents.
             If n > 0 Then
                 Dim dStdDev As Double
-                ' The value is the square root of the summed squared deviations, divided by n
-                ' rather than taken under the root with n. For values 2 and 4: sum 6, mean 3,
-                ' squares 20, 20 - 6*3 = 2, giving Sqrt(2)/2 ≈ 0.707. With one record it is 0. If
+                ' The value is the square root of the summed squared deviations divided by n,
+                ' taken under the root. For values 2 and 4: sum 6, mean 3,
+                ' squares 20, 20 - 6*3 = 2, giving Sqrt(2/2) = 1. With one record it is 0. If
                 ' rounding leaves the difference just below zero, Math.Sqrt returns NaN.
-                dStdDev = (System.Math.Sqrt(sum1E - sumE * dEnergy) / n)
+                dStdDev = System.Math.Sqrt((sum1E - sumE * dEnergy) / n)
                 .Item(19, "Energy") = dStdDev
-                dStdDev = (System.Math.Sqrt(sum1Cost - sumCost * dCost) / n)
+                dStdDev = System.Math.Sqrt((sum1Cost - sumCost * dCost) / n)
                 .Item(19, "Cost") = dStdDev
-                dStdDev = (System.Math.Sqrt(sum1CO2 - sumCO2 * dCO2) / n)
+                dStdDev = System.Math.Sqrt((sum1CO2 - sumCO2 * dCO2) / n)
                 .Item(19, "CO2") = dStdDev
-                dStdDev = (System.Math.Sqrt(sum1C1 - sumC1 * dC1) / n)
+                dStdDev = System.Math.Sqrt((sum1C1 - sumC1 * dC1) / n)
                 .Item(19, "C1 Consumption") = dStdDev
                 ' When the channel conversion factor is zero or negative, the energy and CO2
                 ' deviation cells are left as they were.
@@ -494,24 +494,24 @@ Partial Public Class frmPulseSurveyView
                     .Item(19, "C1 Energy") = dStdDev * m_Survey.PulseChannel1.StandardUnitsFactor * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
                     .Item(19, "C1 CO2") = .Item(19, "C1 Energy") * m_Survey.PulseChannel1.CO2Factor
                 End If
-                dStdDev = (System.Math.Sqrt(sum1C2 - sumC2 * dC2) / n)
+                dStdDev = System.Math.Sqrt((sum1C2 - sumC2 * dC2) / n)
                 .Item(19, "C2 Consumption") = dStdDev
                 If m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor > 0 Then
                     .Item(19, "C2 Energy") = dStdDev * m_Survey.PulseChannel2.StandardUnitsFactor * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
                     .Item(19, "C2 CO2") = .Item(19, "C2 Energy") * m_Survey.PulseChannel2.CO2Factor
                 End If
-                dStdDev = (System.Math.Sqrt(sum1C3 - sumC3 * dC3) / n)
+                dStdDev = System.Math.Sqrt((sum1C3 - sumC3 * dC3) / n)
                 .Item(19, "C3 Consumption") = dStdDev
                 If m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor > 0 Then
                     .Item(19, "C3 Energy") = dStdDev * m_Survey.PulseChannel3.StandardUnitsFactor * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
                     .Item(19, "C3 CO2") = .Item(19, "C3 Energy") * m_Survey.PulseChannel3.CO2Factor
                 End If
 
-                dStdDev = (System.Math.Sqrt(sum1Cost1 - sumCost1 * dCost1) / n)
+                dStdDev = System.Math.Sqrt((sum1Cost1 - sumCost1 * dCost1) / n)
                 .Item(19, "C1 Cost") = dStdDev
-                dStdDev = (System.Math.Sqrt(sum1Cost2 - sumCost2 * dCost2) / n)
+                dStdDev = System.Math.Sqrt((sum1Cost2 - sumCost2 * dCost2) / n)
                 .Item(19, "C2 Cost") = dStdDev
-                dStdDev = (System.Math.Sqrt(sum1Cost3 - sumCost3 * dCost3) / n)
+                dStdDev = System.Math.Sqrt((sum1Cost3 - sumCost3 * dCost3) / n)
                 .Item(19, "C3 Cost") = dStdDev
             End If
 
