@@ -322,12 +322,16 @@ Partial Public Class frmPulseSurveyView
                         eUnit = ePulseUnits.NoUnit
                     Case 1
                         eUnit = ePulseUnits.Consumption2
+                        sDescrip = AppStrings.Consumption
                     Case 2
                         eUnit = ePulseUnits.Energy2
+                        sDescrip = AppStrings.Energy
                     Case 3
                         eUnit = ePulseUnits.Cost2
+                        sDescrip = AppStrings.Cost
                     Case 4
                         eUnit = ePulseUnits.CO22
+                        sDescrip = AppStrings.CO2
                 End Select
 
                 dHighAlarm = dHighAlarm + m_AlarmManager.GetHighAlarm(eUnit)
@@ -351,12 +355,16 @@ Partial Public Class frmPulseSurveyView
                         eUnit = ePulseUnits.NoUnit
                     Case 1
                         eUnit = ePulseUnits.Consumption3
+                        sDescrip = AppStrings.Consumption
                     Case 2
                         eUnit = ePulseUnits.Energy3
+                        sDescrip = AppStrings.Energy
                     Case 3
                         eUnit = ePulseUnits.Cost3
+                        sDescrip = AppStrings.Cost
                     Case 4
                         eUnit = ePulseUnits.CO23
+                        sDescrip = AppStrings.CO2
                 End Select
 
                 dHighAlarm = dHighAlarm + m_AlarmManager.GetHighAlarm(eUnit)
