@@ -276,6 +276,7 @@ Public Class frmSetUpSurveyNew
         Dim nRemainingSecs As Long = 0
 
         GetDaysHoursMins(nSecs, nDays, nHours, nMins)
+        nMins += (nDays * 24 + nHours) * 60
         ' Only whole minutes are subtracted from the interval, and the remainder is shown as
         ' seconds.
         nRemainingSecs = m_IntervalSecs - (nMins * 60)
