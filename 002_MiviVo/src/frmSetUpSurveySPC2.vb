@@ -162,6 +162,7 @@ Public Class frmSetUpSurveySPC2
         If m_Logger.HasData Then
             Dim dr As DialogResult = MessageBox.Show(AppStrings.SetupSurveyMsg4, AppStrings.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
             If dr = Windows.Forms.DialogResult.No Then
+                Me.tmrKeepAwake.Enabled = True
                 Return
             End If
         End If
@@ -191,15 +192,16 @@ Public Class frmSetUpSurveySPC2
 
             If bRC Then
                 ' ok so go on logger up
-                Dim bSeconds As Byte = Me.BCD(Date.Now.Second)
-                Dim bMinutes As Byte = Me.BCD(Date.Now.Minute)
-                Dim bHours As Byte = Me.BCD(Date.Now.Hour)
+                Dim dtNow As Date = Date.Now
+                Dim bSeconds As Byte = Me.BCD(dtNow.Second)
+                Dim bMinutes As Byte = Me.BCD(dtNow.Minute)
+                Dim bHours As Byte = Me.BCD(dtNow.Hour)
                 ' DayOfWeek runs from Sunday = 0, so this gives 1 to 7. A single digit is the same
                 ' in BCD, so no conversion is needed.
-                Dim bDayOfWeek As Byte = Date.Now.DayOfWeek + 1
-                Dim bDayOfMonth As Byte = Me.BCD(Date.Now.Day)
-                Dim bMonth As Byte = Me.BCD(Date.Now.Month)
-                Dim bYears As Byte = Me.BCD(Date.Now.Year - 2000)
+                Dim bDayOfWeek As Byte = dtNow.DayOfWeek + 1
+                Dim bDayOfMonth As Byte = Me.BCD(dtNow.Day)
+                Dim bMonth As Byte = Me.BCD(dtNow.Month)
+                Dim bYears As Byte = Me.BCD(dtNow.Year - 2000)
 
                 Dim nIntervalSecs As Integer
                 nIntervalSecs = m_IntervalSecs
