@@ -73,6 +73,9 @@ Public Class frmSurveyFolders
 
         ' Display names are used as keys, so the path lookup relies on them being unique.
         sItem = CStr(lstFolders.SelectedItem)
+        If sItem Is Nothing Then
+            Exit Sub
+        End If
         If sItem.EndsWith("*") Then
             sItem = sItem.Substring(0, sItem.Length - 1) 'Remove *
         End If
@@ -144,6 +147,7 @@ Public Class frmSurveyFolders
 
     Private Declare Auto Function GetTokenInfo Lib "Advapi32.dll" Alias "GetTokenInformation" (ByVal TokenHandle As IntPtr, ByVal eTokenInformationClass As TOKEN_INFORMATION_CLASS, ByVal TokenInformation As IntPtr, ByVal TokenInformationLength As Integer, ByRef iReturnLength As Integer) As Boolean
     Private Declare Function OpenProcessToken Lib "advapi32.dll" (ByVal ProcessHandle As IntPtr, ByVal DesiredAccess As Integer, ByRef TokenHandle As IntPtr) As Boolean
+    Private Declare Function CloseHandle Lib "kernel32.dll" (ByVal hObject As IntPtr) As Boolean
     Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         ' Open the appropriate survey folder.
         Dim pHandle As IntPtr
@@ -177,6 +181,8 @@ Public Class frmSurveyFolders
                         bIsUACAvailable = True
                     End If
                 End If
+                Marshal.FreeHGlobal(pVirtualisationStatus)
+                CloseHandle(pHandle)
 
             End If
 
@@ -197,11 +203,14 @@ Public Class frmSurveyFolders
                     ' VirtualStore mirrors the path without the drive letter.
                     sFilePath = My.Computer.FileSystem.SpecialDirectories.ProgramFiles.Substring(iPos + 1) + "\" + sFilePath
                     sFilePath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) + "\VirtualStore\" + sFilePath
+                    If Not My.Computer.FileSystem.DirectoryExists(sFilePath) Then
+                        sFilePath = lblPath.Text
+                    End If
                 End If
             End If
 
-            ' The check runs on the rewritten path, so a redirected folder that was never written
-            ' to is reported as missing.
+            ' The check runs on the rewritten path when it exists, otherwise on the original
+            ' path.
             If My.Computer.FileSystem.DirectoryExists(sFilePath) Then
                 Try
                     ' A failure to launch Explorer is ignored and the dialog stays open.
@@ -239,7 +248,7 @@ Public Class frmSurveyFolders
                     ' The selected item is skipped so a rename to the same name with different
                     ' case is allowed.
                     If X <> lstFolders.SelectedIndex Then
-                        If sName.ToLower = lstFolders.Items(X).ToString.ToLower Then
+                        If sName.ToLower = m_Folders(X).DisplayName.ToLower Then
                             MsgBox(AppStrings.SurveyFoldersMsg3, MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly)
                             Exit Sub
                         End If
@@ -250,6 +259,9 @@ Public Class frmSurveyFolders
                 For Y = 0 To m_Folders.Length - 1
                     If sItem = m_Folders(Y).DisplayName Then
                         m_Folders(Y).DisplayName = sName
+                        If m_Folders(Y).IsDefault Then
+                            sName = sName & "*"
+                        End If
                     End If
                 Next
                 Me.LoadFoldersList()
@@ -381,8 +393,8 @@ Public Class frmSurveyFolders
         Dim X As Integer
 
         sItem = CStr(lstFolders.SelectedItem)
-        If sItem.EndsWith("*") Then
-            'Already default, no need to proceed.
+        If sItem Is Nothing OrElse sItem.EndsWith("*") Then
+            'No selection, or already default, no need to proceed.
             Exit Sub
         End If
 
