@@ -513,11 +513,13 @@ Public Class frmSurveyView
     Private Sub SetDataDateFilter(ByVal d1 As Date, ByVal d2 As Date)
         Dim objDatePair As cDatePair
         objDatePair = New cDatePair(d1, d2)
-        ' If Worker2 is still filtering, this request is dropped, not queued.
-        If Me.Worker2.IsBusy <> True Then
-            ' Start the asynchronous operation.
-            Worker2.RunWorkerAsync(objDatePair)
-        End If
+        ' Waits until neither the filter nor the statistics worker is running, so the view is not
+        ' changed while it is being read.
+        While Worker.IsBusy OrElse Worker2.IsBusy
+            Application.DoEvents()
+        End While
+        ' Start the asynchronous operation.
+        Worker2.RunWorkerAsync(objDatePair)
     End Sub
 
     Private Sub m_ChartManager_UnZoomDone(ByVal d1 As Date, ByVal d2 As Date) Handles m_ChartManager.UnZoomDone
@@ -677,7 +679,7 @@ Public Class frmSurveyView
 
             .Rows(3).Cells(1).Value = FormatDateTime(mobjSurvey.LogStartDate, DateFormat.LongDate) & " " & FormatDateTime(mobjSurvey.LogStartDate, DateFormat.LongTime)
             .Rows(4).Cells(1).Value = FormatDateTime(mobjSurvey.LogEndDate, DateFormat.LongDate) & " " & FormatDateTime(mobjSurvey.LogEndDate, DateFormat.LongTime)
-            If mobjSurvey.SurveyData.IntervalSecs = 1 Then
+            If mobjSurvey.LogIntervalSecs = 1 Then
                 .Rows(5).Cells(1).Value = Format(mobjSurvey.LogIntervalSecs, "0") & AppStrings.Second
             Else
                 .Rows(5).Cells(1).Value = Format(mobjSurvey.LogIntervalSecs, "0") & " " & AppStrings.Seconds
@@ -1084,8 +1086,9 @@ Public Class frmSurveyView
         Dim objDatePair As New cDatePair(d1, d2)
 
         ' RunWorkerAsync throws while the worker is still busy. The UI keeps pumping messages
-        ' until the previous statistics run has ended, so this request is never lost.
-        While Worker.IsBusy
+        ' until the previous statistics run and any date filter have ended, so this request is
+        ' never lost.
+        While Worker.IsBusy OrElse Worker2.IsBusy
             ' Keep UI messages moving, so the form remains 
             ' responsive during the asynchronous operation.
             Application.DoEvents()
@@ -1604,6 +1607,8 @@ Public Class frmSurveyView
             bChanged = (Single.Parse(CStr(dgvSummary.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)) <> mobjSurvey.Voltage)
         ElseIf e.RowIndex = 11 Then
             bChanged = (Single.Parse(CStr(dgvSummary.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)) <> mobjSurvey.PowerFactor)
+        ElseIf e.RowIndex = 12 Then
+            bChanged = (CStr(dgvSummary.Rows(e.RowIndex).Cells(e.ColumnIndex).EditedFormattedValue) <> CStr(mobjSurvey.PhaseImbalanceFactor))
         ElseIf e.RowIndex = 13 Then
             bChanged = (dgvSummary.Rows(e.RowIndex).Cells(e.ColumnIndex).EditedFormattedValue <> mobjSurvey.ExternalCTRatio)
         ElseIf e.RowIndex = 14 Then
