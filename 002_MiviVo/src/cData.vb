@@ -604,7 +604,8 @@ Friend Class cData
 			
 		End If
 		
-		If lngAggregationInterval > 0 Then
+		If lngAggregationInterval > 0 AndAlso mdtData.Rows.Count > 0 Then
+			mnAggregateSecs = lngAggregationInterval
 			
 			'Calculate start and end point
 			dbl = CDbl(mdatStartDate.ToOADate)
