@@ -495,13 +495,14 @@ Public Class cSurvey
                 strXML = m_FilePath & strNewName & ".xml"
                 ' Only XML names are checked when looking for a free name. Example: if "Plant
                 ' Room.xml" exists, the candidates tried are "Plant Room_1", "Plant Room_2" and so
-                ' on, until no XML of that name exists.
-                While My.Computer.FileSystem.FileExists(strXML)
+                ' on, until no XML of that name exists or the name is the survey's own current name.
+                While My.Computer.FileSystem.FileExists(strXML) AndAlso strNewName <> mstrFileName
                     nExtension = nExtension + 1
                     strNewName = modMain.CleanseFileName(mstrSurveyName) & "_" & nExtension.ToString
                     strXML = m_FilePath & strNewName & ".xml"
                 End While
                 Try
+                    If strNewName <> mstrFileName Then
                     'Rename CSV
                     My.Computer.FileSystem.RenameFile(m_FilePath & mstrFileName & ".csv", strNewName & ".csv")
                     ' Updated only after the rename succeeds. If the rename throws, the file name
@@ -512,6 +513,7 @@ Public Class cSurvey
                     'Delete old XML so LoadSurveys() doesn't load it again
                     If My.Computer.FileSystem.FileExists(strOldXML) Then
                         FileIO.FileSystem.DeleteFile(strOldXML, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                    End If
                     End If
                 Catch ex As Exception
                     strXML = m_FilePath & mstrFileName & ".xml"
