@@ -921,14 +921,21 @@ Public Class frmSurveyView
             'Mean to peak ratio
             If dHiCurrent <> 0 Then
                 ' Example: mean 3 A, peak 4 A gives 0.75. Energy, power and CO2 reuse the current
-                ' ratio. The cost ratio is set only when the peak cost is not zero.
+                ' ratio. A peak of zero shows a ratio of 0 instead of dividing.
                 C1FlexStatistics.Item(18, "Current") = dMeanCurrent / dHiCurrent
                 C1FlexStatistics.Item(18, "Energy") = dMeanCurrent / dHiCurrent
                 C1FlexStatistics.Item(18, "Power") = dMeanCurrent / dHiCurrent
                 C1FlexStatistics.Item(18, "CO2") = dMeanCurrent / dHiCurrent
+            Else
+                C1FlexStatistics.Item(18, "Current") = 0
+                C1FlexStatistics.Item(18, "Energy") = 0
+                C1FlexStatistics.Item(18, "Power") = 0
+                C1FlexStatistics.Item(18, "CO2") = 0
             End If
             If dHiCost <> 0 Then
                 C1FlexStatistics.Item(18, "Cost") = dMeanCost / dHiCost
+            Else
+                C1FlexStatistics.Item(18, "Cost") = 0
             End If
 
             'standard deviation
@@ -936,14 +943,14 @@ Public Class frmSurveyView
                 ' Population standard deviation from the running sums, sqrt((sum of squares - sum
                 ' * mean) / n). For currents 2 and 4: sum 6, mean 3, sum of squares 20, so (20 -
                 ' 18) / 2 = 1 and the deviation is 1.
-                dCurrent = Math.Sqrt((dCurrentSquaredSum - (dCurrentSum * dMeanCurrent)) / varMean)
+                dCurrent = Math.Sqrt(Math.Max(0.0, (dCurrentSquaredSum - (dCurrentSum * dMeanCurrent)) / varMean))
                 kW = mobjSurvey.SurveyData.kWFromCurrent(dCurrent)
                 kWh = mobjSurvey.SurveyData.kWhFromkW(kW)
                 With C1FlexStatistics
                     .Item(19, "Current") = dCurrent
                     .Item(19, "Energy") = kWh
                     .Item(19, "Power") = kW
-                    .Item(19, "Cost") = Math.Sqrt((dCostSquaredSum - (dTotalCost * dMeanCost)) / varMean)
+                    .Item(19, "Cost") = Math.Sqrt(Math.Max(0.0, (dCostSquaredSum - (dTotalCost * dMeanCost)) / varMean))
                     .Item(19, "CO2") = kWh * mobjSurvey.CO2Factor
                 End With
             End If
@@ -1237,6 +1244,7 @@ Public Class frmSurveyView
             .Cols(5).Width = 65
             .Cols(6).Width = 65
             .Cols(4).Format = AppStrings.StrDecimal3Format
+            .Cols(4).DataType = GetType(Double)
             .Cols(5).Format = AppStrings.StrDecimal1Format
             .Cols(6).Format = AppStrings.StrDecimal2Format
 
