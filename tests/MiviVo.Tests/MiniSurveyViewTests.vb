@@ -164,6 +164,13 @@ Public Class MiniSurveyViewTests
         Assert.Equal(1725 * HandMini.KWhPerAmp, oTariff.TariffItems(1).Consumption, 6)
         Assert.Equal((750 * 0.07 + 1725 * 0.12) * HandMini.KWhPerAmp, oData.CostTotal(), 5)
         Assert.Equal(29 * HandMini.KWhPerAmp * 0.12, oData(19), 6)
+
+        ' With no line end after it, the last reading is still priced in the night band.
+        Dim sCsv As String = m_Survey.Folder & HandMini.Name & ".csv"
+        File.WriteAllText(sCsv, File.ReadAllText(sCsv).TrimEnd())
+        oTariffs = HandMini.Tariffs()
+        m_Survey.Open(oTariffs)
+        Assert.Equal(750 * HandMini.KWhPerAmp, oTariffs.GetTariff(2).TariffItems(0).Consumption, 6)
     End Sub
 
     ''' <summary>J18: a rate edited on the Costs tab recosts its band at once (rate x energy / 100) and
@@ -188,7 +195,7 @@ Public Class MiniSurveyViewTests
     End Sub
 
     ''' <summary>J20: cells typed into on the Summary tab turn red, so the survey counts as edited, and
-    ''' GetSurvey carries the typed voltage and location.</summary>
+    ''' GetSurvey carries the typed voltage, location and imbalance factor.</summary>
     <Fact>
     Public Sub SummaryEditsAreMarkedAndComeBackThroughGetSurvey()
         Dim oTariffs As cTariffs = HandMini.Tariffs()
@@ -197,7 +204,7 @@ Public Class MiniSurveyViewTests
             oView.TabControl.SelectedIndex = 1
             Application.DoEvents()
             Assert.False(oView.SurveyEdited())
-            For Each oEdit In {Tuple.Create(1, "Workshop DB3"), Tuple.Create(10, "240")}
+            For Each oEdit In {Tuple.Create(1, "Workshop DB3"), Tuple.Create(10, "240"), Tuple.Create(12, "2")}
                 oView.dgvSummary.CurrentCell = oView.dgvSummary.Rows(oEdit.Item1).Cells(1)
                 Assert.True(oView.dgvSummary.BeginEdit(True))
                 oView.dgvSummary.EditingControl.Text = oEdit.Item2
@@ -209,6 +216,7 @@ Public Class MiniSurveyViewTests
             Dim oSurvey As cSurvey = oView.GetSurvey()
             Assert.Equal(240.0F, oSurvey.Voltage)
             Assert.Equal("Workshop DB3", oSurvey.SurveyLocation)
+            Assert.Equal(2.0F, oSurvey.PhaseImbalanceFactor)
         Finally
             oView.Dispose()
         End Try
@@ -248,6 +256,13 @@ Public Class MiniSurveyViewTests
         Assert.Equal(18.5, oData.Current(2), 4)
 
         Assert.Equal(60, m_Survey.Open(HandMini.Tariffs(), -1).SurveyData.IntervalSecs)
+
+        ' An afternoon start: 14:10 floors to 14:00, so the first bucket ends 14:30 and holds 10..29.
+        Dim sXml As String = m_Survey.Folder & HandMini.Name & ".xml"
+        File.WriteAllText(sXml, File.ReadAllText(sXml).Replace("T22:30:00", "T14:10:00"))
+        oData = m_Survey.Open(HandMini.Tariffs(), 1800).SurveyData
+        Assert.Equal(#1/15/2024 2:30:00 PM#, CDate(oData.DataTable.Rows(0)("DateTime")))
+        Assert.Equal(19.5, oData.Current(0), 4)
     End Sub
 
     ''' <summary>J19/J16: the Alarms tab lists the readings past the levels, only those inside a zoom,
@@ -277,7 +292,7 @@ Public Class MiniSurveyViewTests
     End Sub
 
     ''' <summary>J5/J20/J19: saving keeps the edited details, notes and alarm levels in the .xml, over the
-    ''' old one; with NameFileAsSurvey a new name renames the .csv and the file name with it.</summary>
+    ''' old one; with NameFileAsSurvey a new name renames the .csv, the .xml and the file name with it.</summary>
     <Fact>
     Public Sub SaveKeepsTheEditsAndARenameMovesTheFiles()
         Dim oSurvey As cSurvey = m_Survey.Open(HandMini.Tariffs())
@@ -301,6 +316,7 @@ Public Class MiniSurveyViewTests
         Assert.True(File.Exists(m_Survey.Folder & "Plant Room.csv"))
         Assert.True(File.Exists(m_Survey.Folder & "Plant Room.xml"))
         Assert.False(File.Exists(m_Survey.Folder & HandMini.Name & ".csv"))
+        Assert.False(File.Exists(m_Survey.Folder & HandMini.Name & ".xml"))
     End Sub
 
 End Class
