@@ -746,7 +746,7 @@ Public Class cPulseData
         End If
 
         ' An iSecs of 0 leaves the table as read.
-        If iSecs > 0 Then
+        If iSecs > 0 AndAlso m_DataTable.Rows.Count > 0 Then
             m_AggregationSecs = iSecs
             'Find date to start taking readings from
             Dim dtEndDate As DateTime
@@ -1016,8 +1016,8 @@ Public Class cPulseData
             ndtRow.Item("CO21") = (ndtRow.Item("CO21") * iSecs) / (m_IntervalSecs * nData)
             ndtRow.Item("CO22") = (ndtRow.Item("CO22") * iSecs) / (m_IntervalSecs * nData)
             ndtRow.Item("CO23") = (ndtRow.Item("CO23") * iSecs) / (m_IntervalSecs * nData)
-            ' The final bucket is added whether or not it is full. nData is at least 1 here only
-            ' when the source table had rows, because every loop pass ends by counting its row.
+            ' The final bucket is added whether or not it is full. nData is at least 1 here,
+            ' because the source table has rows and every loop pass ends by counting its row.
             oData.Rows.Add(ndtRow)
 
             ' Count, the indexers and the statistics now refer to the aggregated rows.
