@@ -423,15 +423,21 @@ Partial Public Class frmPulseSurveyView
             .Item(16, "C3 CO2") = .Item(16, "C3 Energy")
 
             ' Row 18 is the load factor, average / maximum. An average of 5 against a maximum of
-            ' 10 gives 0.5. A zero maximum skips the cell, so it keeps its previous contents.
+            ' 10 gives 0.5. A zero maximum shows 0 instead of dividing.
             If iMAX <> 0 Then
                 .Item(18, "Energy") = dEnergy / iMAX
+            Else
+                .Item(18, "Energy") = 0
             End If
             If iMaxCost <> 0 Then
                 .Item(18, "Cost") = dCost / iMaxCost
+            Else
+                .Item(18, "Cost") = 0
             End If
             If iMaxCO2 <> 0 Then
                 .Item(18, "CO2") = dCO2 / iMaxCO2
+            Else
+                .Item(18, "CO2") = 0
             End If
 
             If iMaxC1 <> 0 Then
@@ -443,6 +449,10 @@ Partial Public Class frmPulseSurveyView
                     .Item(18, "C1 Energy") = dC1 / iMaxC1
                     .Item(18, "C1 CO2") = dC1 / iMaxC1
                 End If
+            Else
+                .Item(18, "C1 Consumption") = 0
+                .Item(18, "C1 Energy") = 0
+                .Item(18, "C1 CO2") = 0
             End If
 
             If iMaxC2 <> 0 Then
@@ -451,6 +461,10 @@ Partial Public Class frmPulseSurveyView
                     .Item(18, "C2 Energy") = dC2 / iMaxC2
                     .Item(18, "C2 CO2") = dC2 / iMaxC2
                 End If
+            Else
+                .Item(18, "C2 Consumption") = 0
+                .Item(18, "C2 Energy") = 0
+                .Item(18, "C2 CO2") = 0
             End If
 
             If iMaxC3 <> 0 Then
@@ -459,18 +473,28 @@ Partial Public Class frmPulseSurveyView
                     .Item(18, "C3 Energy") = dC3 / iMaxC3
                     .Item(18, "C3 CO2") = dC3 / iMaxC3
                 End If
+            Else
+                .Item(18, "C3 Consumption") = 0
+                .Item(18, "C3 Energy") = 0
+                .Item(18, "C3 CO2") = 0
             End If
 
             If iMaxCost1 <> 0 Then
                 .Item(18, "C1 Cost") = dCost1 / iMaxCost1
+            Else
+                .Item(18, "C1 Cost") = 0
             End If
 
             If iMaxCost2 <> 0 Then
                 .Item(18, "C2 Cost") = dCost2 / iMaxCost2
+            Else
+                .Item(18, "C2 Cost") = 0
             End If
 
             If iMaxCost3 <> 0 Then
                 .Item(18, "C3 Cost") = dCost3 / iMaxCost3
+            Else
+                .Item(18, "C3 Cost") = 0
             End If
 
             ' With no records the deviation row is not written and keeps its previous contents.
@@ -478,15 +502,14 @@ Partial Public Class frmPulseSurveyView
                 Dim dStdDev As Double
                 ' The value is the square root of the summed squared deviations divided by n,
                 ' taken under the root. For values 2 and 4: sum 6, mean 3,
-                ' squares 20, 20 - 6*3 = 2, giving Sqrt(2/2) = 1. With one record it is 0. If
-                ' rounding leaves the difference just below zero, Math.Sqrt returns NaN.
-                dStdDev = System.Math.Sqrt((sum1E - sumE * dEnergy) / n)
+                ' squares 20, 20 - 6*3 = 2, giving Sqrt(2/2) = 1. With one record it is 0.
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1E - sumE * dEnergy) / n))
                 .Item(19, "Energy") = dStdDev
-                dStdDev = System.Math.Sqrt((sum1Cost - sumCost * dCost) / n)
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1Cost - sumCost * dCost) / n))
                 .Item(19, "Cost") = dStdDev
-                dStdDev = System.Math.Sqrt((sum1CO2 - sumCO2 * dCO2) / n)
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1CO2 - sumCO2 * dCO2) / n))
                 .Item(19, "CO2") = dStdDev
-                dStdDev = System.Math.Sqrt((sum1C1 - sumC1 * dC1) / n)
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1C1 - sumC1 * dC1) / n))
                 .Item(19, "C1 Consumption") = dStdDev
                 ' When the channel conversion factor is zero or negative, the energy and CO2
                 ' deviation cells are left as they were.
@@ -494,24 +517,24 @@ Partial Public Class frmPulseSurveyView
                     .Item(19, "C1 Energy") = dStdDev * m_Survey.PulseChannel1.StandardUnitsFactor * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
                     .Item(19, "C1 CO2") = .Item(19, "C1 Energy") * m_Survey.PulseChannel1.CO2Factor
                 End If
-                dStdDev = System.Math.Sqrt((sum1C2 - sumC2 * dC2) / n)
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1C2 - sumC2 * dC2) / n))
                 .Item(19, "C2 Consumption") = dStdDev
                 If m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor > 0 Then
                     .Item(19, "C2 Energy") = dStdDev * m_Survey.PulseChannel2.StandardUnitsFactor * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
                     .Item(19, "C2 CO2") = .Item(19, "C2 Energy") * m_Survey.PulseChannel2.CO2Factor
                 End If
-                dStdDev = System.Math.Sqrt((sum1C3 - sumC3 * dC3) / n)
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1C3 - sumC3 * dC3) / n))
                 .Item(19, "C3 Consumption") = dStdDev
                 If m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor > 0 Then
                     .Item(19, "C3 Energy") = dStdDev * m_Survey.PulseChannel3.StandardUnitsFactor * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
                     .Item(19, "C3 CO2") = .Item(19, "C3 Energy") * m_Survey.PulseChannel3.CO2Factor
                 End If
 
-                dStdDev = System.Math.Sqrt((sum1Cost1 - sumCost1 * dCost1) / n)
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1Cost1 - sumCost1 * dCost1) / n))
                 .Item(19, "C1 Cost") = dStdDev
-                dStdDev = System.Math.Sqrt((sum1Cost2 - sumCost2 * dCost2) / n)
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1Cost2 - sumCost2 * dCost2) / n))
                 .Item(19, "C2 Cost") = dStdDev
-                dStdDev = System.Math.Sqrt((sum1Cost3 - sumCost3 * dCost3) / n)
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1Cost3 - sumCost3 * dCost3) / n))
                 .Item(19, "C3 Cost") = dStdDev
             End If
 
