@@ -49,6 +49,7 @@ Partial Public Class frmPulseSurveyView
             .Cols(6).Width = 65
 
             .Cols(4).Format = AppStrings.StrDecimal3Format
+            .Cols(4).DataType = GetType(Double)
             .Cols(5).Format = AppStrings.StrDecimal1Format
             .Cols(6).Format = AppStrings.StrDecimal2Format
 
