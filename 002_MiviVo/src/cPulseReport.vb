@@ -437,11 +437,12 @@ Public Class cPulseReport
         msX = mnMarginLeft + mnTextMargin + mnCol2X
         Dim notesRect As Drawing.Rectangle = New Drawing.Rectangle(msX, msY, mnPrintAreaWidth - 2 * mnTextMargin - mnCol2X, mnMarginTop + mnPrintAreaHeight - msY)
         mobje.Graphics.DrawString(mobjPulseSurvey.SurveyNotes, mobjBodyFont, Brushes.Black, notesRect, sFormat)
+        sFormat.Dispose()
 
         msX = mnMarginLeft + mnTextMargin
         msY = msY + (nLines * mobjBodyFont.Height) + (mnLineSpacing * 2)
-        ' The closing rule is left out when msY is within 100 of mnPrintAreaHeight.
-        If msY < mnPrintAreaHeight - 100 Then mobje.Graphics.DrawLine(Pens.Black, msX, msY, mnMarginLeft + mnPrintAreaWidth - mnTextMargin, msY)
+        ' The closing rule is left out when msY is within 100 of the bottom of the print area.
+        If msY < mnMarginTop + mnPrintAreaHeight - 100 Then mobje.Graphics.DrawLine(Pens.Black, msX, msY, mnMarginLeft + mnPrintAreaWidth - mnTextMargin, msY)
     End Sub
 
     ''' <summary>
