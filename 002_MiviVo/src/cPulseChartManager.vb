@@ -1156,7 +1156,7 @@ Public Class cPulseChartManager
             Chart.Titles.Add("Main")
             Chart.Titles(0).Font = m_Font
             Dim ZoomLeft As String
-            If DateAndTime.DatePart(DateInterval.DayOfYear, d1) = DatePart(DateInterval.DayOfYear, d2) Then
+            If d1.Date = d2.Date Then
                 Chart.Titles(0).Text = Format(d1, "Short Date") & "  " & Format(d1, AppStrings.StrTimeFormat24) & " - " & Format(d2, AppStrings.StrTimeFormat24)
             Else
                 Chart.Titles(0).Text = Format(d1, "Short Date") & "  " & Format(d1, AppStrings.StrTimeFormat24) & " - " & Format(d2, "dddd") & " " & Format(d2, "Short Date") & " " & Format(d2, AppStrings.StrTimeFormat24)
