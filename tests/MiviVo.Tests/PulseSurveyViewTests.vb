@@ -268,7 +268,8 @@ Public Class PulseSurveyViewTests
         Return oView
     End Function
 
-    ''' <summary>J17: straight after a zoom the statistics are the zoomed range's, and after zooming out the whole survey's.</summary>
+    ''' <summary>J17, J15: straight after a zoom the pie and the statistics are the zoomed range's, and after zooming out
+    ''' the statistics are the whole survey's.</summary>
     <Fact>
     Public Sub StatisticsFollowTheZoomedRange()
         gobjTariffManager = New cTariffManager()
@@ -280,9 +281,15 @@ Public Class PulseSurveyViewTests
             ' The chart zoomed to 01:00-02:30 as a selection zooms it: the readings of 01:30 to 02:30 (15, 0 and 15 kWh).
             Dim oAxisX As Axis = oView.Chart1.ChartAreas(0).AxisX
             oAxisX.ScaleView.Zoom(#1/5/2026 1:00:00 AM#.ToOADate(), #1/5/2026 2:30:00 AM#.ToOADate())
+            ' The pie of the Y1 channel, electricity, totals the zoomed range too.
+            oView.PieChartToolStripButton.Checked = True
+            Assert.Equal(30.0, oView.Chart1.Series.First(Function(s) s.Name.StartsWith("Pie")).Points(0).YValues(0), 3)
+            oView.PieChartToolStripButton.Checked = False
             oView.TabControl.SelectedIndex = 3
             Assert.Equal(3, CInt(oView.C1FlexStatistics(5, 1)))
             Assert.Equal(30.0, CDbl(oView.C1FlexStatistics(21, "C1 Consumption")), 3)
+            ' The population standard deviation of 15, 0 and 15: Sqrt(150 / 3).
+            Assert.Equal(Math.Sqrt(50), CDbl(oView.C1FlexStatistics(19, "C1 Consumption")), 3)
 
             oView.TabControl.SelectedIndex = 0
             oAxisX.ScaleView.ZoomReset(1)
@@ -332,6 +339,18 @@ Public Class PulseSurveyViewTests
                 oView.Dispose()
             End Try
         Next
+    End Sub
+
+    ''' <summary>A survey saved under a name whose file is taken gets a suffix once, and keeps it on the next save.</summary>
+    <Fact>
+    Public Sub ASuffixGivenOnSaveIsKeptOnTheNextSave()
+        Dim oSurvey As cPulseSurvey = OpenSurvey()
+        File.WriteAllText(m_Folder & "Shop.xml", "")
+        oSurvey.SurveyName = "Shop"
+        oSurvey.Save(False)
+        oSurvey.Save(False)
+        Assert.Equal("Shop_1", oSurvey.FileName)
+        Assert.True(File.Exists(m_Folder & "Shop_1.csv"))
     End Sub
 
     ''' <summary>The counts: a count lower than the last gives 0, the first reading gives 0, and a last line
