@@ -249,8 +249,7 @@ Public Class cCO2Manager
             End If
 
             'Create the CO2 factors file
-            Dim file As System.IO.StreamWriter
-            file = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
+            Using file As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
 
             'write the co2 file header
             line = AppStrings.CO2FactorsHeader
@@ -273,6 +272,7 @@ Public Class cCO2Manager
                 .Close()
                 .Dispose()
             End With
+            End Using
 
         Catch objException As Exception
 
@@ -285,17 +285,14 @@ Public Class cCO2Manager
 
             If My.Computer.FileSystem.FileExists(strFile) Then
 
-                Dim file As System.IO.StreamReader
                 Dim line As String
 
-                file = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.ASCII)
+                Using file As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.UTF8)
 
                 'skip the header
                 line = file.ReadLine
 
                 Dim lineCount As Integer = 0
-                ' A file holding only the header leaves a single blank entry and still returns
-                ' True.
                 ReDim m_CO2(0)
                 Dim items() As String
 
@@ -316,6 +313,7 @@ Public Class cCO2Manager
                     m_CO2(lineCount - 1).units = items(2)
 
                 Loop
+                If lineCount = 0 Then Return False
 
                 With file
                     .Close()
@@ -323,6 +321,7 @@ Public Class cCO2Manager
                 End With
 
                 Return True
+                End Using
 
             End If
 
