@@ -132,7 +132,7 @@ Public Class cUnitsManager
         Try
             ' The old file goes to the recycle bin rather than being deleted permanently.
             If My.Computer.FileSystem.FileExists(strFile) Then FileIO.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
-            Dim sWriter As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
+            Using sWriter As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
             Dim str As String
             ' The first line is a header, and ReadDefaults skips it.
             str = AppStrings.UnitsHeader
@@ -152,6 +152,7 @@ Public Class cUnitsManager
             sWriter.Flush()
             sWriter.Close()
             sWriter.Dispose()
+            End Using
         Catch ex As Exception
 
         End Try
