@@ -154,7 +154,7 @@ Public Class cTariffManager
         Try
             If My.Computer.FileSystem.FileExists(strFile) Then _
             FileIO.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
-            Dim sWriter As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
+            Using sWriter As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
             Dim str As String
             str = AppStrings.TariffsHeader
             sWriter.WriteLine(str)
@@ -172,6 +172,7 @@ Public Class cTariffManager
             sWriter.Flush()
             sWriter.Close()
             sWriter.Dispose()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -181,7 +182,7 @@ Public Class cTariffManager
         Try
             If My.Computer.FileSystem.FileExists(strFile) Then
 
-                Using sReader As IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.ASCII)
+                Using sReader As IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile, System.Text.Encoding.UTF8)
 
                 Dim str As String
                 str = sReader.ReadLine
