@@ -129,7 +129,6 @@ Public Class cFTPServerManager
     End Sub
 
     Private Sub WriteDefaults(ByVal strFile As String)
-        Dim l_objStreamWriter As IO.StreamWriter
         Dim sOutput As String
         Dim lCounter As Integer
 
@@ -143,7 +142,7 @@ Public Class cFTPServerManager
                 Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(strFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             End If
 
-            l_objStreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
+            Using l_objStreamWriter As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
 
             ' Fields are separated by "|", so a value that contains "|" shifts every later column
             ' when the file is read back. Port is not saved.
@@ -174,6 +173,7 @@ Public Class cFTPServerManager
             l_objStreamWriter.Flush()
             l_objStreamWriter.Close()
             l_objStreamWriter.Dispose()
+            End Using
 
 
         Catch ex As Exception
