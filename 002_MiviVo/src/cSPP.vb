@@ -338,7 +338,12 @@ Public Class cSPP
         Dim oTextFile As System.IO.StreamWriter
         oTextFile = My.Computer.FileSystem.OpenTextFileWriter(strOutFile, False, oEncoding)
         Dim arrStore As Byte()
-        arrStore = My.Computer.FileSystem.ReadAllBytes(m_DownloadFile)
+        Try
+            arrStore = My.Computer.FileSystem.ReadAllBytes(m_DownloadFile)
+        Catch ex As Exception
+            oTextFile.Close()
+            Throw
+        End Try
         Dim rV As Double
         Dim ptr, ptrEnd, nLength As Long
         ' A file under 64 bytes produces an empty CSV and still returns True.
