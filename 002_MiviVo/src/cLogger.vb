@@ -746,6 +746,7 @@ Public Class cLogger
                         arrStatus(i) = CByte(fs.ReadByte())
                     Next
                 Catch objException As Exception
+                    Return False
                 Finally
                     If Not fs Is Nothing Then
                         fs.Close()
