@@ -899,8 +899,8 @@ Public Class cSPMax2
         End If
     End Function
     Public Function RefreshStatusFromFile(ByVal sFile As String) As Boolean
-        ' The file must be longer than 512 bytes, and only the first 512 are parsed. If reading
-        ' stops part-way, the unread bytes stay 0 and are still parsed.
+        ' The file must be longer than 512 bytes, and only the first 512 are parsed. A read
+        ' error returns False.
         If My.Computer.FileSystem.FileExists(sFile) AndAlso
             My.Computer.FileSystem.GetFileInfo(sFile).Length > 512 Then
 
@@ -912,7 +912,7 @@ Public Class cSPMax2
                     arrByte(i) = fs.ReadByte
                 Next
             Catch ex As Exception
-
+                Return False
             Finally
                 If Not fs Is Nothing Then
                     fs.Close()
@@ -1153,7 +1153,13 @@ Public Class cSPMax2
         Dim oEncoding As System.Text.Encoding = New System.Text.ASCIIEncoding
         Dim oTextFile As StreamWriter
         oTextFile = My.Computer.FileSystem.OpenTextFileWriter(strOutFile, False, oEncoding)
-        Dim arrBytes() As Byte = My.Computer.FileSystem.ReadAllBytes(m_DownloadFile)
+        Dim arrBytes() As Byte
+        Try
+            arrBytes = My.Computer.FileSystem.ReadAllBytes(m_DownloadFile)
+        Catch ex As Exception
+            oTextFile.Close()
+            Throw
+        End Try
         Dim nRecords As Long = mnLastRecordNumber
         If STATUS_BYTES + nRecords * RECORD_BYTES <= arrBytes.Length Then
             Dim ptr As Long = STATUS_BYTES
@@ -1181,16 +1187,15 @@ Public Class cSPMax2
         byteSeq(2) = 0
         byteSeq(3) = 8
 
-        Dim yr As Long = DatePart(DateInterval.Year, Date.Now)
+        Dim dtNow As Date = Date.Now
+        Dim yr As Long = DatePart(DateInterval.Year, dtNow)
         byteSeq(4) = yr Mod 256
         byteSeq(5) = yr \ 256
-        ' Date.Now is read once per field, so a rollover between reads can pair, say, minute 59
-        ' with second 00 of the next minute.
-        byteSeq(6) = DatePart(DateInterval.Month, Date.Now)
-        byteSeq(7) = DatePart(DateInterval.Day, Date.Now)
-        byteSeq(8) = DatePart(DateInterval.Hour, Date.Now)
-        byteSeq(9) = DatePart(DateInterval.Minute, Date.Now)
-        byteSeq(10) = DatePart(DateInterval.Second, Date.Now)
+        byteSeq(6) = DatePart(DateInterval.Month, dtNow)
+        byteSeq(7) = DatePart(DateInterval.Day, dtNow)
+        byteSeq(8) = DatePart(DateInterval.Hour, dtNow)
+        byteSeq(9) = DatePart(DateInterval.Minute, dtNow)
+        byteSeq(10) = DatePart(DateInterval.Second, dtNow)
 
 
         Dim cnt As Integer
