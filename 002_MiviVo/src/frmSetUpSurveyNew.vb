@@ -160,15 +160,16 @@ Public Class frmSetUpSurveyNew
             End Try
 
             If ok = True Then
-                Dim nSeconds As Byte = BCD(Now.Second)
-                Dim nMinutes As Byte = BCD(Now.Minute)
-                Dim nHours As Byte = BCD(Now.Hour)
+                Dim dtNow As Date = Now
+                Dim nSeconds As Byte = BCD(dtNow.Second)
+                Dim nMinutes As Byte = BCD(dtNow.Minute)
+                Dim nHours As Byte = BCD(dtNow.Hour)
                 ' DayOfWeek counts Sunday as 0, so the logger gets 1 for Sunday up to 7 for
                 ' Saturday.
-                Dim nDOW As Byte = CByte(Now.DayOfWeek + 1)
-                Dim nDays As Byte = BCD(Now.Day)
-                Dim nMonths As Byte = BCD(Now.Month)
-                Dim nYears As Byte = BCD(Now.Year - 2000)
+                Dim nDOW As Byte = CByte(dtNow.DayOfWeek + 1)
+                Dim nDays As Byte = BCD(dtNow.Day)
+                Dim nMonths As Byte = BCD(dtNow.Month)
+                Dim nYears As Byte = BCD(dtNow.Year - 2000)
 
                 ' The interval is capped at 14400 s (4 hours), so the minutes part is at most 240
                 ' and fits in a Byte. Example: 150 s gives 2 minutes and 30 seconds.
