@@ -525,6 +525,7 @@ Public Class cReport
         msX = mnMarginLeft + mnTextMargin + mnCol2X
         objRect = New Rectangle(msX, msY, mnPrintAreaWidth - (2 * mnTextMargin) - mnCol2X, mnMarginTop + mnPrintAreaHeight - msY)
         mobje.Graphics.DrawString(mobjSurvey.SurveyNotes, mobjBodyFont, Brushes.Black, objRect, objStringFormat)
+        objStringFormat.Dispose()
 
         msX = mnMarginLeft + mnTextMargin
         msY = msY + (nLinesFit * mobjBodyFont.Height) + (mnLineSpacing * 2)
