@@ -240,8 +240,7 @@ Public Class cChartManager
             m_Chart.Titles.Add("Main")
             m_Chart.Titles(0).Font = m_Font
 
-            ' Compares day of year only, so the year is ignored.
-            If DatePart(DateInterval.DayOfYear, d1) = DatePart(DateInterval.DayOfYear, d2) Then      'Same day
+            If d1.Date = d2.Date Then      'Same day
                 m_Chart.Titles(0).Text = Format(d1, "Short Date") & "  " & Format(d1, AppStrings.StrTimeFormat24) & " - " & Format(d2, AppStrings.StrTimeFormat24)
             Else
                 m_Chart.Titles(0).Text = Format(d1, "Short Date") & "  " & Format(d1, AppStrings.StrTimeFormat24) & " - " & Format(d2, "dddd") & " " & Format(d2, "Short Date") & " " & Format(d2, AppStrings.StrTimeFormat24)
