@@ -158,7 +158,8 @@ Public Class FtpTests
 
     ''' <summary>
     ''' New, Edit and Delete of FTP > New FTPServer and the server's menu, as frmMDIMain calls the
-    ''' manager: each rewrites FTPServers.txt, and a new manager reads it back.
+    ''' manager: each rewrites FTPServers.txt, and a new manager reads it back. A file that does not
+    ''' read is left as it is, and AddServer fails.
     ''' </summary>
     <Fact>
     Public Sub ServersAreKeptInFTPServersTxt()
@@ -186,6 +187,30 @@ Public Class FtpTests
         oManager = New cFTPServerManager
         Assert.Equal(1, oManager.ServerCount())
         Assert.Null(oManager.GetServer("Unit"))
+
+        Dim sFile As String = GetDataPath() & "FTPServers.txt"
+        File.AppendAllText(sFile, "Site|127.0.0.1|/|renlabex|secret|thirty|False|False" & vbLf)
+        Dim sStored As String = File.ReadAllText(sFile)
+        Assert.Equal(-1, New cFTPServerManager().AddServer(oServer))
+        Assert.Equal(sStored, File.ReadAllText(sFile))
+    End Sub
+
+    ''' <summary>
+    ''' FTP > New FTPServer: OK with retention days that are not a whole number gives its message and
+    ''' the dialog is not accepted.
+    ''' </summary>
+    <Fact>
+    Public Sub ServerDialogRefusesRetentionDaysThatAreNotWhole()
+        Using frm As New frmFTPServer
+            frm.SetServer(New cFTPServer("Local") With {.URL = "127.0.0.1:2121", .UserName = "renlabex", .Password = "secret"})
+            frm.chkDelete.Checked = True
+            frm.txtNumDays.Text = "7.5"
+            frm.Show()
+            ' Answering would click the dialog's own OK as well, so only the message box is answered.
+            MainWindowTests.AnswerNextDialog(AddressOf MainWindowTests.IsMessageBox, Sub(f) f.DialogResult = DialogResult.OK)
+            frm.btnOK.PerformClick()
+            Assert.NotEqual(DialogResult.OK, frm.DialogResult)
+        End Using
     End Sub
 
     <Fact>

@@ -185,6 +185,21 @@ Public Class LoggerTests
         End Using
     End Sub
 
+    ''' <summary>A name set on a Mini on a port reaches the listener that cLoggers shares, under the
+    ''' port's key.</summary>
+    <Fact>
+    Public Sub MiniNameSetOnAPortReachesItsListener()
+        Dim oLogger As New cLogger("MT0005", "SPC MINI", 1, New ApplicationStrings())
+        Dim oListener As New cLoggerListener
+        Dim sKey As String = Nothing
+        AddHandler oListener.LoggerNameChanged, Sub(sName As String, sLoggerKey As String) sKey = sLoggerKey
+        oLogger.SetCOMPortNumber(5)
+        oLogger.AddListener(oListener)
+
+        oLogger.LoggerName = "Boiler Room"
+        Assert.Equal("COM5", sKey)
+    End Sub
+
     ''' <summary>J26 and J29: frmStatus on the Pulse, its default name, rename, live pulse counts.</summary>
     <Fact>
     Public Sub PulseStatusRenameAndPulseCountsThroughTheUnit()
