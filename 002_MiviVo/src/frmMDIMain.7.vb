@@ -101,6 +101,7 @@ Partial Public Class frmMDIMain
                     .Document = mobjPrintDocument
                     .ShowDialog(Me)
                 End With
+                dialogPrintPreview.Dispose()
                 ' The preview is modal, so the report is only needed until ShowDialog returns.
                 ' This drops its hold on the shared print document.
                 rpt.PrintDocument = Nothing
@@ -160,6 +161,7 @@ Partial Public Class frmMDIMain
                     .Document = mobjPrintDocument
                     .ShowDialog(Me)
                 End With
+                dialogProPrintPreview.Dispose()
                 Prorpt.PrintDocument = Nothing
             End If
 
@@ -218,6 +220,7 @@ Partial Public Class frmMDIMain
                     .Document = mobjPrintDocument
                     .ShowDialog(Me)
                 End With
+                dialogPulsePrintPreview.Dispose()
                 Pulserpt.PrintDocument = Nothing
             End If
         End If
@@ -693,7 +696,7 @@ Partial Public Class frmMDIMain
             End If
             ' Selection moves to the logger unless a logger node is already selected, so the
             ' user's current choice is kept.
-            If treeLoggers.SelectedNode.ImageKey <> "Logger" Then
+            If treeLoggers.SelectedNode Is Nothing OrElse treeLoggers.SelectedNode.ImageKey <> "Logger" Then
                 treeLoggers.SelectedNode = nodeDevice.Nodes.Item(strKey)
             End If
             If nodeDevice.IsExpanded = False Then
