@@ -312,6 +312,11 @@ Public Class frmBluetooth
         Dim bSpcFound As Boolean
         Dim paramList() As Object
 
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New DiscoveryCompletedDelegate(AddressOf m_network_DeviceDiscovered), sender, eventArgs)
+            Exit Sub
+        End If
+
         gobjCommsLog.Entry("m_network_DeviceDiscovered entry")
 
         ' mbGetDeviceList True is full refresh mode: per-device events only update Label1, and the
@@ -508,6 +513,11 @@ Public Class frmBluetooth
 
                 gobjCommsLog.Entry("Device name = " & objDevice.Name)
 
+                If objDevice.Name = Nothing Then
+                    DiscoverDevices()
+                    Exit Sub
+                End If
+
                 bSpcFoundInThisChunk = False
 
                 If InStr(objDevice.Name.ToLower, "spcmini") > 0 Then
@@ -550,6 +560,11 @@ Public Class frmBluetooth
         Dim objDevice As Device
         Dim objLogger As cLogger
         Dim discoveryEventArgs As DiscoveryEventArgs = CType(eventArgs, DiscoveryEventArgs)
+
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New DiscoveryCompletedDelegate(AddressOf m_network_DeviceLost), sender, eventArgs)
+            Exit Sub
+        End If
 
         objDevice = CType(discoveryEventArgs.Discovery, Device)
 
