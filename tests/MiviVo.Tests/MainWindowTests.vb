@@ -145,8 +145,8 @@ Public Class MainWindowTests
 
     ''' <summary>J1/J2 and J4: choosing a folder in the main window's box lists the surveys of its
     ''' .xml files by name (a file that is not a survey is left out); File > Delete keeps a sample
-    ''' survey and deletes another after the question is answered Yes; Find Survey sets the
-    ''' default folder.</summary>
+    ''' survey and deletes another after the question is answered Yes; Find Survey's Set Default
+    ''' does nothing with no folder selected and sets the selected folder as the default.</summary>
     <Fact>
     Public Sub ChoosingAFolderListsItsSurveysAndSamplesCannotBeDeleted()
         Dim sSamples As String = GetDataPath() & "Surveys/Samples/"
@@ -188,6 +188,9 @@ Public Class MainWindowTests
         AnswerNextDialog(Function(f) TypeOf f Is frmSurveyFolders,
             Sub(f)
                 Dim d As frmSurveyFolders = DirectCast(f, frmSurveyFolders)
+                d.lstFolders.SelectedIndex = -1
+                d.btnSetDefault.PerformClick()
+                Assert.Equal("My Surveys*", d.lstFolders.Items(0))
                 d.lstFolders.SelectedIndex = 1
                 d.btnSetDefault.PerformClick()
                 d.btnOpen.PerformClick()
@@ -229,8 +232,8 @@ Public Class MainWindowTests
 
     ''' <summary>J1, J11, J12, J14: the main window loads at its saved place and size with its
     ''' tree, folder box and survey list; the View toggles hide and show its parts; options changed
-    ''' in Tools > Options and the window's place are saved on closing and read back from the
-    ''' settings file.</summary>
+    ''' in Tools > Options (a CO2 factor that is not a number is ignored) and the window's place
+    ''' are saved on closing and read back from the settings file.</summary>
     <Fact>
     Public Sub MainWindowOpensAsSavedAndSavesItsOptionsOnClose()
         Dim oSettings As MiviVo.My.MySettings = MiviVo.My.MySettings.Default
@@ -268,6 +271,14 @@ Public Class MainWindowTests
                 o.OK_Button.PerformClick()
             End Sub)
         frm.mnuToolsOptions.PerformClick()
+        ' A CO2 factor that is not a number keeps the previous one.
+        AnswerNextDialog(Function(f) TypeOf f Is frmOptions,
+            Sub(f)
+                DirectCast(f, frmOptions).txtCO2Factor.Text = "abc"
+                DirectCast(f, frmOptions).OK_Button.PerformClick()
+            End Sub)
+        frm.mnuToolsOptions.PerformClick()
+        Assert.Equal(0.4F, gDefaultCO2Factor)
 
         CloseMainWindow(frm)
 
@@ -293,6 +304,37 @@ Public Class MainWindowTests
             frm.cboDataInterval.SelectedIndex = 1
             Assert.Equal(0, frm.GetOptions().DataAggregationSecs)
         End Using
+    End Sub
+
+    ''' <summary>Memory stick nodes under PC whose drive is gone are all removed, whether no
+    ''' removable drive is reported or another drive is found.</summary>
+    <Fact>
+    Public Sub MemorySticksWhoseDriveIsGoneAreAllRemoved()
+        Dim frm As frmMDIMain = ShowMainWindow()
+        Dim nPC As TreeNode = frm.treeLoggers.Nodes("PC")
+        nPC.Nodes.Add("E:\Stick A", "Stick A", "MemoryStick", "MemoryStick")
+        nPC.Nodes.Add("F:\Stick B", "Stick B", "MemoryStick", "MemoryStick")
+        GetType(frmMDIMain).GetMethod("mfrmUSB_NoRemovableDrivesFound", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, Nothing)
+        Assert.DoesNotContain(nPC.Nodes.Cast(Of TreeNode)(), Function(n) n.ImageKey = "MemoryStick")
+
+        ' A drive found that is not a ready removable drive: it and both stale sticks go.
+        nPC.Nodes.Add("E:\Stick A", "Stick A", "MemoryStick", "MemoryStick")
+        nPC.Nodes.Add("F:\Stick B", "Stick B", "MemoryStick", "MemoryStick")
+        GetType(frmMDIMain).GetMethod("mfrmUSB_RemovableDriveFound", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, New Object() {"Z:\", "Stick C"})
+        Assert.DoesNotContain(nPC.Nodes.Cast(Of TreeNode)(), Function(n) n.ImageKey = "MemoryStick")
+        CloseMainWindow(frm)
+    End Sub
+
+    ''' <summary>A Costs.txt holding only its header gives the default unit costs, so the default
+    ''' electricity tariff is the single rate at the default 0.1.</summary>
+    <Fact>
+    Public Sub AHeaderOnlyCostsFileGivesTheDefaultElectricityTariff()
+        File.WriteAllText(GetDataPath() & "Costs.txt", "Utility|Cost|Units" & vbCrLf)
+        Dim oManager As New cTariffManager()
+        oManager.LoadTariffs()
+        Dim oTariff As cTariff = oManager.GetDefaultTariff(New ApplicationStrings().Electricity)
+        Assert.Equal(New ApplicationStrings().TariffDefaultSingleRate, oTariff.Name)
+        Assert.Equal(0.1F, oTariff.TariffItems(0).CostRate)
     End Sub
 
     ''' <summary>J13: Help > System Information lists the data folder and its files with the
