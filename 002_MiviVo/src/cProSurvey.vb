@@ -677,9 +677,9 @@ Public Class cProSurvey
                 strCleanName = CleanseFileName(strCleanName)
                 fs = m_FilePath & strCleanName & ".xml"
                 ' Looks for a free name by adding a counter. If "Site.xml" is taken it tries
-                ' "Site_1.xml", then "Site_2.xml", and so on. Each try rebuilds from the survey
-                ' name, so suffixes never pile up as "Site_1_2".
-                While My.Computer.FileSystem.FileExists(fs)
+                ' "Site_1.xml", then "Site_2.xml", and so on, stopping at the survey's own name.
+                ' Each try rebuilds from the survey name, so suffixes never pile up as "Site_1_2".
+                While My.Computer.FileSystem.FileExists(fs) AndAlso strCleanName <> mstrFileName
                     nCount = nCount + 1
                     strCleanName = CleanseFileName(mstrSurveyName) & "_" & nCount.ToString
                     fs = m_FilePath & strCleanName & ".xml"
@@ -691,6 +691,7 @@ Public Class cProSurvey
                     ' RenameFile takes only the new name, not a path, so the file stays in the
                     ' same folder. The CSV is renamed first because it always exists for a loaded
                     ' survey.
+                    If strCleanName <> mstrFileName Then
                     If My.Computer.FileSystem.FileExists(m_FilePath & mstrFileName & ".csv") Then
                         My.Computer.FileSystem.RenameFile(m_FilePath & mstrFileName & ".csv", strCleanName & ".csv")
                         bCsvRenamed = True
@@ -704,6 +705,7 @@ Public Class cProSurvey
                     ' a rename throws, the CSV is given back its old name, FileName keeps its old
                     ' value and the XML is written under that old name.
                     mstrFileName = strCleanName
+                    End If
                 Catch ex As Exception
                     If bCsvRenamed Then
                         My.Computer.FileSystem.RenameFile(m_FilePath & strCleanName & ".csv", mstrFileName & ".csv")
