@@ -226,10 +226,12 @@ Partial Public Class frmProSurveyView
 
     Private Sub SetDataDateFilter(ByVal d1 As Date, ByVal d2 As Date)
         Dim datepair As New cDatePair(d1, d2)
-        ' Same rule as the cost worker: while Worker2 is busy, the new date range is ignored.
-        If Worker2.IsBusy <> True Then
-            Worker2.RunWorkerAsync(datepair)
-        End If
+        ' Waits until neither the filter nor the statistics worker is running, so the view is not
+        ' changed while it is being read.
+        While Worker.IsBusy OrElse Worker2.IsBusy
+            Application.DoEvents()
+        End While
+        Worker2.RunWorkerAsync(datepair)
     End Sub
 
     Private Sub mobjChartManager_UnZoomDone(ByVal d1 As Date, ByVal d2 As Date) Handles m_ChartManager.UnZoomDone
@@ -414,7 +416,7 @@ Partial Public Class frmProSurveyView
             End If
 
             ' Uses the singular unit only when the interval is exactly one second.
-            If mobjSurvey.SurveyData.IntervalSecs = 1 Then
+            If mobjSurvey.LogIntervalSecs = 1 Then
                 .Rows(5).Cells(1).Value = Format(mobjSurvey.LogIntervalSecs, "0") & AppStrings.Second
             Else
                 .Rows(5).Cells(1).Value = Format(mobjSurvey.LogIntervalSecs, "0") & " " & AppStrings.Seconds
