@@ -132,10 +132,10 @@ Partial Public Class frmProSurveyView
 
     Private Sub ShowStatistics(ByVal d1 As Date, ByVal d2 As Date)
         Dim objDatePair As New cDatePair(d1, d2)
-        ' RunWorkerAsync throws while the worker is still busy, so wait here. DoEvents keeps the
-        ' UI thread pumping, which lets the running job finish and raise its completion on this
-        ' thread.
-        While Worker.IsBusy
+        ' RunWorkerAsync throws while the worker is still busy, so wait here, and for any date
+        ' filter too. DoEvents keeps the UI thread pumping, which lets the running jobs finish and
+        ' raise their completion on this thread.
+        While Worker.IsBusy OrElse Worker2.IsBusy
             Application.DoEvents()
         End While
         Worker.RunWorkerAsync(objDatePair)
