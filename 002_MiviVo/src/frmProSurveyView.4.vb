@@ -396,7 +396,7 @@ Partial Public Class frmProSurveyView
       If dblCurrkVAMax <> 0 Then .Item(18, "kVA") = dblAverageCurrkVA / dblCurrkVAMax Else .Item(18, "kVA") = 0
 
       Dim dblStd As Double
-      ' Row 19 is written only when rows exist; otherwise it keeps its previous content.
+      ' Row 19 is worked out only when rows exist; otherwise it shows 0.
       If lngCount > 0 Then
         ' The population standard deviation from running sums: sqrt((Σx² − Σx·mean)/n). For
         ' readings 2 and 4 that is sqrt((20 − 6·3)/2) = 1.
@@ -420,6 +420,17 @@ Partial Public Class frmProSurveyView
         .Item(19, "CO2") = dblStd
         dblStd = Math.Sqrt(Math.Max(0.0, (dblTotalkVASquared - (dblTotalkVA * dblAverageCurrkVA)) / lngCount))
         .Item(19, "kVA") = dblStd
+      Else
+        .Item(19, "Current1") = 0
+        .Item(19, "Current2") = 0
+        .Item(19, "Current3") = 0
+        .Item(19, "PF") = 0
+        .Item(19, "Voltage") = 0
+        .Item(19, "Energy") = 0
+        .Item(19, "Power") = 0
+        .Item(19, "Cost") = 0
+        .Item(19, "CO2") = 0
+        .Item(19, "kVA") = 0
       End If
 
       ' The totals row mixes kinds: currents, voltage, power and kVA show averages, while energy,
