@@ -98,7 +98,9 @@ Partial Public Class frmMDIMain
                     ' simple data grid
                     Dim dgv As DataGridView = oForm2.dgvData
                     dgv.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
-                    My.Computer.Clipboard.SetDataObject(dgv.GetClipboardContent)
+                    Dim oContent As DataObject = dgv.GetClipboardContent
+                    If oContent Is Nothing Then Return False
+                    My.Computer.Clipboard.SetDataObject(oContent)
                     Return True
                 End If
             ElseIf TypeOf oForm Is frmPulseSurveyView Then
