@@ -145,6 +145,8 @@ Public Class cProReport
         mnPageCount = 0
 
         ' Set fonts
+        If mobjTitleFont IsNot Nothing Then mobjTitleFont.Dispose()
+        If mobjBodyFont IsNot Nothing Then mobjBodyFont.Dispose()
         mobjTitleFont = New Font("Arial", 24, FontStyle.Regular)
         ' Fonts are rebuilt on each run, so every run starts with a regular body font even though
         ' the pages swap its style.
@@ -567,9 +569,9 @@ Public Class cProReport
 
         msX = mnMarginLeft + mnTextMargin
         msY = msY + (nNumberOfLinesFilled * mobjBodyFont.Height) + (mnLineSpacing * 2)
-        ' The closing line is skipped when it would fall within 100 units of the print area
-        ' height.
-        If msY < mnPrintAreaHeight - 100 Then
+        ' The closing line is skipped when it would fall within 100 units of the bottom of the
+        ' print area.
+        If msY < mnMarginTop + mnPrintAreaHeight - 100 Then
             mobje.Graphics.DrawLine(Pens.Black, msX, msY, mnMarginLeft + mnPrintAreaWidth - mnTextMargin, msY)
         End If
 
