@@ -246,6 +246,18 @@ Public Class ProSurveyViewTests
         Assert.Equal(nInView.ToString(), frm.C1FlexStatistics(5, 1))
     End Sub
 
+    ''' <summary>J17: steady readings have a standard deviation of 0. From the 70th reading of
+    ''' 0.7 A the running sums round the variance just below zero.</summary>
+    <Fact>
+    Public Sub SteadyReadingsHaveAStandardDeviationOfZero()
+        Dim sReadings As String = String.Concat(Enumerable.Range(1, 72).Select(
+            Function(i) #3/4/2024#.AddMinutes(i).ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & ",240,0.7,20,30,0,240,120," & vbCrLf))
+        Dim frm As frmProSurveyView = OpenView(WriteSurvey(sReadings:=sReadings))
+        WaitForWorkers()
+        Assert.Equal("72", frm.C1FlexStatistics(5, 1))
+        Assert.Equal(0.0, CDbl(frm.C1FlexStatistics(19, "Current1")), 4)
+    End Sub
+
     ''' <summary>J16: the alarm zones of each trace sit at that trace's alarm levels
     ''' (MinimaxSummaryIndexes maps the trace to the alarm manager's variable), and gridlines
     ''' follow their button.</summary>
@@ -353,6 +365,11 @@ Public Class ProSurveyViewTests
             Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = frm.C1FlexCosts
             Dim nRate As Integer = grid.Cols("Rate").Index
             grid.Select(grid.GetCellRange(1, nRate, 1, nRate), True)
+            ' Text that is not a number is refused: the rate and cost stay as they were.
+            Press(grid, "OnKeyPress", New KeyPressEventArgs("x"c))
+            grid.FinishEditing()
+            Assert.Equal(10.0, CDbl(grid(1, "Rate")), 4)
+            Assert.Equal(m_Energy.Sum() * 0.1, CDbl(grid(1, "Cost")), 4)
             Press(grid, "OnKeyPress", New KeyPressEventArgs("2"c))
             MainWindowTests.AnswerNextDialog(AddressOf MainWindowTests.IsMessageBox, Sub(f) f.DialogResult = DialogResult.Yes)
             MainWindowTests.AnswerNextDialog(Function(f) TypeOf f Is frmSaveTariff, Sub(f) f.DialogResult = DialogResult.OK)
@@ -448,6 +465,19 @@ Public Class ProSurveyViewTests
         Assert.Equal(6, Load(oCopy).Count)
     End Sub
 
+    ''' <summary>J5: a survey renamed to a name whose .csv is taken keeps its file name, and its
+    ''' .xml with the new survey name is written under that file name.</summary>
+    <Fact>
+    Public Sub SavingUnderANameWhoseCsvIsTakenWritesTheXmlUnderTheOldFileName()
+        Dim oSurvey As cProSurvey = WriteSurvey()
+        File.WriteAllText(m_Folder & "Renamed.csv", "")
+        oSurvey.SurveyName = "Renamed"
+        oSurvey.Save(False)
+        Assert.Equal("Workshop", oSurvey.FileName)
+        Assert.Equal("Renamed", ReadSurvey(m_Folder).SurveyName)
+        Assert.False(File.Exists(m_Folder & "Renamed.xml"))
+    End Sub
+
     ' ---- the rules the jobs rest on ----
 
     ''' <summary>Connection info: with the voltage on phase 2 each current lies more than 90
@@ -478,6 +508,17 @@ Public Class ProSurveyViewTests
         Assert.Equal(50 * 240 / 1000.0, oData.Power(0), 4)
     End Sub
 
+    ''' <summary>A last reading with no line ending after it is computed like the others: 60
+    ''' degrees behind gives PF 0.5, half the power and its kVArh.</summary>
+    <Fact>
+    Public Sub ALastReadingWithoutALineEndingIsComputedLikeTheOthers()
+        Dim oData As cProData = Load(WriteSurvey(sReadings:=Readings & "2024-03-04 01:10:00,240,10,20,30,300,180,60,"))
+        Assert.Equal(7, oData.Count)
+        Assert.Equal(0.5, oData.PowerFactor(6), 4)
+        Assert.Equal(7.2, oData.Power(6), 4)
+        Assert.Equal(14.4 * Math.Sin(Math.PI / 3) / 6, oData.ReactiveEnergy(6), 4)
+    End Sub
+
     ''' <summary>Aggregation to 30 minutes: each bucket is stamped with its end, sums energy and
     ''' cost and averages currents and voltage; power is the mean over the bucket.</summary>
     <Fact>
@@ -493,6 +534,32 @@ Public Class ProSurveyViewTests
         Assert.Equal((m_Energy(0) + m_Energy(1) + m_Energy(2)) * 2, CDbl(oRow("Power")), 4)
         Assert.Equal(m_Energy(3) + m_Energy(4) + m_Energy(5), CDbl(oData.DataTable.Rows(1)("Energy")), 4)
         Assert.Equal(m_Energy.Sum(), oData.Total(5), 4)
+    End Sub
+
+    ''' <summary>Aggregation of an afternoon survey with a gap of hours: start and end move out to
+    ''' the half hours around the readings, each reading after the gap goes in the bucket ending at
+    ''' the next half hour, none is stamped inside the gap, and kVArh max is a bucket's.</summary>
+    <Fact>
+    Public Sub AggregationOverAnAfternoonAndAGapStampsEachBucketAfterItsReadings()
+        Dim oData As cProData = Load(WriteSurvey(sReadings:=
+            "2024-03-04 13:15:00,240,10,20,30,300,180,60," & vbCrLf &
+            "2024-03-04 13:25:00,240,10,20,30,300,180,60," & vbCrLf &
+            "2024-03-04 16:15:00,240,10,20,30,0,240,120," & vbCrLf &
+            "2024-03-04 16:25:00,240,10,20,30,0,240,120," & vbCrLf), 1800)
+        ' The log starts an interval before the first reading, at 13:05, and moves back to 13:00.
+        Assert.Equal(#3/4/2024 1:00:00 PM#, oData.StartDate)
+        Assert.Equal(#3/4/2024 4:30:00 PM#, oData.EndDate)
+        Assert.Equal(2, oData.Count)
+        Assert.Equal(#3/4/2024 1:30:00 PM#, CDate(oData.DataTable.Rows(0)("DateTime")))
+        Assert.Equal(#3/4/2024 4:30:00 PM#, CDate(oData.DataTable.Rows(1)("DateTime")))
+        ' Both readings of the first bucket are 60 degrees behind.
+        Assert.Equal(2 * 14.4 * Math.Sin(Math.PI / 3) / 6, oData.Max(10), 4)
+    End Sub
+
+    ''' <summary>Aggregating a survey with no readings gives no rows.</summary>
+    <Fact>
+    Public Sub AggregatingNoReadingsGivesNoRows()
+        Assert.Equal(0, Load(WriteSurvey(sReadings:=""), 1800).Count)
     End Sub
 
     ''' <summary>Alarm filtering: levels start at 5% and 95% of each variable's range; high and
