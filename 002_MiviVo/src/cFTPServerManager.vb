@@ -93,9 +93,9 @@ Public Class cFTPServerManager
         Dim l_iCount As Integer = 0
 
         If m_Servers Is Nothing = False Then
-            For l_Iyectr As Integer = 0 To m_Servers.Length - 1
+            For l_iIndex As Integer = 0 To m_Servers.Length - 1
                 ' Slots cleared by DeleteServer have no name and are not counted.
-                If m_Servers(l_Iyectr).ServerName <> Nothing Then
+                If m_Servers(l_iIndex).ServerName <> Nothing Then
                     l_iCount = l_iCount + 1
                 End If
             Next
@@ -347,15 +347,15 @@ Public Class cFTPServerManager
     Public Sub DeleteServer(ByVal sServerName As String)
 
         ' Every entry with this name is cleared, but its slot stays in memory until the next load.
-        For l_Iyectr As Integer = 0 To m_Servers.Length - 1
-            If m_Servers(l_Iyectr).ServerName = sServerName Then
-                m_Servers(l_Iyectr).ServerName = Nothing
-                m_Servers(l_Iyectr).URL = Nothing
-                m_Servers(l_Iyectr).UserName = Nothing
-                m_Servers(l_Iyectr).Password = Nothing
-                m_Servers(l_Iyectr).FileRetentionDays = Nothing
+        For l_iIndex As Integer = 0 To m_Servers.Length - 1
+            If m_Servers(l_iIndex).ServerName = sServerName Then
+                m_Servers(l_iIndex).ServerName = Nothing
+                m_Servers(l_iIndex).URL = Nothing
+                m_Servers(l_iIndex).UserName = Nothing
+                m_Servers(l_iIndex).Password = Nothing
+                m_Servers(l_iIndex).FileRetentionDays = Nothing
             End If
-        Next l_Iyectr
+        Next l_iIndex
 
         Try
             WriteDefaults(GetFile)

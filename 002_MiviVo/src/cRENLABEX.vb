@@ -614,17 +614,17 @@ Public Class cRENLABEX
 		AppendByteArray(arrOutput1, 197, sFTPUserName)
 		AppendByteArray(arrOutput1, 198, sFTPPassword)
 		AppendByteArray(arrOutput1, 199, "Unspecified")
-		Dim VariantVar As Object = UBound(arrOutput1) + 1
-		ReDim Preserve arrOutput1(CInt(VariantVar))
-		arrOutput1(CInt(VariantVar)) = &HFF
-		VariantVar = UBound(arrOutput1) + 1
+		Dim nNewIndex As Integer = UBound(arrOutput1) + 1
+		ReDim Preserve arrOutput1(nNewIndex)
+		arrOutput1(nNewIndex) = &HFF
+		nNewIndex = UBound(arrOutput1) + 1
 		' Counts the tagged field bytes only, leaving out the two header bytes, the closing &HFF
 		' and the checksum. Example: seven empty fields (2 bytes each) plus "Unspecified" (13
 		' bytes) gives 27. The body must stay under 256 bytes.
 		arrOutput1(1) = CByte(arrOutput1.Length - 3)
 		' The checksum slot is added before CheckSum runs, because CheckSum skips the last byte.
-		ReDim Preserve arrOutput1(CInt(VariantVar))
-		arrOutput1(CInt(VariantVar)) = CheckSum(arrOutput1)
+		ReDim Preserve arrOutput1(nNewIndex)
+		arrOutput1(nNewIndex) = CheckSum(arrOutput1)
 		gobjCommsLog.Entry("Message to send: " & arrOutput1.Length & " bytes")
 		Call InitializeComms()
 		arrReply = SendMessage(arrOutput1, 100, 1)              'wait 1 sec for detecting LDLT response

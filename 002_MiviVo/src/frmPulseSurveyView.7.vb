@@ -98,7 +98,7 @@ Partial Public Class frmPulseSurveyView
             Dim dtMinCost3Event As Date
 
             Dim e As Double
-            Dim Coz2 As Double
+            Dim co2_ As Double
 
             Dim Consumption1 As Double
             Dim Consumption2 As Double
@@ -120,7 +120,7 @@ Partial Public Class frmPulseSurveyView
                 ' 10.
                 e = dat.DataView(i)("Energy1") + dat.DataView(i)("Energy2") + dat.DataView(i)("Energy3")
                 Dim cost_ As Double = dat.DataView(i)("Cost1") + dat.DataView(i)("Cost2") + dat.DataView(i)("Cost3")
-                Coz2 = dat.DataView(i)("CO21") + dat.DataView(i)("CO22") + dat.DataView(i)("CO23")
+                co2_ = dat.DataView(i)("CO21") + dat.DataView(i)("CO22") + dat.DataView(i)("CO23")
 
                 Consumption1 = dat.DataView(i)("Consumption1")
                 Consumption2 = dat.DataView(i)("Consumption2")
@@ -138,8 +138,8 @@ Partial Public Class frmPulseSurveyView
                     iMIN = e
                     iMaxCost = cost_
                     iMinCost = cost_
-                    iMaxCO2 = Coz2
-                    iMinCO2 = Coz2
+                    iMaxCO2 = co2_
+                    iMinCO2 = co2_
                     iMaxC1 = Consumption1
                     iMinC1 = Consumption1
                     iMaxC2 = Consumption2
@@ -191,12 +191,12 @@ Partial Public Class frmPulseSurveyView
                         iMinCost = cost_
                         dtMinCostEvent = mdt
                     End If
-                    If Coz2 > iMaxCO2 Then
-                        iMaxCO2 = Coz2
+                    If co2_ > iMaxCO2 Then
+                        iMaxCO2 = co2_
                         dtMaxCO2Event = mdt
 
-                    ElseIf Coz2 < iMinCO2 Then
-                        iMinCO2 = Coz2
+                    ElseIf co2_ < iMinCO2 Then
+                        iMinCO2 = co2_
                         dtMinCO2Event = mdt
                     End If
                     If Consumption1 > iMaxC1 Then
@@ -255,7 +255,7 @@ Partial Public Class frmPulseSurveyView
                 ' feed only the deviation in row 19.
                 sumE += e                               ' Sum of Energy
                 sumCost += cost_                        'Sum of Cost
-                sumCO2 += Coz2                          'Sum of CO2
+                sumCO2 += co2_                          'Sum of CO2
                 sumC1 += Consumption1                   'Sum of C1
                 sumC2 += Consumption2                   'Sum of C2
                 sumC3 += Consumption3                   'Sum of C3
@@ -265,7 +265,7 @@ Partial Public Class frmPulseSurveyView
 
                 sum1E += e * e                          ' Sum of Squares Energy
                 sum1Cost += cost_ * cost_                         ' sum(Cost^2)
-                sum1CO2 += Coz2 * Coz2
+                sum1CO2 += co2_ * co2_
                 sum1C1 += Consumption1 * Consumption1
                 sum1C2 += Consumption2 * Consumption2
                 sum1C3 += Consumption3 * Consumption3

@@ -774,7 +774,7 @@ Public Class frmSurveyView
         Dim dCurrentSquaredSum As Double
         Dim dCostSquaredSum As Double
         Dim dtTime As Date
-        Dim lNumThings As Long
+        Dim lRow As Long
         Dim varMean As Double
 
         Dim rng As C1.Win.C1FlexGrid.CellRange = C1FlexStatistics.GetCellRange(0, 1, 6, 4)
@@ -797,21 +797,21 @@ Public Class frmSurveyView
             ' The loop reads the DataView as it stands. ZoomInDone and UnZoomDone start Worker2's
             ' date filter just before this runs, so the rows seen are those inside the chosen
             ' period.
-            For lNumThings = 0 To .DataView.Count - 1
+            For lRow = 0 To .DataView.Count - 1
 
-                dtTime = CDate(.DataView(lNumThings)("DateTime"))
+                dtTime = CDate(.DataView(lRow)("DateTime"))
 
-                If lNumThings = 0 Then
+                If lRow = 0 Then
                     d1 = dtTime
                 End If
-                If lNumThings = .DataView.Count - 1 Then
+                If lRow = .DataView.Count - 1 Then
                     d2 = dtTime
                 End If
-                dCurrent = CDbl(.DataView(lNumThings)("Current"))
-                dCost = CDbl(.DataView(lNumThings)("Cost"))
+                dCurrent = CDbl(.DataView(lRow)("Current"))
+                dCost = CDbl(.DataView(lRow)("Cost"))
                 ' The first reading seeds every minimum and maximum. Later readings replace them
                 ' only on a strictly larger or smaller value, so ties keep the earliest time.
-                If lNumThings = 0 Then
+                If lRow = 0 Then
                     dHiCurrent = dCurrent
                     dLoCurrent = dCurrent
                     dt1Time = dtTime
