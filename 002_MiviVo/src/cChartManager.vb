@@ -98,11 +98,11 @@ Public Class cChartManager
         m_Chart.Series.Clear()
 
 
-        CType(m_Chart.ChartAreas(0), ChartArea).BackColor = Color.White
-        CType(m_Chart.ChartAreas(0), ChartArea).BackSecondaryColor = System.Drawing.ColorTranslator.FromWin32(&H2FFC080)
-        CType(m_Chart.ChartAreas(0), ChartArea).BackGradientStyle = GradientStyle.TopBottom
-        CType(m_Chart.ChartAreas(0), ChartArea).BorderDashStyle = ChartDashStyle.Solid
-        CType(m_Chart.ChartAreas(0), ChartArea).BorderWidth = 2
+        m_Chart.ChartAreas(0).BackColor = Color.White
+        m_Chart.ChartAreas(0).BackSecondaryColor = System.Drawing.ColorTranslator.FromWin32(SYSCOLOR)
+        m_Chart.ChartAreas(0).BackGradientStyle = GradientStyle.TopBottom
+        m_Chart.ChartAreas(0).BorderDashStyle = ChartDashStyle.Solid
+        m_Chart.ChartAreas(0).BorderWidth = 2
 
     End Sub
     '*******************************************************************

@@ -491,24 +491,24 @@ Public Class cFTPServer
                 Case 1
                     Dim oMini3 As New cLogger("", "", 1, AppStrings)
                     If oMini3.RefreshStatusFromFile(sFile) Then
-                        oLogger = CType(oMini3, ILogger)
+                        oLogger = oMini3
                     End If
                 Case 2
                     Dim oSPP As New cSPP("", "")
                     If oSPP.RefreshStatusFromFile(sFile) Then
-                        oLogger = CType(oSPP, ILogger)
+                        oLogger = oSPP
                     End If
                 Case 3
                     Dim oMax2 As New cSPMax2("", "")
                     If oMax2.RefreshStatusFromFile(sFile) Then
-                        oLogger = CType(oMax2, ILogger)
+                        oLogger = oMax2
                         oLogger.LoggerName = "SPC Pro " & oLogger.SerialNumber
                     End If
 
             End Select
 
             If oLogger IsNot Nothing Then
-                oLogger.DownloadMode = 2   'REMOTE
+                oLogger.DownloadMode = LoggerDownloadMode.FTPSite
                 Dim oSurvey As cSurveyDescription = New cSurveyDescription("")
                 oSurvey.LoggerType = LoggerTypeText(oLogger.LoggerType)
                 oSurvey.LoggerSerial = oLogger.SerialNumber

@@ -36,7 +36,7 @@ Public Class cProChartManager
 
 
         m_Chart.ChartAreas(0).BackColor = Color.White
-        m_Chart.ChartAreas(0).BackSecondaryColor = ColorTranslator.FromWin32(&H2FFC080)
+        m_Chart.ChartAreas(0).BackSecondaryColor = ColorTranslator.FromWin32(SYSCOLOR)
         m_Chart.ChartAreas(0).BackGradientStyle = GradientStyle.TopBottom
         m_Chart.ChartAreas(0).BorderDashStyle = ChartDashStyle.Solid
         m_Chart.ChartAreas(0).BorderWidth = 2

@@ -106,7 +106,7 @@ Public Class cPulseChartManager
 
         chartArea = m_Chart.ChartAreas(0)
         chartArea.BackColor = Color.White
-        chartArea.BackSecondaryColor = ColorTranslator.FromWin32(&H2FFC080)
+        chartArea.BackSecondaryColor = ColorTranslator.FromWin32(SYSCOLOR)
         chartArea.BackGradientStyle = GradientStyle.TopBottom
         chartArea.BorderDashStyle = ChartDashStyle.Solid
         chartArea.BorderWidth = 2

@@ -65,8 +65,7 @@ Public Class cSPMax2
         mobjConnectionInfo = New cConnectionInfo
     End Sub
     Public Overrides Function ToString() As String
-        Dim s As String = LoggerName
-        Return s
+        Return LoggerName
     End Function
     Public ReadOnly Property LoggerType() As Integer Implements ILogger.LoggerType
         Get
@@ -86,8 +85,7 @@ Public Class cSPMax2
     End Property
     Public ReadOnly Property SerialID() As String
         Get
-            Dim s As String = mstrSerialID
-            Return s
+            Return mstrSerialID
         End Get
     End Property
     Public ReadOnly Property SerialNumber() As String Implements ILogger.SerialNumber

@@ -106,17 +106,17 @@ Partial Public Class frmPulseSurveyView
             StyleItem = C1FlexStatistics.Styles.Add("RightAlign")
             StyleItem.TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.RightCenter
 
-            C1FlexStatistics.Cols.Item(0).Style = CType(C1FlexStatistics.Styles.Item("Bold"), C1.Win.C1FlexGrid.CellStyle)
+            C1FlexStatistics.Cols.Item(0).Style = C1FlexStatistics.Styles.Item("Bold")
 
             .Item(0, 0) = AppStrings.SurveyCommonSummaryFrom
             .Item(1, 0) = AppStrings.SurveyCommonSummaryTo
-            C1FlexStatistics.Rows.Item(2).Style = CType(C1FlexStatistics.Styles.Item("EmptyArea"), C1.Win.C1FlexGrid.CellStyle)
+            C1FlexStatistics.Rows.Item(2).Style = C1FlexStatistics.Styles.Item("EmptyArea")
             ' Rows 2, 6, 8 and 20 are 5-pixel spacers between blocks.
             C1FlexStatistics.Rows(2).Height = 5
             .Item(3, 0) = AppStrings.SurveyCommonDuration
             .Item(4, 0) = AppStrings.SurveyCommonInterval
             .Item(5, 0) = AppStrings.SurveyCommonDataPoints
-            C1FlexStatistics.Rows.Item(6).Style = CType(C1FlexStatistics.Styles.Item("EmptyArea"), C1.Win.C1FlexGrid.CellStyle)
+            C1FlexStatistics.Rows.Item(6).Style = C1FlexStatistics.Styles.Item("EmptyArea")
             C1FlexStatistics.Rows(6).Height = 5
 
             ' Rows 0 to 6 (From, To, Duration, Interval, Data points) are left-aligned without
@@ -125,7 +125,7 @@ Partial Public Class frmPulseSurveyView
             ' Set properties on the range.
             rng.Style = DirectCast(C1FlexStatistics.Styles.Item("HorizontalBorder"), C1.Win.C1FlexGrid.CellStyle)
 
-            C1FlexStatistics.Rows.Item(7).Style = CType(C1FlexStatistics.Styles.Item("Bold"), C1.Win.C1FlexGrid.CellStyle)
+            C1FlexStatistics.Rows.Item(7).Style = C1FlexStatistics.Styles.Item("Bold")
             .Item(7, 0) = AppStrings.SurveyCommonItem
             .Item(7, "Energy") = AppStrings.PlusSurveyEnergyHT
             .Item(7, "Cost") = AppStrings.PlusSurveyCostHT
@@ -145,7 +145,7 @@ Partial Public Class frmPulseSurveyView
             .Item(7, "C3 Energy") = AppStrings.PlusSurveyChannel3 & " (" & AppStrings.KiloWattHour & ")"
             .Item(7, "C3 Cost") = AppStrings.PlusSurveyChannel3 & " (" & AppStrings.CurrencySymbol & ")"
             .Item(7, "C3 CO2") = AppStrings.PlusSurveyChannel3 & " (" & AppStrings.Kilogram & " " & AppStrings.CO2 & ")"
-            C1FlexStatistics.Rows.Item(8).Style = CType(C1FlexStatistics.Styles.Item("EmptyArea"), C1.Win.C1FlexGrid.CellStyle)
+            C1FlexStatistics.Rows.Item(8).Style = C1FlexStatistics.Styles.Item("EmptyArea")
             C1FlexStatistics.Rows(8).Height = 5
 
             .Item(9, 0) = AppStrings.SurveyCommonMeanValue
@@ -157,21 +157,21 @@ Partial Public Class frmPulseSurveyView
             ' Rows 13 and 16 hold times of maximum and minimum, which are right-aligned apart from
             ' the other values.
             rng = C1FlexStatistics.GetCellRange(13, 1, 13, 15)
-            rng.Style = CType(C1FlexStatistics.Styles.Item("RightAlign"), C1.Win.C1FlexGrid.CellStyle)
+            rng.Style = C1FlexStatistics.Styles.Item("RightAlign")
             .Item(13, 0) = AppStrings.SurveyCommonTimeOfMaximum
             C1FlexStatistics.Rows(14).Visible = False
             .Item(15, 0) = AppStrings.SurveyCommonMinimumValue
             rng = C1FlexStatistics.GetCellRange(16, 1, 16, 15)
-            rng.Style = CType(C1FlexStatistics.Styles.Item("RightAlign"), C1.Win.C1FlexGrid.CellStyle)
+            rng.Style = C1FlexStatistics.Styles.Item("RightAlign")
             .Item(16, 0) = AppStrings.SurveyCommonTimeOfMinimum
             C1FlexStatistics.Rows(17).Visible = False
             .Item(18, 0) = AppStrings.SurveyCommonMeanToPeakRatio
             .Item(19, 0) = AppStrings.SurveyCommonStandardDeviation
 
-            C1FlexStatistics.Rows.Item(20).Style = CType(C1FlexStatistics.Styles.Item("EmptyArea"), C1.Win.C1FlexGrid.CellStyle)
+            C1FlexStatistics.Rows.Item(20).Style = C1FlexStatistics.Styles.Item("EmptyArea")
             C1FlexStatistics.Rows(20).Height = 5
             .Item(21, 0) = AppStrings.SurveyCommonOverallValue
-            .Rows.Item(21).Style = CType(C1FlexStatistics.Styles.Item("GrandTotal"), C1.Win.C1FlexGrid.CellStyle)
+            .Rows.Item(21).Style = C1FlexStatistics.Styles.Item("GrandTotal")
             ' The consumption column is hidden when the channel has no utility. It is also hidden
             ' when the channel already counts in kWh, because the energy column shows the same
             ' figure.

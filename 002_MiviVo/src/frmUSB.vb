@@ -61,20 +61,20 @@ Public Class frmUSB
         ' come from the scan.
         objDesc = m_LoggerList.Find(AddressOf objDesc.Compare)
         If objDesc IsNot Nothing Then
-            If nLoggerType = 3 Then
+            If nLoggerType = LoggerType.SPCPro Then
                 ' For SPC Pro, SerialNumber is the one read from the device, so the FTDI serial
                 ' kept in SerialID is passed instead.
                 objSPM = New cSPMax2(objDesc.SerialID, objDesc.Description)
                 Return objSPM
-            ElseIf nLoggerType = 1 Then
-                objSPC = New cLogger(SerialNumber, objDesc.Description, 1, AppStrings)
+            ElseIf nLoggerType = LoggerType.SPCMiniUSB Then
+                objSPC = New cLogger(SerialNumber, objDesc.Description, LoggerType.SPCMiniUSB, AppStrings)
                 objSPC.SetCOMPortNumber(objDesc.COMPortNumber)
                 Return objSPC
-            ElseIf nLoggerType = 4 Then
+            ElseIf nLoggerType = LoggerType.SPCPulse Then
                 objSPP = New cSPP(SerialNumber, objDesc.Description)
                 objSPP.SetCOMPortNumber(objDesc.COMPortNumber)
                 Return objSPP
-            ElseIf nLoggerType = 5 Then
+            ElseIf nLoggerType = LoggerType.RENLABEX Then
                 objRENLABEX = New cRENLABEX
                 objRENLABEX.SerialNumber = SerialNumber
                 objRENLABEX.Description = objDesc.Description
