@@ -22,7 +22,7 @@ Partial Public Class frmPulseSurveyView
 
         ' One calorific-value manager is reused for all three channels.
         Dim lobjCalValMan As New cCalValManager
-        Dim lstrCalorificValueUnits As String = String.Empty 'REFAC 6.4 
+        Dim lstrCalorificValueUnits As String = String.Empty
 
 
         With dgvSummary

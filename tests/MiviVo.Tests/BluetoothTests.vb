@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports GarviFen
 
 ''' <summary>
-''' Bluetooth discovery of SPC Mini loggers (J25) stands behind the BlueTools licence, which
+''' Bluetooth discovery of SPC Mini loggers stands behind the BlueTools licence, which
 ''' refuses the program's placeholder key.
 ''' </summary>
 Public Class BluetoothTests
@@ -19,7 +19,7 @@ Public Class BluetoothTests
         Directory.Delete(m_Folder, True)
     End Sub
 
-    ''' <summary>J25: the start's Bluetooth step as frmMDIMain_Load runs it (frmBluetooth made and
+    ''' <summary>The start's Bluetooth step as frmMDIMain_Load runs it (frmBluetooth made and
     ''' initialised, then the logger tree built) meets the refusal: the start log (StartupLogging
     ''' on) records it, and the tree gets no Bluetooth node, with Discover SPC Mini turned off.</summary>
     <Fact>

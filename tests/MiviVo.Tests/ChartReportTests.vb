@@ -3,7 +3,7 @@ Imports System.Drawing.Printing
 Imports System.Windows.Forms.DataVisualization.Charting
 Imports GarviFen
 
-''' <summary>Issue 4: the project's chart manager and report, drawn and paginated through the chart and
+''' <summary>The project's chart manager and report, drawn and paginated through the chart and
 ''' grid stand-ins, on the hand-made SPC Mini survey (MiniSurveyViewTests.vb).</summary>
 Public Class ChartReportTests
     Implements IDisposable
@@ -26,7 +26,7 @@ Public Class ChartReportTests
         Return oManager
     End Function
 
-    ''' <summary>J15: the current trace is one line of every reading after the first, at the survey's
+    ''' <summary>The current trace is one line of every reading after the first, at the survey's
     ''' interval; the cost trace is a series a tariff band, each reading in its own band's series.</summary>
     <Fact>
     Public Sub TheChartManagerDrawsATraceASeriesATariffBand()
@@ -50,7 +50,7 @@ Public Class ChartReportTests
         Assert.Equal(11 * HandMini.KWhPerAmp * 0.12, oChart.Series("Y2").Points(0).YValues(0), 6)
     End Sub
 
-    ''' <summary>J16: energy is drawn as an area above 48 points and as columns at 48 or fewer, so the
+    ''' <summary>Energy is drawn as an area above 48 points and as columns at 48 or fewer, so the
     ''' half-hour regrouping shows columns; a zoom out puts the whole survey back in view.</summary>
     <Fact>
     Public Sub EnergyTurnsToColumnsForFewPointsAndUnzoomRestoresTheView()
@@ -91,7 +91,7 @@ Public Class ChartReportTests
         Return oPreview.GetPreviewPageInfo().Length
     End Function
 
-    ''' <summary>J7: File > Print Report's report is the chart with the summary on one portrait page; in
+    ''' <summary>File > Print Report's report is the chart with the summary on one portrait page; in
     ''' landscape it runs to four pages: chart, summary, statistics and costs.</summary>
     <Fact>
     Public Sub TheReportPaginatesByOrientation()

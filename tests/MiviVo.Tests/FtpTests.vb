@@ -334,7 +334,7 @@ Public Class FtpTests
     End Sub
 
     ''' <summary>
-    ''' J31, as frmSetUpRENLABEX's Set and frmStatusRENLABEX do: the schedule written to the unit
+    ''' As frmSetUpRENLABEX's Set and frmStatusRENLABEX do: the schedule written to the unit
     ''' comes back in its status, with its clock, modem and connected logger.
     ''' </summary>
     <Fact>
@@ -357,7 +357,7 @@ Public Class FtpTests
     End Sub
 
     ''' <summary>
-    ''' J31: the internet settings written to the unit read back, and the FTP server they name is
+    ''' The internet settings written to the unit read back, and the FTP server they name is
     ''' found among the program's servers by host and user.
     ''' </summary>
     <Fact>

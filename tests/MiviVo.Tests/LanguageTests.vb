@@ -8,7 +8,7 @@ Public Class LanguageTests
             "<LocalName>" & sLocalName & "</LocalName><AppTitle>" & sTitle & "</AppTitle></Language>")
     End Sub
 
-    ''' <summary>J33: the files of the Languages folder load as ApplicationStrings, as frmMDIMain.InitialiseLanguage
+    ''' <summary>The files of the Languages folder load as ApplicationStrings, as frmMDIMain.InitialiseLanguage
     ''' loads them, and a later file with the same LocalName replaces the earlier one.</summary>
     <Fact>
     Public Sub LanguageFilesLoadAsApplicationStringsAndALaterFileReplacesTheEarlier()

@@ -164,7 +164,7 @@ Public Class LoggerTests
         Assert.False(New cSPP("004711", "SPC PULSE").RefreshStatusFromFile(StatusFile(33, 0, 64)))
     End Sub
 
-    ''' <summary>J26: frmStatus reads the Mini's status and Set renames it.</summary>
+    ''' <summary>FrmStatus reads the Mini's status and Set renames it.</summary>
     <Fact>
     Public Sub MiniStatusAndRenameThroughTheUnit()
         Using New SimulatedLogger("mini", 91, "MT0091", m_Folder)
@@ -200,7 +200,7 @@ Public Class LoggerTests
         Assert.Equal("COM5", sKey)
     End Sub
 
-    ''' <summary>J26 and J29: frmStatus on the Pulse, its default name, rename, live pulse counts.</summary>
+    ''' <summary>FrmStatus on the Pulse, its default name, rename, live pulse counts.</summary>
     <Fact>
     Public Sub PulseStatusRenameAndPulseCountsThroughTheUnit()
         Using New SimulatedLogger("pulse", 92, "004712", m_Folder)
@@ -229,7 +229,7 @@ Public Class LoggerTests
         End Using
     End Sub
 
-    ''' <summary>J23: with a Mini on COM96 of the working folder, the logger tree (BuildCOMTree) lists
+    ''' <summary>With a Mini on COM96 of the working folder, the logger tree (BuildCOMTree) lists
     ''' COM96, and ScanCOM on that node (as its context menu and the start-up rescan call it) finds
     ''' the unit: frmCOMPort turns to its found mode and the unit stays shown under COM96.</summary>
     <Fact>
@@ -278,7 +278,7 @@ Public Class LoggerTests
         End Try
     End Sub
 
-    ''' <summary>J27: Set Up resets the Mini, then sets its clock (BCD) and interval; it logs.</summary>
+    ''' <summary>Set Up resets the Mini, then sets its clock (BCD) and interval; it logs.</summary>
     <Fact>
     Public Sub MiniSetUpSetsTheClockAndIntervalAndStartsLogging()
         Using New SimulatedLogger("mini", 93, "MT0093", m_Folder)
@@ -304,7 +304,7 @@ Public Class LoggerTests
     End Sub
 
     ''' <summary>
-    ''' J28: frmDownload's download of a Mini: its memory read into the .csv through the calibration
+    ''' FrmDownload's download of a Mini: its memory read into the .csv through the calibration
     ''' in the memory's header, saved as a survey that cSurvey loads.
     ''' </summary>
     <Fact>
@@ -361,7 +361,7 @@ Public Class LoggerTests
     End Sub
 
     ''' <summary>
-    ''' J28: frmDownloadSPP's download of a Pulse (reset by its zero-padded serial, set up, read):
+    ''' FrmDownloadSPP's download of a Pulse (reset by its zero-padded serial, set up, read):
     ''' three channel totals a line in the .csv, saved as a survey that cPulseSurvey loads.
     ''' </summary>
     <Fact>
@@ -421,7 +421,7 @@ Public Class LoggerTests
         End Using
     End Sub
 
-    ''' <summary>J28, SPC Pulse: the download's channel settings are kept as the unit's defaults
+    ''' <summary>SPC Pulse: the download's channel settings are kept as the unit's defaults
     ''' (frmDownloadSPP.SaveChannelDefaults), a later save replacing the earlier file.</summary>
     <Fact>
     Public Sub PulseChannelDefaultsAreSavedOverTheEarlierOnesAndReadBack()

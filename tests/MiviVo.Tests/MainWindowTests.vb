@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports GarviFen
 
 ''' <summary>
-''' The main window's own jobs (J1, J2, J4's sample protection, J11-J14), run on a data folder of
+''' The main window's own jobs, run on a data folder of
 ''' its own: XDG_CONFIG_HOME points the per-user application data folder (modMain.GetDataPath) into
 ''' a temporary folder. The settings go back to their defaults afterwards.
 ''' </summary>
@@ -85,7 +85,7 @@ Public Class MainWindowTests
         File.WriteAllText(sFolder & sFile & ".csv", "1,2,3,")
     End Sub
 
-    ''' <summary>J2: a fresh start writes SurveyFolders.txt with My Surveys (the default) and
+    ''' <summary>A fresh start writes SurveyFolders.txt with My Surveys (the default) and
     ''' Samples and makes both folders; the Find Survey dialog's folders are saved over the old
     ''' file and read back.</summary>
     <Fact>
@@ -143,7 +143,7 @@ Public Class MainWindowTests
         End Using
     End Sub
 
-    ''' <summary>J1/J2 and J4: choosing a folder in the main window's box lists the surveys of its
+    ''' <summary>Choosing a folder in the main window's box lists the surveys of its
     ''' .xml files by name (a file that is not a survey is left out); File > Delete keeps a sample
     ''' survey and deletes another after the question is answered Yes; Find Survey's Set Default
     ''' does nothing with no folder selected and sets the selected folder as the default.</summary>
@@ -202,7 +202,7 @@ Public Class MainWindowTests
         CloseMainWindow(frm)
     End Sub
 
-    ''' <summary>J2: Find Survey > Add with the name left empty: OK gives its message and the
+    ''' <summary>Find Survey > Add with the name left empty: OK gives its message and the
     ''' dialog stays open; Cancel then closes it and no folder is added.</summary>
     <Fact>
     Public Sub AddingAFolderWithNoNameKeepsTheDialogOpenAndAddsNothing()
@@ -230,7 +230,7 @@ Public Class MainWindowTests
         CloseMainWindow(frm)
     End Sub
 
-    ''' <summary>J1, J11, J12, J14: the main window loads at its saved place and size with its
+    ''' <summary>The main window loads at its saved place and size with its
     ''' tree, folder box and survey list; the View toggles hide and show its parts; options changed
     ''' in Tools > Options (a CO2 factor that is not a number is ignored) and the window's place
     ''' are saved on closing and read back from the settings file.</summary>
@@ -337,7 +337,7 @@ Public Class MainWindowTests
         Assert.Equal(0.1F, oTariff.TariffItems(0).CostRate)
     End Sub
 
-    ''' <summary>J13: Help > System Information lists the data folder and its files with the
+    ''' <summary>Help > System Information lists the data folder and its files with the
     ''' current user's rights to them.</summary>
     <Fact>
     Public Sub SystemInformationListsTheDataFolderWithItsRights()
@@ -376,7 +376,7 @@ Public Class MainWindowTests
         Return oView
     End Function
 
-    ''' <summary>J5: File > Save with an SPC Pulse survey open saves the name typed on its Summary
+    ''' <summary>File > Save with an SPC Pulse survey open saves the name typed on its Summary
     ''' tab, clears the red marks and renames the survey in the list.</summary>
     <Fact>
     Public Sub FileSaveSavesAPulseSurveysSummaryEdit()
@@ -395,7 +395,7 @@ Public Class MainWindowTests
         Assert.Contains("<SurveyName>Plant room week</SurveyName>", File.ReadAllText(oDesc.Folder & oDesc.FileName & ".xml"))
     End Sub
 
-    ''' <summary>J6: File > Save As with an SPC Pulse survey open copies its .xml and .csv under the
+    ''' <summary>File > Save As with an SPC Pulse survey open copies its .xml and .csv under the
     ''' name given, and the copy is listed beside it.</summary>
     <Fact>
     Public Sub FileSaveAsCopiesAPulseSurvey()
@@ -424,7 +424,7 @@ Public Class MainWindowTests
         Assert.Equal({"Plant room copy", "SPC Pulse Sample Survey"}, frm.lstSurveys.Items.Cast(Of cSurveyDescription)().Select(Function(d) d.SurveyName).OrderBy(Function(s) s))
     End Sub
 
-    ''' <summary>J18: on an SPC Pulse survey's Costs tab, a rate edited for channel 1, Recalculate, then
+    ''' <summary>On an SPC Pulse survey's Costs tab, a rate edited for channel 1, Recalculate, then
     ''' leaving the tab saves the tariff under a new name; opened again, the survey prices channel 1
     ''' with that tariff.</summary>
     <Fact>

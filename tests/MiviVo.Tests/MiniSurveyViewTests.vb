@@ -106,7 +106,7 @@ Friend Class HandMini
     End Sub
 End Class
 
-''' <summary>Issue 5: the SPC Mini survey view's jobs, on the hand-made survey.</summary>
+''' <summary>The SPC Mini survey view's jobs, on the hand-made survey.</summary>
 Public Class MiniSurveyViewTests
     Implements IDisposable
 
@@ -116,7 +116,7 @@ Public Class MiniSurveyViewTests
         m_Survey.Dispose()
     End Sub
 
-    ''' <summary>J16/J17: a zoom on the chart narrows the Statistics tab to the selection, as the view's
+    ''' <summary>A zoom on the chart narrows the Statistics tab to the selection, as the view's
     ''' ZoomInDone handler does it (date filter, then the statistics worker).</summary>
     <Fact>
     Public Sub ZoomNarrowsTheViewsStatisticsToTheSelection()
@@ -144,7 +144,7 @@ Public Class MiniSurveyViewTests
         End Try
     End Sub
 
-    ''' <summary>J15/J21/J18: the .csv's lines split into one row a reading, each priced by the band it
+    ''' <summary>The .csv's lines split into one row a reading, each priced by the band it
     ''' falls in; the reading at 00:00 ends the day band, the next starts the night band.</summary>
     <Fact>
     Public Sub ReadingsSplitFromTheCsvAndArePricedByTheBandOverMidnight()
@@ -173,7 +173,7 @@ Public Class MiniSurveyViewTests
         Assert.Equal(750 * HandMini.KWhPerAmp, oTariffs.GetTariff(2).TariffItems(0).Consumption, 6)
     End Sub
 
-    ''' <summary>J18: a rate edited on the Costs tab recosts its band at once (rate x energy / 100) and
+    ''' <summary>A rate edited on the Costs tab recosts its band at once (rate x energy / 100) and
     ''' the total row.</summary>
     <Fact>
     Public Sub ARateEditOnTheCostsTabRecostsTheBandAndTheTotal()
@@ -194,7 +194,7 @@ Public Class MiniSurveyViewTests
         End Try
     End Sub
 
-    ''' <summary>J20: cells typed into on the Summary tab turn red, so the survey counts as edited, and
+    ''' <summary>Cells typed into on the Summary tab turn red, so the survey counts as edited, and
     ''' GetSurvey carries the typed voltage, location and imbalance factor.</summary>
     <Fact>
     Public Sub SummaryEditsAreMarkedAndComeBackThroughGetSurvey()
@@ -222,7 +222,7 @@ Public Class MiniSurveyViewTests
         End Try
     End Sub
 
-    ''' <summary>J18/J4: File > Delete on the Costs tab takes the selected tariff out of the view's list,
+    ''' <summary>File > Delete on the Costs tab takes the selected tariff out of the view's list,
     ''' and the Costs tab shows the first tariff left.</summary>
     <Fact>
     Public Sub DeletingTheSelectedTariffShowsTheFirstOneLeft()
@@ -241,7 +241,7 @@ Public Class MiniSurveyViewTests
         End Try
     End Sub
 
-    ''' <summary>J16: the display interval regroups the readings into buckets stamped at their end; a bucket
+    ''' <summary>The display interval regroups the readings into buckets stamped at their end; a bucket
     ''' holds the mean of its readings, and a survey of 4 hours or less stays as surveyed in Auto.</summary>
     <Fact>
     Public Sub TheDisplayIntervalRegroupsTheReadings()
@@ -265,7 +265,7 @@ Public Class MiniSurveyViewTests
         Assert.Equal(19.5, oData.Current(0), 4)
     End Sub
 
-    ''' <summary>J19/J16: the Alarms tab lists the readings past the levels, only those inside a zoom,
+    ''' <summary>The Alarms tab lists the readings past the levels, only those inside a zoom,
     ''' and a level set for energy is held as the current that gives it.</summary>
     <Fact>
     Public Sub TheAlarmsListHoldsTheReadingsPastTheLevels()
@@ -291,7 +291,7 @@ Public Class MiniSurveyViewTests
         Assert.Equal(30.0, oAlarms.GetHighAlarm(0), 4)
     End Sub
 
-    ''' <summary>J5/J20/J19: saving keeps the edited details, notes and alarm levels in the .xml, over the
+    ''' <summary>Saving keeps the edited details, notes and alarm levels in the .xml, over the
     ''' old one; with NameFileAsSurvey a new name renames the .csv, the .xml and the file name with it.</summary>
     <Fact>
     Public Sub SaveKeepsTheEditsAndARenameMovesTheFiles()

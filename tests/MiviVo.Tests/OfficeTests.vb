@@ -97,7 +97,7 @@ Public Class OfficeTests
 
     ' ---- one test a job ----
 
-    ''' <summary>J9: Send to Excel of the whole Statistics grid: Edit > Select All, then the Excel
+    ''' <summary>Send to Excel of the whole Statistics grid: Edit > Select All, then the Excel
     ''' button copies the grid's text (one line a row, tabs between cells) and pastes it into a new
     ''' workbook.</summary>
     <Fact>
@@ -114,7 +114,7 @@ Public Class OfficeTests
         Assert.Contains("<td>Maximum Value:</td><td>24</td>", OfficeFile("Book"))
     End Sub
 
-    ''' <summary>J9: Send to Word of the chart: the chart tab copies the chart picture, which the
+    ''' <summary>Send to Word of the chart: the chart tab copies the chart picture, which the
     ''' new document receives.</summary>
     <Fact>
     Public Sub SendToWordPastesTheChartPicture()
@@ -124,7 +124,7 @@ Public Class OfficeTests
         Assert.Contains("<img src=""data:image/png;base64,", OfficeFile("Document"))
     End Sub
 
-    ''' <summary>J10: Send to Outlook: a mail naming the survey, whose HTML body shows the chart
+    ''' <summary>Send to Outlook: a mail naming the survey, whose HTML body shows the chart
     ''' (attached as Chart.jpg and shown by cid:), with the survey's .xml and .csv attached.</summary>
     <Fact>
     Public Sub SendToOutlookMailsTheChartAndTheSurveyFiles()

@@ -144,7 +144,7 @@ Public Class ProSurveyViewTests
 
     ' ---- one test a job ----
 
-    ''' <summary>J15: the readings become power, apparent power, reactive energy, power factor,
+    ''' <summary>The readings become power, apparent power, reactive energy, power factor,
     ''' cost and CO2 from the phase angles and the connection info.</summary>
     <Fact>
     Public Sub ProDataComputesPowerKvaReactiveEnergyAndPowerFactorFromThePhaseAngles()
@@ -167,7 +167,7 @@ Public Class ProSurveyViewTests
         Next
     End Sub
 
-    ''' <summary>J15: each of the eleven traces is drawn from the survey's values, and choosing
+    ''' <summary>Each of the eleven traces is drawn from the survey's values, and choosing
     ''' the first instantaneous trace shows the integrated-values notice once.</summary>
     <Fact>
     Public Sub EachTraceIsDrawnAndTheIntegratedValuesNoticeShowsOnce()
@@ -210,7 +210,7 @@ Public Class ProSurveyViewTests
         Next
     End Sub
 
-    ''' <summary>J16, J17, J21: zooming in filters the data tab and recomputes the statistics and
+    ''' <summary>Zooming in filters the data tab and recomputes the statistics and
     ''' the selection's costs (Worker3); zooming out widens them to the chart's whole time axis.</summary>
     <Fact>
     Public Sub ZoomRecomputesStatisticsCostsAndDataAndZoomOutRestoresThem()
@@ -246,7 +246,7 @@ Public Class ProSurveyViewTests
         Assert.Equal(nInView.ToString(), frm.C1FlexStatistics(5, 1))
     End Sub
 
-    ''' <summary>J17: steady readings have a standard deviation of 0. From the 70th reading of
+    ''' <summary>Steady readings have a standard deviation of 0. From the 70th reading of
     ''' 0.7 A the running sums round the variance just below zero.</summary>
     <Fact>
     Public Sub SteadyReadingsHaveAStandardDeviationOfZero()
@@ -258,7 +258,7 @@ Public Class ProSurveyViewTests
         Assert.Equal(0.0, CDbl(frm.C1FlexStatistics(19, "Current1")), 4)
     End Sub
 
-    ''' <summary>J16: the alarm zones of each trace sit at that trace's alarm levels
+    ''' <summary>The alarm zones of each trace sit at that trace's alarm levels
     ''' (MinimaxSummaryIndexes maps the trace to the alarm manager's variable), and gridlines
     ''' follow their button.</summary>
     <Fact>
@@ -286,7 +286,7 @@ Public Class ProSurveyViewTests
         Assert.Equal(0, frm.Chart1.ChartAreas(0).AxisY.StripLines.Count)
     End Sub
 
-    ''' <summary>J18: a rate edited in the costs grid and Recalculate cost the survey again at
+    ''' <summary>A rate edited in the costs grid and Recalculate cost the survey again at
     ''' the new rate; a deleted tariff leaves the list.</summary>
     <Fact>
     Public Sub RecalculateCostsTheSurveyAtTheEditedRateAndDeleteRemovesTheTariff()
@@ -311,7 +311,7 @@ Public Class ProSurveyViewTests
         Assert.Equal(20.0, CDbl(frm.C1FlexCosts(1, "Rate")), 4)
     End Sub
 
-    ''' <summary>J19, J5: voltage alarm levels list the readings past them, go to the survey and
+    ''' <summary>Voltage alarm levels list the readings past them, go to the survey and
     ''' are kept in its .xml when it is saved.</summary>
     <Fact>
     Public Sub VoltageAlarmListsTheReadingsAboveItAndIsKeptInTheSavedXml()
@@ -346,7 +346,7 @@ Public Class ProSurveyViewTests
         Assert.Equal(oSaved.LowCostAlarm, CDbl(frm.txtLowAlarm.Text), 3)
     End Sub
 
-    ''' <summary>J18, J19: a rate typed on the Costs tab and saved as the tariff on going to the
+    ''' <summary>A rate typed on the Costs tab and saved as the tariff on going to the
     ''' Alarms tab (Yes, then OK to its name) saves and reloads the survey; the view goes on with the
     ''' alarm variable it showed and that variable's readings.</summary>
     <Fact>
@@ -386,7 +386,7 @@ Public Class ProSurveyViewTests
         End Try
     End Sub
 
-    ''' <summary>J19: levels of every kind typed on the Alarms tab (Enter after each) are kept with
+    ''' <summary>Levels of every kind typed on the Alarms tab (Enter after each) are kept with
     ''' the survey when the view is closed (Yes to saving them) and are shown when it is opened
     ''' again.</summary>
     <Fact>
@@ -414,7 +414,7 @@ Public Class ProSurveyViewTests
         Next
     End Sub
 
-    ''' <summary>J20: the summary's typed edits are marked and come back through GetSurvey: the
+    ''' <summary>The summary's typed edits are marked and come back through GetSurvey: the
     ''' supply type as EnumSupplyTypes, and a phase 1 current multiplier that scales phase 1 once
     ''' loaded again.</summary>
     <Fact>
@@ -444,7 +444,7 @@ Public Class ProSurveyViewTests
         Assert.Equal((20 + 20 + 30) * 240 / 1000.0, oData.Power(0), 4)
     End Sub
 
-    ''' <summary>J5, J6: Save writes the survey's .xml over the old one and Save As writes it
+    ''' <summary>Save writes the survey's .xml over the old one and Save As writes it
     ''' to another folder; both read back with the same details and connection info.</summary>
     <Fact>
     Public Sub SaveAndSaveAsWriteAnXmlThatReadsBackTheSame()
@@ -465,7 +465,7 @@ Public Class ProSurveyViewTests
         Assert.Equal(6, Load(oCopy).Count)
     End Sub
 
-    ''' <summary>J5: a survey renamed to a name whose .csv is taken keeps its file name, and its
+    ''' <summary>A survey renamed to a name whose .csv is taken keeps its file name, and its
     ''' .xml with the new survey name is written under that file name.</summary>
     <Fact>
     Public Sub SavingUnderANameWhoseCsvIsTakenWritesTheXmlUnderTheOldFileName()

@@ -4,7 +4,7 @@ Imports System.Xml.Serialization
 Imports GarviFen
 
 ''' <summary>
-''' The SPC Pulse survey view's jobs (J15-J22) on a survey made by hand as a download makes one: an
+''' The SPC Pulse survey view's jobs on a survey made by hand as a download makes one: an
 ''' electricity channel in kWh (1 pulse a kWh) and a gas channel in m3 (10 pulses a m3, calorific value
 ''' 38 MJ/m3, 0.2778 kWh a MJ), channel 3 unused, eight half-hour readings of cumulative counts. The
 ''' electricity counter goes back from 140 to 90 at the sixth reading.
@@ -96,7 +96,7 @@ Public Class PulseSurveyViewTests
         Return New cTariffs() {oTariffs, oTariffs, oTariffs}
     End Function
 
-    ''' <summary>J15: each channel's measures worked out from the counts with its units, calorific value and CO2 factor.</summary>
+    ''' <summary>Each channel's measures worked out from the counts with its units, calorific value and CO2 factor.</summary>
     <Fact>
     Public Sub ChannelMeasuresComeFromTheCountsAndTheChannelFactors()
         Dim oSurvey As cPulseSurvey = OpenSurvey()
@@ -119,7 +119,7 @@ Public Class PulseSurveyViewTests
         Assert.Equal(3.0, oData.Max(4), 3)
     End Sub
 
-    ''' <summary>J16: the display interval aggregates the readings into buckets of that length.</summary>
+    ''' <summary>The display interval aggregates the readings into buckets of that length.</summary>
     <Fact>
     Public Sub DisplayIntervalAggregatesTheReadingsIntoHours()
         Dim oSurvey As cPulseSurvey = OpenSurvey(nAggregationSecs:=3600)
@@ -133,7 +133,7 @@ Public Class PulseSurveyViewTests
         Assert.Equal(#1/5/2026 2:00:00 AM#, CDate(oData.DataView(1)("DateTime")))
     End Sub
 
-    ''' <summary>J15, J22: the chart plots each axis's measure per channel, the pie totals the Y1 channels, and the
+    ''' <summary>The chart plots each axis's measure per channel, the pie totals the Y1 channels, and the
     ''' chart settings are kept in the survey's .xml and read back.</summary>
     <Fact>
     Public Sub ChartPlotsTheAxisMeasuresAndItsSettingsAreKeptWithTheSurvey()
@@ -168,7 +168,7 @@ Public Class PulseSurveyViewTests
         Assert.True(oSettings.C2Y2)
     End Sub
 
-    ''' <summary>J18: each channel is priced by its own tariff, band by band.</summary>
+    ''' <summary>Each channel is priced by its own tariff, band by band.</summary>
     <Fact>
     Public Sub EachChannelIsPricedBandByBandByItsOwnTariff()
         Dim oSurvey As cPulseSurvey = OpenSurvey()
@@ -186,7 +186,7 @@ Public Class PulseSurveyViewTests
         Assert.Equal(11 * GasKWhPerM3 * 0.03, oSurvey.SurveyData.GetChannelTotal(2, "Cost"), 3)
     End Sub
 
-    ''' <summary>J19: default alarm levels per channel from the readings, the readings past them listed, and the levels
+    ''' <summary>Default alarm levels per channel from the readings, the readings past them listed, and the levels
     ''' kept in the survey's .xml.</summary>
     <Fact>
     Public Sub AlarmsListTheReadingsPastTheLevelsWhichAreKeptWithTheSurvey()
@@ -212,7 +212,7 @@ Public Class PulseSurveyViewTests
         Assert.True(oSaved.HasAlarmsSet())
     End Sub
 
-    ''' <summary>J17, J20, J21, J18: the view opened as frmMDIMain opens it shows the statistics, the channel settings
+    ''' <summary>The view opened as frmMDIMain opens it shows the statistics, the channel settings
     ''' and the readings, takes edited channel settings into the survey, and drops a deleted tariff from its list.</summary>
     <Fact>
     Public Sub ViewShowsStatisticsSummaryAndDataAndDropsADeletedTariff()
@@ -268,7 +268,7 @@ Public Class PulseSurveyViewTests
         Return oView
     End Function
 
-    ''' <summary>J17, J15: straight after a zoom the pie and the statistics are the zoomed range's, and after zooming out
+    ''' <summary>Straight after a zoom the pie and the statistics are the zoomed range's, and after zooming out
     ''' the statistics are the whole survey's.</summary>
     <Fact>
     Public Sub StatisticsFollowTheZoomedRange()
@@ -301,7 +301,7 @@ Public Class PulseSurveyViewTests
         End Try
     End Sub
 
-    ''' <summary>J18, J19: with channel 1 unused the Costs and Alarms lists start at the gas channel, and its entries
+    ''' <summary>With channel 1 unused the Costs and Alarms lists start at the gas channel, and its entries
     ''' show the gas channel's tariff and alarm levels. Channel 1 set to None on the Summary tab and saved keeps
     ''' its entries till the survey is opened again, and the gas entries still show the gas channel.</summary>
     <Fact>
@@ -399,7 +399,7 @@ Public Class PulseSurveyViewTests
         Assert.Equal(New Single() {10, 20, 20}, Enumerable.Range(0, 3).Select(Function(i) oData.Consumption(1, i)).ToArray())
     End Sub
 
-    ''' <summary>J17, J20: with the gas channel counted in cu ft (0.02832 m3 a cu ft), its kWh and CO2
+    ''' <summary>With the gas channel counted in cu ft (0.02832 m3 a cu ft), its kWh and CO2
     ''' columns in the Statistics agree with the survey's energy total.</summary>
     <Fact>
     Public Sub AChannelInCubicFeetHasItsKWhColumnAgreeWithTheTotal()
