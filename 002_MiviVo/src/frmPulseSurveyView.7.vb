@@ -34,23 +34,23 @@ Partial Public Class frmPulseSurveyView
             Dim n As Long
             Dim mdt As Date
             Dim sumE As Double      ' Sum of energy
-            Dim sum1E As Double     ' Sum of Squares energy
+            Dim sumSqE As Double     ' Sum of Squares energy
             Dim sumCost As Double      ' Sum of cost
-            Dim sum1Cost As Double    ' Sum of Squares cost
+            Dim sumSqCost As Double    ' Sum of Squares cost
             Dim sumCO2 As Double      ' Sum of CO2
-            Dim sum1CO2 As Double    ' Sum of squares CO2
+            Dim sumSqCO2 As Double    ' Sum of squares CO2
             Dim sumC1 As Double
-            Dim sum1C1 As Double
+            Dim sumSqC1 As Double
             Dim sumC2 As Double
-            Dim sum1C2 As Double
+            Dim sumSqC2 As Double
             Dim sumC3 As Double
-            Dim sum1C3 As Double
+            Dim sumSqC3 As Double
             Dim sumCost1 As Double
-            Dim sum1Cost1 As Double
+            Dim sumSqCost1 As Double
             Dim sumCost2 As Double
-            Dim sum1Cost2 As Double
+            Dim sumSqCost2 As Double
             Dim sumCost3 As Double
-            Dim sum1Cost3 As Double
+            Dim sumSqCost3 As Double
             Dim dEnergy As Double   ' Total Energy
             Dim dCost As Double     ' Total Cost
             Dim dC1 As Double       ' Total Consumption1
@@ -263,15 +263,15 @@ Partial Public Class frmPulseSurveyView
                 sumCost2 += cost_2                      'SumCost2
                 sumCost3 += cost_3                       'SumCost3
 
-                sum1E += e * e                          ' Sum of Squares Energy
-                sum1Cost += cost_ * cost_                         ' sum(Cost^2)
-                sum1CO2 += co2_ * co2_
-                sum1C1 += Consumption1 * Consumption1
-                sum1C2 += Consumption2 * Consumption2
-                sum1C3 += Consumption3 * Consumption3
-                sum1Cost1 += cost_1 * cost_1
-                sum1Cost2 += cost_2 * cost_2
-                sum1Cost3 += cost_3 * cost_3
+                sumSqE += e * e                          ' Sum of Squares Energy
+                sumSqCost += cost_ * cost_                         ' sum(Cost^2)
+                sumSqCO2 += co2_ * co2_
+                sumSqC1 += Consumption1 * Consumption1
+                sumSqC2 += Consumption2 * Consumption2
+                sumSqC3 += Consumption3 * Consumption3
+                sumSqCost1 += cost_1 * cost_1
+                sumSqCost2 += cost_2 * cost_2
+                sumSqCost3 += cost_3 * cost_3
 
 
             Next i
@@ -503,13 +503,13 @@ Partial Public Class frmPulseSurveyView
                 ' The value is the square root of the summed squared deviations divided by n,
                 ' taken under the root. For values 2 and 4: sum 6, mean 3,
                 ' squares 20, 20 - 6*3 = 2, giving Sqrt(2/2) = 1. With one record it is 0.
-                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1E - sumE * dEnergy) / n))
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sumSqE - sumE * dEnergy) / n))
                 .Item(19, "Energy") = dStdDev
-                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1Cost - sumCost * dCost) / n))
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sumSqCost - sumCost * dCost) / n))
                 .Item(19, "Cost") = dStdDev
-                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1CO2 - sumCO2 * dCO2) / n))
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sumSqCO2 - sumCO2 * dCO2) / n))
                 .Item(19, "CO2") = dStdDev
-                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1C1 - sumC1 * dC1) / n))
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sumSqC1 - sumC1 * dC1) / n))
                 .Item(19, "C1 Consumption") = dStdDev
                 ' When the channel conversion factor is zero or negative, the energy and CO2
                 ' deviation cells are left as they were.
@@ -517,24 +517,24 @@ Partial Public Class frmPulseSurveyView
                     .Item(19, "C1 Energy") = dStdDev * m_Survey.PulseChannel1.StandardUnitsFactor * m_Survey.PulseChannel1.CalorificValue * m_Survey.PulseChannel1.CalorificValuekWhFactor
                     .Item(19, "C1 CO2") = .Item(19, "C1 Energy") * m_Survey.PulseChannel1.CO2Factor
                 End If
-                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1C2 - sumC2 * dC2) / n))
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sumSqC2 - sumC2 * dC2) / n))
                 .Item(19, "C2 Consumption") = dStdDev
                 If m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor > 0 Then
                     .Item(19, "C2 Energy") = dStdDev * m_Survey.PulseChannel2.StandardUnitsFactor * m_Survey.PulseChannel2.CalorificValue * m_Survey.PulseChannel2.CalorificValuekWhFactor
                     .Item(19, "C2 CO2") = .Item(19, "C2 Energy") * m_Survey.PulseChannel2.CO2Factor
                 End If
-                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1C3 - sumC3 * dC3) / n))
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sumSqC3 - sumC3 * dC3) / n))
                 .Item(19, "C3 Consumption") = dStdDev
                 If m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor > 0 Then
                     .Item(19, "C3 Energy") = dStdDev * m_Survey.PulseChannel3.StandardUnitsFactor * m_Survey.PulseChannel3.CalorificValue * m_Survey.PulseChannel3.CalorificValuekWhFactor
                     .Item(19, "C3 CO2") = .Item(19, "C3 Energy") * m_Survey.PulseChannel3.CO2Factor
                 End If
 
-                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1Cost1 - sumCost1 * dCost1) / n))
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sumSqCost1 - sumCost1 * dCost1) / n))
                 .Item(19, "C1 Cost") = dStdDev
-                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1Cost2 - sumCost2 * dCost2) / n))
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sumSqCost2 - sumCost2 * dCost2) / n))
                 .Item(19, "C2 Cost") = dStdDev
-                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sum1Cost3 - sumCost3 * dCost3) / n))
+                dStdDev = System.Math.Sqrt(Math.Max(0.0, (sumSqCost3 - sumCost3 * dCost3) / n))
                 .Item(19, "C3 Cost") = dStdDev
             End If
 
