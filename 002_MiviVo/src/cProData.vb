@@ -1495,7 +1495,6 @@ Friend Class cProData
             mdatStartDate = sDate
             mdatEndDate = eDate
             mnIntervalSecs = nError
-            mnAggregateSecs = nError
         End If
 
         ' The views are rebuilt on the current table because mdtData may have been replaced. Any

@@ -21,12 +21,7 @@ Partial Public Class frmMDIMain
             ' survey-view branches only apply when focus is on some other control in those forms.
             If TypeOf oControlWithFocus Is DataGridView Then
                 ' simple data grid
-                Dim dgv As DataGridView = oControlWithFocus
-                dgv.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
-                Dim oContent As DataObject = dgv.GetClipboardContent
-                If oContent Is Nothing Then Return False
-                My.Computer.Clipboard.SetDataObject(oContent)
-                Return True
+                Return CopyDataGridView(oControlWithFocus)
             ElseIf TypeOf oControlWithFocus Is C1.Win.C1FlexGrid.C1FlexGrid Then
                 ' FlexGrid DOESN'T Fix column headers on paste to another grid - why?
                 Dim oGrid As C1.Win.C1FlexGrid.C1FlexGrid = oControlWithFocus
@@ -76,12 +71,7 @@ Partial Public Class frmMDIMain
                     Return True
                 ElseIf oForm2.TabControl.SelectedTab.Name = "TabPageData" Then
                     ' simple data grid
-                    Dim dgv As DataGridView = oForm2.dgvData
-                    dgv.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
-                    Dim oContent As DataObject = dgv.GetClipboardContent
-                    If oContent Is Nothing Then Return False
-                    My.Computer.Clipboard.SetDataObject(oContent)
-                    Return True
+                    Return CopyDataGridView(oForm2.dgvData)
                 End If
             ElseIf TypeOf oForm Is frmProSurveyView Then
                 ' hmmm, none of the app controls want to play nicely with the main form
@@ -96,12 +86,7 @@ Partial Public Class frmMDIMain
                     Return True
                 ElseIf oForm2.TabControl.SelectedTab.Name = "TabPageData" Then
                     ' simple data grid
-                    Dim dgv As DataGridView = oForm2.dgvData
-                    dgv.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
-                    Dim oContent As DataObject = dgv.GetClipboardContent
-                    If oContent Is Nothing Then Return False
-                    My.Computer.Clipboard.SetDataObject(oContent)
-                    Return True
+                    Return CopyDataGridView(oForm2.dgvData)
                 End If
             ElseIf TypeOf oForm Is frmPulseSurveyView Then
                 ' hmmm, none of the app controls want to play nicely with the main form
@@ -116,12 +101,7 @@ Partial Public Class frmMDIMain
                     Return True
                 ElseIf oForm2.TabControl.SelectedTab.Name = "TabPageData" Then
                     ' simple data grid
-                    Dim dgv As DataGridView = oForm2.dgvData
-                    dgv.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
-                    Dim oContent As DataObject = dgv.GetClipboardContent
-                    If oContent Is Nothing Then Return False
-                    My.Computer.Clipboard.SetDataObject(oContent)
-                    Return True
+                    Return CopyDataGridView(oForm2.dgvData)
                 End If
             Else
                 ' just try to copy as text
@@ -130,6 +110,16 @@ Partial Public Class frmMDIMain
                 Return True
             End If
         End If
+    End Function
+
+    ' Copies the grid's selected cells with their column headers; an empty selection copies nothing
+    ' and gives False.
+    Private Function CopyDataGridView(ByVal dgv As DataGridView) As Boolean
+        dgv.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
+        Dim oContent As DataObject = dgv.GetClipboardContent
+        If oContent Is Nothing Then Return False
+        My.Computer.Clipboard.SetDataObject(oContent)
+        Return True
     End Function
 
 #End Region
@@ -180,17 +170,14 @@ Partial Public Class frmMDIMain
                 Dim objSurveySerializer As New System.Xml.Serialization.XmlSerializer(GetType(cSurvey))
                 oSurvey = CType(objSurveySerializer.Deserialize(objReader), cSurvey)
                 oSurvey.FilePath = strSurveyPath
-                objReader.Close()
             ElseIf oEntry.LoggerType = "SPC Pulse" Then
                 Dim objSurveySerializer As New System.Xml.Serialization.XmlSerializer(GetType(cPulseSurvey))
                 oSurvey = CType(objSurveySerializer.Deserialize(objReader), cPulseSurvey)
                 oSurvey.FilePath = strSurveyPath
-                objReader.Close()
             Else
                 Dim objSurveySerializer As New System.Xml.Serialization.XmlSerializer(GetType(cProSurvey))
                 oSurvey = CType(objSurveySerializer.Deserialize(objReader), cProSurvey)
                 oSurvey.FilePath = strSurveyPath
-                objReader.Close()
             End If
             Finally
                 objReader.Close()
