@@ -48,7 +48,7 @@ Public Class cSurveyManager
     ''' <summary>
     ''' Expects a header line, then lines of "DisplayName|Path|IsDefault". A line with fewer than
     ''' three fields, or a third field CBool cannot parse, throws and returns False. With only the
-    ''' header line, m_Folders stays Nothing and True is still returned.
+    ''' header line (every folder removed), m_Folders stays Nothing and True is still returned.
     ''' </summary>
     Private Function ReadDefaults(ByVal sFile As String) As Boolean
         Try
@@ -185,9 +185,10 @@ Public Class cSurveyManager
     End Sub
     ''' <summary>
     ''' The first entry marked IsDefault wins, then the first entry. Nothing is returned only when
-    ''' the array is empty.
+    ''' there are no folders.
     ''' </summary>
     Public Function GetDefaultFolderName() As String
+        If m_Folders Is Nothing Then Return Nothing
         For nLoop = 0 To (m_Folders.Length - 1)
             If m_Folders(nLoop).IsDefault = True Then
                 Return m_Folders(nLoop).DisplayName
@@ -206,6 +207,7 @@ Public Class cSurveyManager
     ''' Same order of choice as GetDefaultFolderName, returning the path instead.
     ''' </summary>
     Public Function GetDefaultFolderPath() As String
+        If m_Folders Is Nothing Then Return Nothing
         For nLoop = 0 To (m_Folders.Length - 1)
             If m_Folders(nLoop).IsDefault = True Then
                 Return m_Folders(nLoop).Path
@@ -220,6 +222,7 @@ Public Class cSurveyManager
         Return Nothing
     End Function
     Public Function GetFolderPath(ByVal sDisplayName As String) As String
+        If m_Folders Is Nothing Then Return String.Empty
         For nLoop = 0 To (m_Folders.Length - 1)
             If m_Folders(nLoop).DisplayName = sDisplayName Then
                 Return m_Folders(nLoop).Path

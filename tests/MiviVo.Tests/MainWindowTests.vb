@@ -141,6 +141,13 @@ Public Class MainWindowTests
             Assert.Equal("B", cbo.SelectedItem)
             Assert.Equal("A", oManager.GetDefaultFolderName())
         End Using
+
+        ' Find Survey with every folder removed saves the header alone.
+        File.WriteAllText(sFile, "DisplayName|Path|IsDefault" & vbCrLf)
+        oManager = New cSurveyManager()
+        Assert.Null(oManager.GetDefaultFolderName())
+        Assert.Null(oManager.GetDefaultFolderPath())
+        Assert.Equal(String.Empty, oManager.GetFolderPath("A"))
     End Sub
 
     ''' <summary>Choosing a folder in the main window's box lists the surveys of its
