@@ -396,9 +396,10 @@ Partial Public Class frmMDIMain
         Dim objPulseSurvey As cPulseSurvey
 
         ' DoEvents below can run a second Save click before this one ends, and the flag makes that
-        ' click return at once. The flag is cleared only at the end of this method.
+        ' click return at once. The flag is cleared when this method ends, even by an error.
         If mbInSaveFlag Then Exit Sub
         mbInSaveFlag = True
+        Try
         CursorWait()
         ShowStatus(AppStrings.Msg20, 0)
         Child = Me.ActiveMdiChild
@@ -482,8 +483,10 @@ Partial Public Class frmMDIMain
                 End If
             End If
         End If
+        Finally
         ShowStatus(Nothing, -1)
         mbInSaveFlag = False
+        End Try
     End Sub
 
     Private Sub UpdateSurveyName(ByVal strOldName As String, ByVal strNewName As String)

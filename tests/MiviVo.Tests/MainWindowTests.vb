@@ -400,6 +400,22 @@ Public Class MainWindowTests
         Dim oDesc As cSurveyDescription = CType(frm.lstSurveys.Items(0), cSurveyDescription)
         Assert.Equal("Plant room week", oDesc.SurveyName)
         Assert.Contains("<SurveyName>Plant room week</SurveyName>", File.ReadAllText(oDesc.Folder & oDesc.FileName & ".xml"))
+
+        ' A save that fails (a file where the folder was) leaves the next save free to run.
+        oView.dgvSummary.CurrentCell = oView.dgvSummary.Rows(1).Cells(1)
+        Assert.True(oView.dgvSummary.BeginEdit(True))
+        oView.dgvSummary.EditingControl.Text = "Plant room month"
+        Dim sSamples As String = GetDataPath() & "Surveys/Samples"
+        Directory.Move(sSamples, sSamples & "-away")
+        File.WriteAllText(sSamples, "")
+        frm.mnuFile.PerformClick()
+        Assert.ThrowsAny(Of IOException)(Sub() frm.mnuFileSave.PerformClick())
+        File.Delete(sSamples)
+        Directory.Move(sSamples & "-away", sSamples)
+        frm.mnuFile.PerformClick()
+        frm.mnuFileSave.PerformClick()
+        Assert.False(oView.SurveyEdited())
+        Assert.Contains("<SurveyName>Plant room month</SurveyName>", File.ReadAllText(oDesc.Folder & "Plant room month.xml"))
     End Sub
 
     ''' <summary>File > Save As with an SPC Pulse survey open copies its .xml and .csv under the
