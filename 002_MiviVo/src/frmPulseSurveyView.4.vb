@@ -355,6 +355,8 @@ Partial Public Class frmPulseSurveyView
                 ' handler.
                 cboTariffs.SelectedItem = mobjCurrentTariff
                 mbCascadeFlag = False
+                ' The channel picked may have changed, so its tariff is left as it is.
+                Exit Sub
             Else
                 'Load the new tariff
                 mobjCurrentTariff = CType(cboTariffs.SelectedItem, cTariff)
@@ -367,8 +369,6 @@ Partial Public Class frmPulseSurveyView
         End If
 
         'Update the survey object and associated channel object with the new tariff
-        ' Runs on both paths. After a cancel, the unchanged current tariff's ID is written back to
-        ' the channel and to the survey.
         SetChannelTariffID(mobjCurrentTariff.ID)
 
         'Show the recalc button enabling the user to recalculate

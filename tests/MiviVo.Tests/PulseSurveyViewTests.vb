@@ -223,6 +223,17 @@ Public Class PulseSurveyViewTests
         ' The chart settings the view starts with for these channels, so that closing it asks nothing.
         Dim oView As frmPulseSurveyView = ShowView(oSurvey, aTariffs, New cChartSettings() With {.C1Y1 = True, .C2Y2 = True, .Y1AxisUnits = "kWh", .Y2AxisUnits = "m3"})
         Try
+            oView.TabControl.SelectedIndex = 4
+            Dim oTariff As cTariff = CType(oView.cboTariffs.SelectedItem, cTariff)
+            ' Going to the gas channel with the electricity tariff changed, and Cancel to saving it,
+            ' leaves the gas channel on its own tariff.
+            oTariff.SetDirtyFlag(True)
+            MainWindowTests.AnswerNextDialog(AddressOf MainWindowTests.IsMessageBox, Sub(f) f.DialogResult = DialogResult.Cancel)
+            oView.cboChannels.SelectedIndex = 1
+            Assert.Equal(2, CInt(oSurvey.PulseChannel2.TariffID))
+            oTariff.SetDirtyFlag(False)
+            oView.cboChannels.SelectedIndex = 0
+
             oView.TabControl.SelectedIndex = 3
             Assert.Equal(55.0, CDbl(oView.C1FlexStatistics(21, "C1 Consumption")), 3)
             Assert.Equal(11 * GasKWhPerM3, CDbl(oView.C1FlexStatistics(21, "C2 Energy")), 3)
@@ -239,7 +250,7 @@ Public Class PulseSurveyViewTests
             Assert.Equal(8, oView.dgvData.Rows.Count)
 
             oView.TabControl.SelectedIndex = 4
-            Dim oTariff As cTariff = CType(oView.cboTariffs.SelectedItem, cTariff)
+            oTariff = CType(oView.cboTariffs.SelectedItem, cTariff)
             Assert.Equal(1, CInt(oTariff.ID))
             oView.cboTariffs.Items.Add(Tariff(9, "Electricity", 0, 0, 0.2))
             oView.DeleteTariff(oTariff)
