@@ -566,9 +566,8 @@ Public Class cPulseChartManager
                     'Hi zone
                     high_stripLine = New StripLine
                     high_stripLine.IntervalOffset = HighAlarm
-                    ' a.Maximum must hold a number here. While it is NaN (automatic scale, as
-                    ' DrawData leaves it) the comparison is false and the high band gets zero
-                    ' width.
+                    ' With the automatic scale DrawData sets, a.Maximum reads the top of the scale
+                    ' that its RecalculateAxesScale worked out.
                     If a.Maximum > HighAlarm Then
                         high_stripLine.StripWidth = a.Maximum - HighAlarm
                     Else
