@@ -144,8 +144,9 @@ Public Class cFTPServerManager
 
             Using l_objStreamWriter As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, False)
 
-            ' Fields are separated by "|", so a value that contains "|" shifts every later column
-            ' when the file is read back. Port is not saved.
+            ' Fields are separated by "|". ReadDefaults takes a password that contains "|" whole; a
+            ' "|" in any other value shifts the later columns when the file is read back. Port is
+            ' not saved.
             sOutput = "ServerName|URL|Directory|UserName|Password|FileRetentionDays|FileCleanupOn|SynchOnStartup"
             l_objStreamWriter.WriteLine(sOutput)
 
@@ -215,10 +216,11 @@ Public Class cFTPServerManager
                     m_Servers(lCount - 1).URL = asParts(1)
                     m_Servers(lCount - 1).Directory = asParts(2)
                     m_Servers(lCount - 1).UserName = asParts(3)
-                    m_Servers(lCount - 1).Password = asParts(4)
-                    m_Servers(lCount - 1).FileRetentionDays = CInt(asParts(5))
-                    m_Servers(lCount - 1).FileCleanupOn = CBool(asParts(6))
-                    m_Servers(lCount - 1).SynchOnStartup = CBool(asParts(7))
+                    ' The password is every field between the user name and the last three.
+                    m_Servers(lCount - 1).Password = String.Join("|", asParts, 4, asParts.Length - 7)
+                    m_Servers(lCount - 1).FileRetentionDays = CInt(asParts(asParts.Length - 3))
+                    m_Servers(lCount - 1).FileCleanupOn = CBool(asParts(asParts.Length - 2))
+                    m_Servers(lCount - 1).SynchOnStartup = CBool(asParts(asParts.Length - 1))
 
 
                 Loop

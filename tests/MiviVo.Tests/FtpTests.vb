@@ -179,9 +179,11 @@ Public Class FtpTests
 
         oRead.ServerName = "Unit"
         oRead.FileCleanupOn = True
+        oRead.Password = "se|cret"
         oManager = New cFTPServerManager
         Assert.True(oManager.UpdateServer("Local", oRead))
         Assert.True(New cFTPServerManager().GetServer("Unit").FileCleanupOn)
+        Assert.Equal("se|cret", New cFTPServerManager().GetServer("Unit").Password)
 
         oManager.DeleteServer("Unit")
         oManager = New cFTPServerManager
