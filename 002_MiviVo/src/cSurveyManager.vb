@@ -47,7 +47,7 @@ Public Class cSurveyManager
     End Sub
     ''' <summary>
     ''' Expects a header line, then lines of "DisplayName|Path|IsDefault". A line with fewer than
-    ''' three fields, or a third field CBool cannot parse, throws and returns False. With only the
+    ''' three fields, or a last field CBool cannot parse, throws and returns False. With only the
     ''' header line (every folder removed), m_Folders stays Nothing and True is still returned.
     ''' </summary>
     Private Function ReadDefaults(ByVal sFile As String) As Boolean
@@ -67,10 +67,11 @@ Public Class cSurveyManager
                     ReDim Preserve m_Folders(nCounter - 1)
                     Dim Folders() As String = sLine.Split("|".ToCharArray())
 
-                    m_Folders(nCounter - 1).DisplayName = Folders(0)
-                    m_Folders(nCounter - 1).Path = Folders(1)
+                    ' The display name is every field before the last two, so it may hold "|".
+                    m_Folders(nCounter - 1).DisplayName = String.Join("|", Folders, 0, Folders.Length - 2)
+                    m_Folders(nCounter - 1).Path = Folders(Folders.Length - 2)
                     ' CBool reads the "True"/"False" text that Save writes with CStr.
-                    m_Folders(nCounter - 1).IsDefault = CBool(Folders(2))
+                    m_Folders(nCounter - 1).IsDefault = CBool(Folders(Folders.Length - 1))
                 End While
                 End Using
 
@@ -100,7 +101,7 @@ Public Class cSurveyManager
 
             If (Not m_Folders Is Nothing) Then
                 For nLoop = 0 To (m_Folders.Length - 1)
-                    ' Neither field may contain "|", since ReadDefaults splits each line on it.
+                    ' The path may not contain "|", since ReadDefaults splits each line on it.
                     sLine = m_Folders(nLoop).DisplayName & "|"
                     sLine &= m_Folders(nLoop).Path & "|"
                     sLine &= CStr(m_Folders(nLoop).IsDefault)

@@ -148,6 +148,18 @@ Public Class MainWindowTests
         Assert.Null(oManager.GetDefaultFolderName())
         Assert.Null(oManager.GetDefaultFolderPath())
         Assert.Equal(String.Empty, oManager.GetFolderPath("A"))
+        ' An FTP sync then finds no stored survey of a logger.
+        Dim oDesc As New cSurveyDescription("") With {.LoggerSerial = "77"}
+        Dim aArgs As Object() = {oDesc, True}
+        Using frm As New frmMDIMain()
+            GetType(frmMDIMain).GetMethod("m_FTPServer_QueryFileExist", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, aArgs)
+        End Using
+        Assert.False(CBool(aArgs(1)))
+
+        ' A folder named with "|" is read back whole.
+        oManager.SetSurveyFolders({New cSurveyManager.SurveyFolder With {.DisplayName = "Site A | Boiler", .Path = "/a", .IsDefault = True}})
+        oManager.Save()
+        Assert.Equal("Site A | Boiler", New cSurveyManager().GetDefaultFolderName())
     End Sub
 
     ''' <summary>Choosing a folder in the main window's box lists the surveys of its
