@@ -9,6 +9,7 @@ Friend Interface ISurvey
 
     Property FilePath() As String
     Property SurveyName() As String
+    Property FileName() As String
     Property Options() As cOptions
     Property TariffID() As Long
 

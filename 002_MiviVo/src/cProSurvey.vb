@@ -481,7 +481,7 @@ Public Class cProSurvey
         End Set
     End Property
 
-    Public Property FileName() As String
+    Public Property FileName() As String Implements ISurvey.FileName
         Get
             FileName = mstrFileName
         End Get

@@ -575,7 +575,7 @@ Public Class cPulseSurvey
         End Set
     End Property
 
-    Public Property FileName() As String
+    Public Property FileName() As String Implements ISurvey.FileName
         Get
             FileName = m_FileName
         End Get

@@ -277,7 +277,7 @@ Public Class cSurvey
         End Set
     End Property
 
-    Public Property FileName() As String
+    Public Property FileName() As String Implements ISurvey.FileName
         Get
             Return mstrFileName
         End Get

@@ -563,6 +563,7 @@ Partial Public Class frmMDIMain
         Dim strOrgDir As String
         Dim strNewDir As String
         Dim strOrgName As String
+        Dim strOrgFile As String
         Dim strNewName As String
         Dim creturntype As Integer
         Dim strMsg As String
@@ -596,6 +597,7 @@ Partial Public Class frmMDIMain
                 End If
 
                 strOrgName = objSurvey.SurveyName
+                strOrgFile = objSurvey.FileName
                 strOrgDir = objSurvey.FilePath
 
                 Dim strInFile As String
@@ -605,7 +607,7 @@ Partial Public Class frmMDIMain
                 ' A survey is two files with one base name. The XML is copied, then its name and
                 ' path elements are rewritten, then the CSV is copied. Each step has its own Try,
                 ' so a failed step shows a message and the next step still runs.
-                strInFile = IO.Path.Combine(strOrgDir, strOrgName) & ".xml"
+                strInFile = IO.Path.Combine(strOrgDir, strOrgFile) & ".xml"
                 strOutFile = IO.Path.Combine(strNewDir, strNewName) & ".xml"
 
                 Try
@@ -620,7 +622,7 @@ Partial Public Class frmMDIMain
                     ' Site1 in C:\Data\ saved as D:\Out\Site2.xml turns <FileName>Site1</FileName>
                     ' into <FileName>Site2</FileName> and <FilePath>C:\Data\</FilePath> into
                     ' <FilePath>D:\Out\</FilePath>.
-                    strOrg1 = "<FileName>" & strOrgName & "</FileName>"
+                    strOrg1 = "<FileName>" & strOrgFile & "</FileName>"
                     strNewName1 = "<FileName>" & strNewName & "</FileName>"
                     fileReader = fileReader.Replace(strOrg1, strNewName1)
                     strOrg1 = "<SurveyName>" & strOrgName & "</SurveyName>"
@@ -634,7 +636,7 @@ Partial Public Class frmMDIMain
                     MsgBox(Ex.Message, MsgBoxStyle.Exclamation, Nothing)
                 End Try
 
-                strInFile = IO.Path.Combine(strOrgDir, strOrgName) & ".csv"
+                strInFile = IO.Path.Combine(strOrgDir, strOrgFile) & ".csv"
                 strOutFile = IO.Path.Combine(strNewDir, strNewName) & ".csv"
                 Try
                     FileCopy(strInFile, strOutFile)

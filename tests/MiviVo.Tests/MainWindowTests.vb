@@ -430,15 +430,9 @@ Public Class MainWindowTests
         Assert.Contains("<SurveyName>Plant room month</SurveyName>", File.ReadAllText(oDesc.Folder & "Plant room month.xml"))
     End Sub
 
-    ''' <summary>File > Save As with an SPC Pulse survey open copies its .xml and .csv under the
-    ''' name given, and the copy is listed beside it.</summary>
-    <Fact>
-    Public Sub FileSaveAsCopiesAPulseSurvey()
-        Dim frm As frmMDIMain = Nothing
-        OpenPulseSample(frm)
-        Dim sSamples As String = GetDataPath() & "Surveys/Samples/"
-        ' The file dialog: its name box holds the survey's name; a new name, then Save; then OK to
-        ' the note that a survey is two files.
+    ''' <summary>The file dialog of Save As: its name box holds the survey's name; the new name, then
+    ''' Save; then OK to the note that a survey is two files.</summary>
+    Private Shared Sub AnswerSaveAs(sNewName As String)
         AnswerNextDialog(Function(f) Not IsMessageBox(f),
             Sub(f)
                 Dim oControls As New List(Of Control)({f})
@@ -447,16 +441,39 @@ Public Class MainWindowTests
                     oControls.AddRange(oControls(i).Controls.Cast(Of Control)())
                     i += 1
                 End While
-                oControls.OfType(Of ComboBox)().Single(Function(c) c.Text = "SPC Pulse Sample Survey").Text = "Plant room copy"
+                oControls.OfType(Of ComboBox)().Single(Function(c) c.Text = "SPC Pulse Sample Survey").Text = sNewName
                 AnswerNextDialog(AddressOf IsMessageBox, Sub(m) m.DialogResult = DialogResult.OK)
                 oControls.OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
             End Sub)
+    End Sub
+
+    ''' <summary>File > Save As with an SPC Pulse survey open copies its .xml and .csv under the
+    ''' name given, and the copy is listed beside it.</summary>
+    <Fact>
+    Public Sub FileSaveAsCopiesAPulseSurvey()
+        Dim frm As frmMDIMain = Nothing
+        OpenPulseSample(frm)
+        Dim sSamples As String = GetDataPath() & "Surveys/Samples/"
+        AnswerSaveAs("Plant room copy")
         frm.mnuFile.PerformClick()
         frm.mnuFileSaveAs.PerformClick()
 
         Assert.True(File.Exists(sSamples & "Plant room copy.csv"))
         Assert.Contains("<SurveyName>Plant room copy</SurveyName>", File.ReadAllText(sSamples & "Plant room copy.xml"))
         Assert.Equal({"Plant room copy", "SPC Pulse Sample Survey"}, frm.lstSurveys.Items.Cast(Of cSurveyDescription)().Select(Function(d) d.SurveyName).OrderBy(Function(s) s))
+
+        ' A second survey of that name, in files named SPC Pulse Sample Survey_1, is copied from its own files.
+        File.WriteAllText(sSamples & "SPC Pulse Sample Survey_1.xml", File.ReadAllText(sSamples & "SPC Pulse Sample Survey.xml").Replace(
+            "<FileName>SPC Pulse Sample Survey</FileName>", "<FileName>SPC Pulse Sample Survey_1</FileName>"))
+        File.WriteAllLines(sSamples & "SPC Pulse Sample Survey_1.csv", File.ReadAllLines(sSamples & "SPC Pulse Sample Survey.csv").Take(100))
+        frm.cboSurveyFolders.SelectedItem = "My Surveys"
+        frm.cboSurveyFolders.SelectedItem = "Samples"
+        frm.lstSurveys.SelectedItem = frm.lstSurveys.Items.Cast(Of cSurveyDescription)().Single(Function(d) d.FileName = "SPC Pulse Sample Survey_1")
+        frm.mnuFileOpen.PerformClick()
+        AnswerSaveAs("Second copy")
+        frm.mnuFile.PerformClick()
+        frm.mnuFileSaveAs.PerformClick()
+        Assert.Equal(File.ReadAllText(sSamples & "SPC Pulse Sample Survey_1.csv"), File.ReadAllText(sSamples & "Second copy.csv"))
     End Sub
 
     ''' <summary>On an SPC Pulse survey's Costs tab, a rate edited for channel 1, Recalculate, then
