@@ -323,7 +323,8 @@ Public Class cPulseChartManager
         End Select
 
         If bPieChart Then
-            DrawPieChart(sMeasureY1)
+            ' Measure 1 is each channel's own consumption, which the data holds as Consumption.
+            DrawPieChart(If(m_MeasureY1 = 1, "Consumption", sMeasureY1))
         End If
 
         m_Chart.Series("C1Y1").BorderDashStyle = ChartDashStyle.Solid

@@ -375,8 +375,9 @@ Partial Public Class frmPulseSurveyView
 
         End If
 
-        ' Single redraw after both axes and all checkboxes are set.
-        DrawChart(False)
+        ' Single redraw after both axes and all checkboxes are set. The survey's data is loaded
+        ' here, even when both axes are none.
+        DrawChart(True)
 
         m_ChartManager.Set3D(False)
 

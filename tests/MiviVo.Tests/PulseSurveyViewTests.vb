@@ -166,6 +166,16 @@ Public Class PulseSurveyViewTests
         Assert.True(oSettings.Equals(oManager.GetCurrentChartSettings()))
         Assert.Equal(3, oSettings.Y1AxisVar)
         Assert.True(oSettings.C2Y2)
+
+        ' Gas as measured as a pie: its m3.
+        oManager.DrawData(True, False, 1, 1, False, True, False, False, False, False)
+        Assert.Equal(11.0, oChart.Series("PieConsumption").Points(0).YValues(0), 3)
+
+        ' Kept with both axes on none, the survey opens with an empty chart.
+        gobjTariffManager = New cTariffManager()
+        Using oView As frmPulseSurveyView = ShowView(oSurvey, Tariffs(), New cChartSettings(), 0)
+            Assert.Equal(0, oView.Chart1.Series("C1Y1").Points.Count)
+        End Using
     End Sub
 
     ''' <summary>Each channel is priced by its own tariff, band by band.</summary>
@@ -263,9 +273,9 @@ Public Class PulseSurveyViewTests
 
     ''' <summary>The view shown and given the tariffs and the survey as frmMDIMain.OpenSurvey does, with the chart
     ''' settings it starts with for these channels so that closing it asks nothing.</summary>
-    Private Shared Function ShowView(oSurvey As cPulseSurvey, aTariffs() As cTariffs, oSettings As cChartSettings) As frmPulseSurveyView
-        oSettings.Y1AxisVar = 1
-        oSettings.Y2AxisVar = 1
+    Private Shared Function ShowView(oSurvey As cPulseSurvey, aTariffs() As cTariffs, oSettings As cChartSettings, Optional nAxisVar As Integer = 1) As frmPulseSurveyView
+        oSettings.Y1AxisVar = nAxisVar
+        oSettings.Y2AxisVar = nAxisVar
         oSurvey.ChartSettings = oSettings
         Dim oView As New frmPulseSurveyView()
         oView.SetSurveyListener(New cSurveyListener())
