@@ -48,7 +48,7 @@ Public Class cSurveyManager
     ''' <summary>
     ''' Expects a header line, then lines of "DisplayName|Path|IsDefault". A line with fewer than
     ''' three fields, or a last field CBool cannot parse, throws and returns False. With only the
-    ''' header line (every folder removed), m_Folders stays Nothing and True is still returned.
+    ''' header line (every folder removed), m_Folders is left empty and True is returned.
     ''' </summary>
     Private Function ReadDefaults(ByVal sFile As String) As Boolean
         Try
@@ -59,6 +59,7 @@ Public Class cSurveyManager
                 'read the heading line
                 sLine = oFile.ReadLine()
 
+                m_Folders = New SurveyFolder() {}
                 Dim nCounter As Integer = 0
                 While oFile.EndOfStream = False
                     sLine = oFile.ReadLine()
@@ -189,7 +190,6 @@ Public Class cSurveyManager
     ''' there are no folders.
     ''' </summary>
     Public Function GetDefaultFolderName() As String
-        If m_Folders Is Nothing Then Return Nothing
         For nLoop = 0 To (m_Folders.Length - 1)
             If m_Folders(nLoop).IsDefault = True Then
                 Return m_Folders(nLoop).DisplayName
@@ -208,7 +208,6 @@ Public Class cSurveyManager
     ''' Same order of choice as GetDefaultFolderName, returning the path instead.
     ''' </summary>
     Public Function GetDefaultFolderPath() As String
-        If m_Folders Is Nothing Then Return Nothing
         For nLoop = 0 To (m_Folders.Length - 1)
             If m_Folders(nLoop).IsDefault = True Then
                 Return m_Folders(nLoop).Path
@@ -223,7 +222,6 @@ Public Class cSurveyManager
         Return Nothing
     End Function
     Public Function GetFolderPath(ByVal sDisplayName As String) As String
-        If m_Folders Is Nothing Then Return String.Empty
         For nLoop = 0 To (m_Folders.Length - 1)
             If m_Folders(nLoop).DisplayName = sDisplayName Then
                 Return m_Folders(nLoop).Path

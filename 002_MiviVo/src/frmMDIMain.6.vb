@@ -295,8 +295,6 @@ Partial Public Class frmMDIMain
             If oSurvey.LoggerSerial Is Nothing = False Then
                 oSurveyManager = New cSurveyManager
                 oSurveyFolders = oSurveyManager.GetSurveyFolders
-                ' With every folder removed there is no survey to find.
-                If oSurveyFolders Is Nothing Then Exit Sub
                 For i = 0 To oSurveyFolders.Length - 1
                     'get the survey in this folder
                     oSurveyDescriptions = LoadSurveyDescriptions(oSurveyFolders(i).Path)
